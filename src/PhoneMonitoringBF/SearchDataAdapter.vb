@@ -1,0 +1,211 @@
+Imports System.Threading
+
+Namespace PhoneMonitoringBF
+
+''' <summary>
+''' Reads the rows of a reference (vw*/s*) search into one table of its typed DataSet, the way the
+''' generated reference adapters do, for the adapters that name the select list, the tables and
+''' the order. It never updates. The search values go in as parameters; Fill and FillPage without
+''' them repeat the last search, or read every row when there was none.
+''' </summary>
+Public MustInherit Class SearchDataAdapter
+    Implements IDataAdapter
+
+    Private ReadOnly m_TableName As String
+    Private ReadOnly m_Columns() As String
+    Private ReadOnly m_SelectList As String
+    Private ReadOnly m_FromString As String
+    Private ReadOnly m_OrderString As String
+
+    Private daCurrentTransaction As IDbTransaction
+    Private filterCondition As String
+    Private lastSearch As New Search()
+
+    ''' <summary>
+    ''' columns are the table's column names in the order of the select list.
+    ''' </summary>
+    Protected Sub New(ByVal tableName As String, ByVal columns() As String, ByVal selectList As String, ByVal fromString As String, ByVal orderString As String)
+        m_TableName = tableName
+        m_Columns = columns
+        m_SelectList = selectList
+        m_FromString = fromString
+        m_OrderString = orderString
+    End Sub
+
+    Public Property Transaction() As IDbTransaction
+        Get
+            Return daCurrentTransaction
+        End Get
+        Set(ByVal Value As IDbTransaction)
+            daCurrentTransaction = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A condition in the store's SQL that Fill and FillPage add to the search; the count leaves it
+    ''' out.
+    ''' </summary>
+    Public Overridable Property Filter() As String
+        Get
+            Return filterCondition
+        End Get
+        Set(ByVal Value As String)
+            filterCondition = Value
+        End Set
+    End Property
+
+    Public Property MissingMappingAction() As MissingMappingAction Implements IDataAdapter.MissingMappingAction
+        Get
+            Return System.Data.MissingMappingAction.Passthrough
+        End Get
+        Set(ByVal Value As MissingMappingAction)
+        End Set
+    End Property
+
+    Public Property MissingSchemaAction() As MissingSchemaAction Implements IDataAdapter.MissingSchemaAction
+        Get
+            Return System.Data.MissingSchemaAction.Ignore
+        End Get
+        Set(ByVal Value As MissingSchemaAction)
+        End Set
+    End Property
+
+    Public ReadOnly Property TableMappings() As ITableMappingCollection Implements IDataAdapter.TableMappings
+        Get
+            Return New System.Data.Common.DataTableMappingCollection
+        End Get
+    End Property
+
+    Public Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
+        Dim tables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(tables, 0)
+        Return tables
+    End Function
+
+    Public Function GetFillParameters() As IDataParameter() Implements IDataAdapter.GetFillParameters
+        Return New IDataParameter() {}
+    End Function
+
+    ''' <summary>
+    ''' Always throws; this adapter only reads.
+    ''' </summary>
+    Public Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update
+        Throw New InvalidOperationException
+    End Function
+
+    Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill
+        Return FillRows(dataSet, lastSearch, 0, -1)
+    End Function
+
+    Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+        Return FillRows(dataSet, lastSearch, startRow, maxRows)
+    End Function
+
+    ''' <summary>
+    ''' Loads the rows that match, skipping startRow of them and loading at most maxRows (all when
+    ''' maxRows is negative). Returns the number of rows loaded.
+    ''' </summary>
+    Protected Function FillRows(ByVal dataSet As DataSet, ByVal search As Search, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+        lastSearch = search
+        Dim whereString As String = Deklarit.Data.QueryHelper.AddFilterString(filterCondition) & search.WhereString
+        whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
+        Dim scmdbuf As String
+        If maxRows >= 0 AndAlso startRow > 0 Then
+            scmdbuf = "SELECT * FROM ( SELECT " & m_SelectList & ", ROW_NUMBER() OVER ( ORDER BY " & m_OrderString & " ) AS DK_PAGENUM FROM " & m_FromString &
+                whereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString() & " AND " & (startRow + maxRows).ToString()
+        ElseIf maxRows >= 0 Then
+            scmdbuf = "SELECT TOP " & maxRows.ToString() & " " & m_SelectList & " FROM " & m_FromString & whereString & " ORDER BY " & m_OrderString
+        Else
+            scmdbuf = "SELECT " & m_SelectList & " FROM " & m_FromString & whereString & " ORDER BY " & m_OrderString
+        End If
+        Dim table As DataTable = dataSet.Tables(m_TableName)
+        Dim rowCount As Integer = 0
+        Dim dsDefault As DataStore = NewDataStore()
+        Try
+            Dim cm As ReadWriteCommand = Command(dsDefault, scmdbuf, search)
+            cm.ErrorMask = cm.ErrorMask Or ErrorMask.NoRecord
+            Dim reader As IDataReader = cm.FetchData()
+            table.BeginLoadData()
+            While cm.HasMoreRows
+                Dim row As DataRow = table.NewRow()
+                For i As Integer = 0 To m_Columns.Length - 1
+                    row(m_Columns(i)) = reader.GetValue(i)
+                Next
+                table.Rows.Add(row)
+                rowCount += 1
+                cm.HasMoreRows = reader.Read()
+            End While
+            reader.Close()
+            table.EndLoadData()
+            table.AcceptChanges()
+        Finally
+            dsDefault.Dispose()
+        End Try
+        Return rowCount
+    End Function
+
+    ''' <summary>
+    ''' Counts the rows that match.
+    ''' </summary>
+    Protected Function CountRows(ByVal search As Search) As Integer
+        Dim whereString As String = search.WhereString
+        whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
+        Dim dsDefault As DataStore = NewDataStore()
+        Try
+            Dim cm As ReadWriteCommand = Command(dsDefault, "SELECT COUNT(*) FROM " & m_FromString & whereString, search)
+            Dim reader As IDataReader = cm.FetchData()
+            Dim recordCount As Integer = If(reader.IsDBNull(0), 0, reader.GetInt32(0))
+            reader.Close()
+            Return recordCount
+        Finally
+            dsDefault.Dispose()
+        End Try
+    End Function
+
+    Private Function NewDataStore() As DataStore
+        Return New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
+    End Function
+
+    ''' <summary>
+    ''' With no transaction set, the one on the thread's named data slot is joined.
+    ''' </summary>
+    Private Function Command(ByVal dsDefault As DataStore, ByVal scmdbuf As String, ByVal search As Search) As ReadWriteCommand
+        Dim connDefault As ReadWriteConnection = dsDefault.GetReadWriteConnection(
+            If(daCurrentTransaction, CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)))
+        Dim cm As ReadWriteCommand = connDefault.GetCommand(scmdbuf, False)
+        For i As Integer = 0 To search.Values.Count - 1
+            cm.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@p" & i.ToString(), search.Values(i)))
+        Next
+        Return cm
+    End Function
+
+    ''' <summary>
+    ''' The conditions of one search, each with its value as a parameter.
+    ''' </summary>
+    Protected Class Search
+        Friend WhereString As String = ""
+        Friend ReadOnly Values As New List(Of Object)
+
+        ''' <summary>
+        ''' The column holds the value.
+        ''' </summary>
+        Public Function Equal(ByVal column As String, ByVal value As Object) As Search
+            WhereString &= column & " = @p" & Values.Count.ToString() & " AND "
+            Values.Add(value)
+            Return Me
+        End Function
+
+        ''' <summary>
+        ''' The column starts with the text, in any case; an empty text leaves the column out.
+        ''' </summary>
+        Public Function StartsWith(ByVal column As String, ByVal text As String) As Search
+            If String.IsNullOrEmpty(text) Then
+                Return Me
+            End If
+            WhereString &= column & " LIKE @p" & Values.Count.ToString() & " AND "
+            Values.Add(text & "%")
+            Return Me
+        End Function
+    End Class
+End Class
+End Namespace
