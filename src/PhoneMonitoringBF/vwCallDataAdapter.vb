@@ -349,14 +349,14 @@ Public Class vwCallDataAdapter
         cmvwCallSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@lngCustomerID", lngCustomerID))
         cmvwCallSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@lngEnquiryTypeID", lngEnquiryTypeID))
         cmvwCallSelect1.ErrorMask = cmvwCallSelect1.ErrorMask Or ErrorMask.IgnoreNoRows
-        ' The count is taken from the first column of the result. A NULL there gives 0.
+        ' The count is the number of calls the procedure yields.
         vwCallSelect1 = cmvwCallSelect1.FetchData()
         ' retrieve record count.
-        If (vwCallSelect1.IsDBNull(0)) Then
-            m_RecordCount = 0
-        Else
-            m_RecordCount = vwCallSelect1.GetInt32(0)
-        End If
+        m_RecordCount = 0
+        While cmvwCallSelect1.HasMoreRows
+            m_RecordCount = m_RecordCount + 1
+            cmvwCallSelect1.HasMoreRows = vwCallSelect1.Read()
+        End While
 
         vwCallSelect1.Close()
 

@@ -10,4 +10,17 @@ Public MustInherit Class DatabaseTest
     Protected Sub New()
         System.IO.File.Delete(New SqliteConnectionStringBuilder(Configuration.ConnectionString).DataSource)
     End Sub
+
+    ''' <summary>
+    ''' Runs SQL straight on the database, for rows whose own adapter the test does not exercise;
+    ''' returns the key of the last row inserted.
+    ''' </summary>
+    Protected Shared Function Execute(sql As String) As Long
+        Using connection As IDbConnection = Deklarit.Data.DataStore.OpenConnection(Configuration.ConnectionString)
+            Using command As IDbCommand = connection.CreateCommand()
+                command.CommandText = sql & "; SELECT last_insert_rowid()"
+                Return CLng(command.ExecuteScalar())
+            End Using
+        End Using
+    End Function
 End Class
