@@ -1,0 +1,101 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the xCountries rows that vwCountriesDataAdapter finds.
+''' </summary>
+Public Class vwCountriesDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xCountries() As xCountriesDataTable
+        Get
+            Return CType(Me.Tables("xCountries"), xCountriesDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("vwCountriesDataSet")
+        Me.Tables.Add(New xCountriesDataTable())
+    End Sub
+
+    Public Class xCountriesDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xCountries")
+            Me.Columns.Add("CountryID", GetType(Int64))
+            Me.Columns.Add("CountryCode", GetType(String))
+            Me.Columns.Add("CountryName", GetType(String))
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xCountriesRow
+            Get
+                Return CType(Me.Rows(index), xCountriesRow)
+            End Get
+        End Property
+
+        Public Sub AddxCountriesRow(row As xCountriesRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxCountriesRow() As xCountriesRow
+            Return CType(Me.NewRow, xCountriesRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xCountriesRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xCountriesRow)
+        End Function
+    End Class
+
+    Public Class xCountriesRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property CountryID() As Int64
+            Get
+                Return CType(Me("CountryID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("CountryID") = value
+            End Set
+        End Property
+
+        Public Property CountryCode() As String
+            Get
+                Return CType(Me("CountryCode"), String)
+            End Get
+            Set(value As String)
+                Me("CountryCode") = value
+            End Set
+        End Property
+
+        Public Property CountryName() As String
+            Get
+                Return CType(Me("CountryName"), String)
+            End Get
+            Set(value As String)
+                Me("CountryName") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace
