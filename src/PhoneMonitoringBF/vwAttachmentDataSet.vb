@@ -1,0 +1,111 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the xAttachment rows that vwAttachmentDataAdapter finds.
+''' </summary>
+Public Class vwAttachmentDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xAttachment() As xAttachmentDataTable
+        Get
+            Return CType(Me.Tables("xAttachment"), xAttachmentDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("vwAttachmentDataSet")
+        Me.Tables.Add(New xAttachmentDataTable())
+    End Sub
+
+    Public Class xAttachmentDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xAttachment")
+            Me.Columns.Add("AttachmentID", GetType(Int64))
+            Me.Columns.Add("ForeignID", GetType(Int16))
+            Me.Columns.Add("AttachmentTypeID", GetType(Int64))
+            Me.Columns.Add("AttachmentFileName", GetType(String))
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xAttachmentRow
+            Get
+                Return CType(Me.Rows(index), xAttachmentRow)
+            End Get
+        End Property
+
+        Public Sub AddxAttachmentRow(row As xAttachmentRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxAttachmentRow() As xAttachmentRow
+            Return CType(Me.NewRow, xAttachmentRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xAttachmentRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xAttachmentRow)
+        End Function
+    End Class
+
+    Public Class xAttachmentRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property AttachmentID() As Int64
+            Get
+                Return CType(Me("AttachmentID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("AttachmentID") = value
+            End Set
+        End Property
+
+        Public Property ForeignID() As Int16
+            Get
+                Return CType(Me("ForeignID"), Int16)
+            End Get
+            Set(value As Int16)
+                Me("ForeignID") = value
+            End Set
+        End Property
+
+        Public Property AttachmentTypeID() As Int64
+            Get
+                Return CType(Me("AttachmentTypeID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("AttachmentTypeID") = value
+            End Set
+        End Property
+
+        Public Property AttachmentFileName() As String
+            Get
+                Return CType(Me("AttachmentFileName"), String)
+            End Get
+            Set(value As String)
+                Me("AttachmentFileName") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace

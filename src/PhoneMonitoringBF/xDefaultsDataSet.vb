@@ -1,0 +1,112 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the single xDefaults table.
+''' </summary>
+Public Class xDefaultsDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xDefaults() As xDefaultsDataTable
+        Get
+            Return CType(Me.Tables("xDefaults"), xDefaultsDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("xDefaultsDataSet")
+        Me.Tables.Add(New xDefaultsDataTable())
+    End Sub
+
+    Public Class xDefaultsDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xDefaults")
+            ' New rows get keys -1, -2 and so on until the store assigns the real one.
+            Dim columnDefaultID As DataColumn = Me.Columns.Add("DefaultID", GetType(Int64))
+            columnDefaultID.AllowDBNull = False
+            columnDefaultID.Unique = True
+            columnDefaultID.AutoIncrement = True
+            columnDefaultID.AutoIncrementSeed = -1
+            columnDefaultID.AutoIncrementStep = -1
+            Me.Columns.Add("DefaultKey", GetType(String))
+            Me.Columns.Add("DefaultValue", GetType(String))
+            Me.PrimaryKey = New DataColumn() {columnDefaultID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xDefaultsRow
+            Get
+                Return CType(Me.Rows(index), xDefaultsRow)
+            End Get
+        End Property
+
+        Public Sub AddxDefaultsRow(row As xDefaultsRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function FindByDefaultID(defaultID As Int64) As xDefaultsRow
+            Return CType(Me.Rows.Find(New Object() {defaultID}), xDefaultsRow)
+        End Function
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxDefaultsRow() As xDefaultsRow
+            Return CType(Me.NewRow, xDefaultsRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xDefaultsRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xDefaultsRow)
+        End Function
+    End Class
+
+    Public Class xDefaultsRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property DefaultID() As Int64
+            Get
+                Return CType(Me("DefaultID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("DefaultID") = value
+            End Set
+        End Property
+
+        Public Property DefaultKey() As String
+            Get
+                Return CType(Me("DefaultKey"), String)
+            End Get
+            Set(value As String)
+                Me("DefaultKey") = value
+            End Set
+        End Property
+
+        Public Property DefaultValue() As String
+            Get
+                Return CType(Me("DefaultValue"), String)
+            End Get
+            Set(value As String)
+                Me("DefaultValue") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace
