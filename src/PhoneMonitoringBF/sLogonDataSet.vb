@@ -1,0 +1,111 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the xUsers rows that sLogonDataAdapter finds, with their privilege.
+''' </summary>
+Public Class sLogonDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xUsers() As xUsersDataTable
+        Get
+            Return CType(Me.Tables("xUsers"), xUsersDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("sLogonDataSet")
+        Me.Tables.Add(New xUsersDataTable())
+    End Sub
+
+    Public Class xUsersDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xUsers")
+            Me.Columns.Add("UserID", GetType(Int64))
+            Me.Columns.Add("PrivilegeLevel", GetType(Int32))
+            Me.Columns.Add("PrivilegeDescription", GetType(String))
+            Me.Columns.Add("UserIsActive", GetType(Boolean))
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xUsersRow
+            Get
+                Return CType(Me.Rows(index), xUsersRow)
+            End Get
+        End Property
+
+        Public Sub AddxUsersRow(row As xUsersRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxUsersRow() As xUsersRow
+            Return CType(Me.NewRow, xUsersRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xUsersRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xUsersRow)
+        End Function
+    End Class
+
+    Public Class xUsersRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property UserID() As Int64
+            Get
+                Return CType(Me("UserID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("UserID") = value
+            End Set
+        End Property
+
+        Public Property PrivilegeLevel() As Int32
+            Get
+                Return CType(Me("PrivilegeLevel"), Int32)
+            End Get
+            Set(value As Int32)
+                Me("PrivilegeLevel") = value
+            End Set
+        End Property
+
+        Public Property PrivilegeDescription() As String
+            Get
+                Return CType(Me("PrivilegeDescription"), String)
+            End Get
+            Set(value As String)
+                Me("PrivilegeDescription") = value
+            End Set
+        End Property
+
+        Public Property UserIsActive() As Boolean
+            Get
+                Return CType(Me("UserIsActive"), Boolean)
+            End Get
+            Set(value As Boolean)
+                Me("UserIsActive") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace

@@ -1,0 +1,112 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the single xPrivileges table.
+''' </summary>
+Public Class xPrivilegesDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xPrivileges() As xPrivilegesDataTable
+        Get
+            Return CType(Me.Tables("xPrivileges"), xPrivilegesDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("xPrivilegesDataSet")
+        Me.Tables.Add(New xPrivilegesDataTable())
+    End Sub
+
+    Public Class xPrivilegesDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xPrivileges")
+            ' New rows get keys -1, -2 and so on until the store assigns the real one.
+            Dim columnPrivilegeID As DataColumn = Me.Columns.Add("PrivilegeID", GetType(Int64))
+            columnPrivilegeID.AllowDBNull = False
+            columnPrivilegeID.Unique = True
+            columnPrivilegeID.AutoIncrement = True
+            columnPrivilegeID.AutoIncrementSeed = -1
+            columnPrivilegeID.AutoIncrementStep = -1
+            Me.Columns.Add("PrivilegeLevel", GetType(Int32))
+            Me.Columns.Add("PrivilegeDescription", GetType(String))
+            Me.PrimaryKey = New DataColumn() {columnPrivilegeID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xPrivilegesRow
+            Get
+                Return CType(Me.Rows(index), xPrivilegesRow)
+            End Get
+        End Property
+
+        Public Sub AddxPrivilegesRow(row As xPrivilegesRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function FindByPrivilegeID(privilegeID As Int64) As xPrivilegesRow
+            Return CType(Me.Rows.Find(New Object() {privilegeID}), xPrivilegesRow)
+        End Function
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxPrivilegesRow() As xPrivilegesRow
+            Return CType(Me.NewRow, xPrivilegesRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xPrivilegesRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xPrivilegesRow)
+        End Function
+    End Class
+
+    Public Class xPrivilegesRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property PrivilegeID() As Int64
+            Get
+                Return CType(Me("PrivilegeID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("PrivilegeID") = value
+            End Set
+        End Property
+
+        Public Property PrivilegeLevel() As Int32
+            Get
+                Return CType(Me("PrivilegeLevel"), Int32)
+            End Get
+            Set(value As Int32)
+                Me("PrivilegeLevel") = value
+            End Set
+        End Property
+
+        Public Property PrivilegeDescription() As String
+            Get
+                Return CType(Me("PrivilegeDescription"), String)
+            End Get
+            Set(value As String)
+                Me("PrivilegeDescription") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace
