@@ -421,14 +421,23 @@ Namespace Deklarit.Data
 
         ''' <summary>
         ''' The T-SQL forms that SQLite lacks: WITH (NOLOCK) and WITH (UPDLOCK) are dropped and a
-        ''' leading SELECT TOP n becomes a LIMIT n at the end.
+        ''' SELECT TOP n becomes a LIMIT n at the end of its query, or of its subquery, which ends
+        ''' at the bracket that closes around it. The innermost (last) one goes first.
         ''' </summary>
         Friend Shared Function Translate(sql As String) As String
             sql = Regex.Replace(sql, "\s*WITH\s*\(\s*(NOLOCK|UPDLOCK)\s*\)", " ", RegexOptions.IgnoreCase)
-            Dim top As Match = Regex.Match(sql, "^\s*SELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase)
-            If top.Success Then
-                sql = "SELECT " & sql.Substring(top.Length) & " LIMIT " & top.Groups(1).Value
-            End If
+            Dim top As Match = Regex.Match(sql, "SELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase Or RegexOptions.RightToLeft)
+            Do While top.Success
+                Dim endAt As Integer = top.Index + top.Length
+                Dim depth As Integer = 0
+                Do While endAt < sql.Length AndAlso (depth > 0 OrElse sql(endAt) <> ")"c)
+                    If sql(endAt) = "("c Then depth += 1
+                    If sql(endAt) = ")"c Then depth -= 1
+                    endAt += 1
+                Loop
+                sql = sql.Substring(0, top.Index) & "SELECT " & sql.Substring(top.Index + top.Length, endAt - top.Index - top.Length) & " LIMIT " & top.Groups(1).Value & sql.Substring(endAt)
+                top = Regex.Match(sql, "SELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase Or RegexOptions.RightToLeft)
+            Loop
             Return sql
         End Function
     End Class

@@ -731,8 +731,8 @@ Partial Public Class CallsDataAdapter
     End Function
 
     ''' <summary>
-    ''' This count reads only the Call table. The Scan queries inner join xUsers, so a call whose
-    ''' logger row is missing is counted here but not loaded by Fill.
+    ''' This count reads only the Call table. The Scan queries left join xUsers, so Fill loads every
+    ''' call counted here.
     ''' </summary>
     Private Function GetInternalRecordCountByxUserLoggedByUserID(ByVal xUserLoggedByUserID as long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -863,8 +863,8 @@ Partial Public Class CallsDataAdapter
 
 
 	''' <summary>
-	''' Counts every row in Call with NOLOCK. As with the filtered counts, this can differ from the
-	''' rows Fill loads through the xUsers join.
+	''' Counts every row in Call with NOLOCK. Fill left joins xUsers, so it loads the same calls,
+	''' with or without a logging user.
 	''' </summary>
 	Public Overridable Function GetRecordCount() As Integer Implements ICallsDataAdapter.GetRecordCount
 		Try
@@ -1476,19 +1476,19 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				' The inner join to xUsers supplies the logger name; calls whose logging user is
-				' missing are not returned.
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				' The left join to xUsers supplies the logger name; calls without a logging user are
+				' returned with an empty name.
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
 				' For example, startRow 20 and maxRows 10 give DK_PAGENUM BETWEEN 21 AND 30. Only
 				' integers are concatenated into this SQL; the filter value stays a parameter.
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1511,15 +1511,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1540,15 +1540,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1569,15 +1569,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1598,15 +1598,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1627,15 +1627,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1656,15 +1656,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1685,15 +1685,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1714,15 +1714,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)
@@ -1746,15 +1746,15 @@ Partial Public Class CallsDataAdapter
 		
 		If maxRows >= 0 Then
 			If startRow = 0 Then
-				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
+				scmdbuf = "SELECT TOP " + maxRows.ToString + "  " + m_SelectString34 + "  FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID]"
 				
 			Else 
-				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString34 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[callID] ) AS DK_PAGENUM   FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 				
 			End If
 			
 		Else 
-			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) INNER JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
+			scmdbuf = "SELECT " + m_SelectString34 + " FROM ([Call] TM1 WITH (NOLOCK) LEFT JOIN [xUsers] T2 WITH (NOLOCK) ON T2.[UserID] = TM1.[xUserLoggedByUserID])" + m_WhereString + " ORDER BY TM1.[callID] "
 		End If
 		
 		cmCallSelect12 = connDefault.GetCommand(scmdbuf, False)

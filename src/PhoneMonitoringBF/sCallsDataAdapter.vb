@@ -368,7 +368,7 @@ Namespace PhoneMonitoringBF
 
             ' This local hides the field. executePrivate calls this method after setting the field
             ' and still needs the field's value afterwards.
-            Dim m_WhereString As String = " WHERE T1.[CallDate] >= @dtCallStartDate and T1.[CallDate] <= @dtCallEndDate"
+            Dim m_WhereString As String = " WHERE T1.[CallDate] >= @dtCallStartDate and T1.[CallDate] <= @dtCallEndDate and T3.[CompanyName] LIKE @strCompanyName"
 
             scmdbuf = "SELECT COUNT(*) FROM (([Call] T1 INNER JOIN [xContacts] T2 ON T2.[ContactID] = T1.[ContactID]) INNER JOIN [xCompanies] T3 ON T3.[CompanyID] = T2.[CompanyID])" + m_WhereString + "  "
 
@@ -380,10 +380,13 @@ Namespace PhoneMonitoringBF
                 If .IDbCommand.Parameters.Count = 0 Then
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallStartDate", System.Data.DbType.DateTime))
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallEndDate", System.Data.DbType.DateTime))
+                    .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCompanyName", System.Data.DbType.AnsiString))
                 End If
 
                 .SetParameterDateTimeObject(0, dtCallStartDate)
                 .SetParameterDateTimeObject(1, dtCallEndDate)
+                ' The company name matches as a prefix, so an empty name matches every company.
+                .SetParameter(2, strCompanyName & "%")
 
                 .ErrorMask = .ErrorMask Or ErrorMask.NoRecord
 
@@ -502,7 +505,7 @@ Namespace PhoneMonitoringBF
         ''' </summary>
         Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
 
-            m_WhereString = " WHERE " + filterString + "  TM1.[CallDate] >= @dtCallStartDate and TM1.[CallDate] <= @dtCallEndDate"
+            m_WhereString = " WHERE " + filterString + "  TM1.[CallDate] >= @dtCallStartDate and TM1.[CallDate] <= @dtCallEndDate and T3.[CompanyName] LIKE @strCompanyName"
 
 
             Dim m_RecCount As Integer
@@ -555,15 +558,17 @@ Namespace PhoneMonitoringBF
 
             With cmCallSelect2
 
-                ' Parameters are added only once per command, in the order that indexes 0 and 1
+                ' Parameters are added only once per command, in the order that indexes 0 to 2
                 ' below rely on.
                 If .IDbCommand.Parameters.Count = 0 Then
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallStartDate", System.Data.DbType.DateTime))
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallEndDate", System.Data.DbType.DateTime))
+                    .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCompanyName", System.Data.DbType.AnsiString))
                 End If
 
                 .SetParameterDateTimeObject(0, AV8dtCallS)
                 .SetParameterDateTimeObject(1, AV9dtCallE)
+                .SetParameter(2, AV10strCom & "%")
 
                 .ErrorMask = .ErrorMask Or ErrorMask.NoRecord
 

@@ -147,7 +147,7 @@ Namespace PhoneMonitoringBF
 
             ' The output of AddFilterString goes directly in front of the date test, so it must be
             ' empty or end with its own connector. Both date bounds are inclusive.
-            m_WhereString = " WHERE " + filterString + "  TM1.[CallDate] >= @dtCallStartDate and TM1.[CallDate] <= @dtCallEndDate"
+            m_WhereString = " WHERE " + filterString + "  TM1.[CallDate] >= @dtCallStartDate and TM1.[CallDate] <= @dtCallEndDate and T3.[CompanyName] LIKE @strCompanyName"
 
             scmdbuf = "SELECT TM1.[callID], TM1.[CallDate], TM1.[CustomerID], T2.[CompanyID], T3.[CompanyName], TM1.[ContactID] FROM (([Call] TM1 INNER JOIN [xContacts] T2 ON T2.[ContactID] = TM1.[ContactID]) INNER JOIN [xCompanies] T3 ON T3.[CompanyID] = T2.[CompanyID])" + m_WhereString + " " + orderString + "  "
 
@@ -156,15 +156,17 @@ Namespace PhoneMonitoringBF
 
             With cmCallSelect3
 
-                ' Parameters are added only once per command, in the order that indexes 0 and 1
+                ' Parameters are added only once per command, in the order that indexes 0 to 2
                 ' below rely on.
                 If .IDbCommand.Parameters.Count = 0 Then
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallStartDate", System.Data.DbType.DateTime))
                     .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dtCallEndDate", System.Data.DbType.DateTime))
+                    .IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCompanyName", System.Data.DbType.AnsiString))
                 End If
 
                 .SetParameterDateTimeObject(0, dtCallStartDate)
                 .SetParameterDateTimeObject(1, dtCallEndDate)
+                .SetParameter(2, strCompanyName & "%")
 
                 .ErrorMask = .ErrorMask Or ErrorMask.NoRecord
 

@@ -206,8 +206,7 @@ Namespace PhoneMonitoringBF
     End Function
 
     ''' <summary>
-    ''' This runs the same procedure and takes the first column of the current record as the count.
-    ''' DBNull counts as 0.
+    ''' This runs the same procedure and counts the rows it yields, one per user.
     ''' </summary>
     Private Function GetInternalRecordCount() As Integer
 
@@ -218,11 +217,11 @@ Namespace PhoneMonitoringBF
       Me.cmvwAllUserStatsSelect1.ErrorMask = Me.cmvwAllUserStatsSelect1.ErrorMask Or Deklarit.Data.ErrorMask.MAL_STATEMENT_DOES_NOT_EXIST
       Me.vwAllUserStatsSelect1 = Me.cmvwAllUserStatsSelect1.FetchData()
 
-      If Me.vwAllUserStatsSelect1.IsDBNull(0) Then
-        m_RecordCount = 0
-      Else
-        m_RecordCount = Me.vwAllUserStatsSelect1.GetInt32(0)
-      End If
+      m_RecordCount = 0
+      While Me.cmvwAllUserStatsSelect1.HasMoreRows
+        m_RecordCount = m_RecordCount + 1
+        Me.cmvwAllUserStatsSelect1.HasMoreRows = Me.vwAllUserStatsSelect1.Read()
+      End While
 
       Me.vwAllUserStatsSelect1.Close()
       Return m_RecordCount

@@ -1,8 +1,8 @@
 Namespace PhoneMonitoringBF
 
 ''' <summary>
-''' Read-only adapter over calls joined to xUsers on UserID, for one callID. Each fill appends rows
-''' to the Call table of a vwLoggedByUserDataSet; Update always throws.
+''' Read-only adapter over calls joined to xUsers on xUserLoggedByUserID, for one callID. Each
+''' fill appends rows to the Call table of a vwLoggedByUserDataSet; Update always throws.
 ''' </summary>
 Public Class vwLoggedByUserDataAdapter
     Implements System.Data.IDataAdapter
@@ -215,9 +215,9 @@ Public Class vwLoggedByUserDataAdapter
         connDefault = dsDefault.GetReadWriteConnection([Transaction])
         Dim sWhereString As String
         sWhereString = " WHERE T1.[callID] = @intCallID"
-        ' The inner join leaves out calls whose UserID has no xUsers row, the same as the fill
+        ' The inner join leaves out calls whose logging user has no xUsers row, the same as the fill
         ' queries.
-        scmdbuf = "SELECT COUNT(*) FROM ([Call] T1 INNER JOIN [xUsers] T2 ON T2.[UserID] = T1.[UserID])" & sWhereString & "  "
+        scmdbuf = "SELECT COUNT(*) FROM ([Call] T1 INNER JOIN [xUsers] T2 ON T2.[UserID] = T1.[xUserLoggedByUserID])" & sWhereString & "  "
         cmCallSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmCallSelect1.IDbCommand.Parameters.Count = 0 Then
             cmCallSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@intCallID", System.Data.DbType.Int64))
@@ -297,7 +297,7 @@ Public Class vwLoggedByUserDataAdapter
         If maxRows >= 0 Then
             If startRow = 0 Then
                 ' maxRows 0 gives TOP 0, which returns no rows.
-                scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID]  FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[UserID])" & m_WhereString & "" & orderString & ""
+                scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID]  FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[xUserLoggedByUserID])" & m_WhereString & "" & orderString & ""
             Else 'startRow <> 0
                 If m_WhereString.TrimEnd(" ") = "".TrimEnd(" ") Then
                     sWhereSep = " WHERE "
@@ -307,11 +307,11 @@ Public Class vwLoggedByUserDataAdapter
                 ' ROW_NUMBER needs an ORDER BY inside OVER, so Order must not be empty here.
                 ' Example: startRow 20, maxRows 10 gives DK_PAGENUM BETWEEN 21 AND 30.
                 scmdbuf = " SELECT * FROM ( SELECT  TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID], ROW_NUMBER() OVER  ( " & orderString & " ) AS DK_PAGENUM " & _
-                  "  FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[UserID]) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString
+                  "  FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[xUserLoggedByUserID]) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString
             End If
         Else
             'maxRows < 0
-            scmdbuf = "SELECT TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID] FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[UserID])" & m_WhereString & "" & orderString & " "
+            scmdbuf = "SELECT TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID] FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[xUserLoggedByUserID])" & m_WhereString & "" & orderString & " "
         End If
 
         cmCallSelect2 = connDefault.GetCommand(scmdbuf, False)

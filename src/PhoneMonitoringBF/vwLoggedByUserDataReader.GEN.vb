@@ -54,7 +54,7 @@ Public Class vwLoggedByUserDataReader
         connDefault = dsDefault.GetReadWriteConnection([Transaction])
         ' When Filter was never set, filterString is Nothing and concatenates as empty.
         m_WhereString = " WHERE " & filterString & "  TM1.[callID] = @intCallID"
-        scmdbuf = "SELECT TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID] FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[UserID])" & m_WhereString & " " & orderString & "  "
+        scmdbuf = "SELECT TM1.[callID], T2.[UserName], TM1.[xUserLoggedByUserID], TM1.[UserID] FROM ([Call] TM1 INNER JOIN [xUsers] T2 ON T2.[UserID] = TM1.[xUserLoggedByUserID])" & m_WhereString & " " & orderString & "  "
 
         cmCallSelect3 = connDefault.GetCommand(scmdbuf, False)
         If cmCallSelect3.IDbCommand.Parameters.Count = 0 Then

@@ -281,13 +281,12 @@ Public Class vwMessageDataAdapter
 
         vwMessageSelect1 = cmvwMessageSelect1.FetchData()
 
-        ' Column 0 of the row FetchData positions on is read as the count. GetInt32 needs that
-        ' column to be an int, and a DBNull value counts as 0.
-        If vwMessageSelect1.IsDBNull(0) Then
-            m_RecordCount = 0
-        Else
-            m_RecordCount = CType(vwMessageSelect1.GetInt32(0), Integer)
-        End If
+        ' The procedure yields one row per message, so the count is the number of rows read.
+        m_RecordCount = 0
+        While cmvwMessageSelect1.HasMoreRows
+            m_RecordCount += 1
+            cmvwMessageSelect1.HasMoreRows = vwMessageSelect1.Read()
+        End While
 
         vwMessageSelect1.Close()
 

@@ -1,0 +1,102 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the single CallReferral table.
+''' </summary>
+Public Class CallReferralDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property CallReferral() As CallReferralDataTable
+        Get
+            Return CType(Me.Tables("CallReferral"), CallReferralDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("CallReferralDataSet")
+        Me.Tables.Add(New CallReferralDataTable())
+    End Sub
+
+    Public Class CallReferralDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("CallReferral")
+            ' New rows get keys -1, -2 and so on until the store assigns the real one.
+            Dim columnCallReferralID As DataColumn = Me.Columns.Add("CallReferralID", GetType(Int64))
+            columnCallReferralID.AllowDBNull = False
+            columnCallReferralID.Unique = True
+            columnCallReferralID.AutoIncrement = True
+            columnCallReferralID.AutoIncrementSeed = -1
+            columnCallReferralID.AutoIncrementStep = -1
+            Me.Columns.Add("CallReferralSource", GetType(String))
+            Me.PrimaryKey = New DataColumn() {columnCallReferralID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As CallReferralRow
+            Get
+                Return CType(Me.Rows(index), CallReferralRow)
+            End Get
+        End Property
+
+        Public Sub AddCallReferralRow(row As CallReferralRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function FindByCallReferralID(callReferralID As Int64) As CallReferralRow
+            Return CType(Me.Rows.Find(New Object() {callReferralID}), CallReferralRow)
+        End Function
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewCallReferralRow() As CallReferralRow
+            Return CType(Me.NewRow, CallReferralRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New CallReferralRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(CallReferralRow)
+        End Function
+    End Class
+
+    Public Class CallReferralRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property CallReferralID() As Int64
+            Get
+                Return CType(Me("CallReferralID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("CallReferralID") = value
+            End Set
+        End Property
+
+        Public Property CallReferralSource() As String
+            Get
+                Return CType(Me("CallReferralSource"), String)
+            End Get
+            Set(value As String)
+                Me("CallReferralSource") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace

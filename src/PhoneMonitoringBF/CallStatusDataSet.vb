@@ -1,0 +1,102 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the single CallStatus table.
+''' </summary>
+Public Class CallStatusDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property CallStatus() As CallStatusDataTable
+        Get
+            Return CType(Me.Tables("CallStatus"), CallStatusDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("CallStatusDataSet")
+        Me.Tables.Add(New CallStatusDataTable())
+    End Sub
+
+    Public Class CallStatusDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("CallStatus")
+            ' New rows get keys -1, -2 and so on until the store assigns the real one.
+            Dim columnCallStatusID As DataColumn = Me.Columns.Add("CallStatusID", GetType(Int64))
+            columnCallStatusID.AllowDBNull = False
+            columnCallStatusID.Unique = True
+            columnCallStatusID.AutoIncrement = True
+            columnCallStatusID.AutoIncrementSeed = -1
+            columnCallStatusID.AutoIncrementStep = -1
+            Me.Columns.Add("CallStatus", GetType(String))
+            Me.PrimaryKey = New DataColumn() {columnCallStatusID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As CallStatusRow
+            Get
+                Return CType(Me.Rows(index), CallStatusRow)
+            End Get
+        End Property
+
+        Public Sub AddCallStatusRow(row As CallStatusRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function FindByCallStatusID(callStatusID As Int64) As CallStatusRow
+            Return CType(Me.Rows.Find(New Object() {callStatusID}), CallStatusRow)
+        End Function
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewCallStatusRow() As CallStatusRow
+            Return CType(Me.NewRow, CallStatusRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New CallStatusRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(CallStatusRow)
+        End Function
+    End Class
+
+    Public Class CallStatusRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property CallStatusID() As Int64
+            Get
+                Return CType(Me("CallStatusID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("CallStatusID") = value
+            End Set
+        End Property
+
+        Public Property CallStatus() As String
+            Get
+                Return CType(Me("CallStatus"), String)
+            End Get
+            Set(value As String)
+                Me("CallStatus") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace
