@@ -893,7 +893,7 @@ Public Class CallMessageDataAdapter
             cmCallMessage.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@xUsersToUserID", System.Data.DbType.Int64))
             cmCallMessage.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@CallMessageID", System.Data.DbType.Int64))
         End If
-        cmCallMessage.ErrorMask = cmCallMessage.ErrorMask Or ErrorMask.DuplicateKey
+        cmCallMessage.ErrorMask = cmCallMessage.ErrorMask Or ErrorMask.ForeignKey
 
         cmCallMessage.SetParameterDateTimeObject(0, rowCallMessage("CallMessageDate"))
         cmCallMessage.SetParameter(1, rowCallMessage("CallMessage"))

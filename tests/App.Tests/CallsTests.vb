@@ -244,6 +244,9 @@ Public Class CallsTests
         one.CallMessage(0).CallStatusID = closed
         adapter.Update(one)
         Assert.Equal(2, adapter.GetRecordCountByCallStatusID(closed))
+        one.CallMessage(0).xUsersToUserID = 999
+        Assert.Throws(Of CallMessageDataAdapter.xUsersForeignKeyNotFoundException)(Function() adapter.Update(one))
+        one.RejectChanges()
         one.CallMessage(0).Delete()
         adapter.Update(one)
         Assert.Equal(2, adapter.GetRecordCount())
