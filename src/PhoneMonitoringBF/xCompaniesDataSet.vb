@@ -1,0 +1,172 @@
+Option Strict Off
+Option Explicit On
+
+Namespace PhoneMonitoringBF
+''' <summary>
+''' Typed DataSet holding the single xCompanies table.
+''' </summary>
+Public Class xCompaniesDataSet
+    Inherits DataSet
+
+    Public ReadOnly Property xCompanies() As xCompaniesDataTable
+        Get
+            Return CType(Me.Tables("xCompanies"), xCompaniesDataTable)
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New("xCompaniesDataSet")
+        Me.Tables.Add(New xCompaniesDataTable())
+    End Sub
+
+    Public Class xCompaniesDataTable
+        Inherits DataTable
+        Implements System.Collections.IEnumerable
+
+        Public Sub New()
+            MyBase.New("xCompanies")
+            ' New rows get keys -1, -2 and so on until the store assigns the real one.
+            Dim columnCompanyID As DataColumn = Me.Columns.Add("CompanyID", GetType(Int64))
+            columnCompanyID.AllowDBNull = False
+            columnCompanyID.Unique = True
+            columnCompanyID.AutoIncrement = True
+            columnCompanyID.AutoIncrementSeed = -1
+            columnCompanyID.AutoIncrementStep = -1
+            Me.Columns.Add("CompanyCode", GetType(String))
+            Me.Columns.Add("CompanyName", GetType(String))
+            Me.Columns.Add("CompanyABN", GetType(String))
+            Me.Columns.Add("CompanyDate", GetType(DateTime))
+            Me.Columns.Add("CompanyIsActive", GetType(Boolean))
+            Me.Columns.Add("CompanyNote", GetType(String))
+            Me.Columns.Add("CompanyTypeID", GetType(Int64))
+            Me.Columns.Add("CompanyWebsite", GetType(String))
+            Me.PrimaryKey = New DataColumn() {columnCompanyID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xCompaniesRow
+            Get
+                Return CType(Me.Rows(index), xCompaniesRow)
+            End Get
+        End Property
+
+        Public Sub AddxCompaniesRow(row As xCompaniesRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function FindByCompanyID(companyID As Int64) As xCompaniesRow
+            Return CType(Me.Rows.Find(New Object() {companyID}), xCompaniesRow)
+        End Function
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator
+        End Function
+
+        Public Function NewxCompaniesRow() As xCompaniesRow
+            Return CType(Me.NewRow, xCompaniesRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
+            Return New xCompaniesRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xCompaniesRow)
+        End Function
+    End Class
+
+    Public Class xCompaniesRow
+        Inherits DataRow
+
+        Friend Sub New(rb As DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+        Public Property CompanyID() As Int64
+            Get
+                Return CType(Me("CompanyID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("CompanyID") = value
+            End Set
+        End Property
+
+        Public Property CompanyCode() As String
+            Get
+                Return CType(Me("CompanyCode"), String)
+            End Get
+            Set(value As String)
+                Me("CompanyCode") = value
+            End Set
+        End Property
+
+        Public Property CompanyName() As String
+            Get
+                Return CType(Me("CompanyName"), String)
+            End Get
+            Set(value As String)
+                Me("CompanyName") = value
+            End Set
+        End Property
+
+        Public Property CompanyABN() As String
+            Get
+                Return CType(Me("CompanyABN"), String)
+            End Get
+            Set(value As String)
+                Me("CompanyABN") = value
+            End Set
+        End Property
+
+        Public Property CompanyDate() As Date
+            Get
+                Return CType(Me("CompanyDate"), Date)
+            End Get
+            Set(value As Date)
+                Me("CompanyDate") = value
+            End Set
+        End Property
+
+        Public Property CompanyIsActive() As Boolean
+            Get
+                Return CType(Me("CompanyIsActive"), Boolean)
+            End Get
+            Set(value As Boolean)
+                Me("CompanyIsActive") = value
+            End Set
+        End Property
+
+        Public Property CompanyNote() As String
+            Get
+                Return CType(Me("CompanyNote"), String)
+            End Get
+            Set(value As String)
+                Me("CompanyNote") = value
+            End Set
+        End Property
+
+        Public Property CompanyTypeID() As Int64
+            Get
+                Return CType(Me("CompanyTypeID"), Int64)
+            End Get
+            Set(value As Int64)
+                Me("CompanyTypeID") = value
+            End Set
+        End Property
+
+        Public Property CompanyWebsite() As String
+            Get
+                Return CType(Me("CompanyWebsite"), String)
+            End Get
+            Set(value As String)
+                Me("CompanyWebsite") = value
+            End Set
+        End Property
+    End Class
+End Class
+End Namespace
