@@ -19,7 +19,7 @@ Public MustInherit Class SearchDataAdapter
 
     Private daCurrentTransaction As IDbTransaction
     Private filterCondition As String
-    Private lastSearch As New Search()
+    Private lastSearch As New SearchCondition()
 
     ''' <summary>
     ''' columns are the table's column names in the order of the select list.
@@ -105,7 +105,7 @@ Public MustInherit Class SearchDataAdapter
     ''' Loads the rows that match, skipping startRow of them and loading at most maxRows (all when
     ''' maxRows is negative). Returns the number of rows loaded.
     ''' </summary>
-    Protected Function FillRows(ByVal dataSet As DataSet, ByVal search As Search, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+    Protected Function FillRows(ByVal dataSet As DataSet, ByVal search As SearchCondition, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
         lastSearch = search
         Dim whereString As String = Deklarit.Data.QueryHelper.AddFilterString(filterCondition) & search.WhereString
         whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
@@ -147,7 +147,7 @@ Public MustInherit Class SearchDataAdapter
     ''' <summary>
     ''' Counts the rows that match.
     ''' </summary>
-    Protected Function CountRows(ByVal search As Search) As Integer
+    Protected Function CountRows(ByVal search As SearchCondition) As Integer
         Dim whereString As String = search.WhereString
         whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
         Dim dsDefault As DataStore = NewDataStore()
@@ -169,7 +169,7 @@ Public MustInherit Class SearchDataAdapter
     ''' <summary>
     ''' With no transaction set, the one on the thread's named data slot is joined.
     ''' </summary>
-    Private Function Command(ByVal dsDefault As DataStore, ByVal scmdbuf As String, ByVal search As Search) As ReadWriteCommand
+    Private Function Command(ByVal dsDefault As DataStore, ByVal scmdbuf As String, ByVal search As SearchCondition) As ReadWriteCommand
         Dim connDefault As ReadWriteConnection = dsDefault.GetReadWriteConnection(
             If(daCurrentTransaction, CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)))
         Dim cm As ReadWriteCommand = connDefault.GetCommand(scmdbuf, False)
@@ -182,14 +182,14 @@ Public MustInherit Class SearchDataAdapter
     ''' <summary>
     ''' The conditions of one search, each with its value as a parameter.
     ''' </summary>
-    Protected Class Search
+    Protected Class SearchCondition
         Friend WhereString As String = ""
         Friend ReadOnly Values As New List(Of Object)
 
         ''' <summary>
         ''' The column holds the value.
         ''' </summary>
-        Public Function Equal(ByVal column As String, ByVal value As Object) As Search
+        Public Function Equal(ByVal column As String, ByVal value As Object) As SearchCondition
             WhereString &= column & " = @p" & Values.Count.ToString() & " AND "
             Values.Add(value)
             Return Me
@@ -198,7 +198,7 @@ Public MustInherit Class SearchDataAdapter
         ''' <summary>
         ''' The column starts with the text, in any case; an empty text leaves the column out.
         ''' </summary>
-        Public Function StartsWith(ByVal column As String, ByVal text As String) As Search
+        Public Function StartsWith(ByVal column As String, ByVal text As String) As SearchCondition
             If String.IsNullOrEmpty(text) Then
                 Return Me
             End If

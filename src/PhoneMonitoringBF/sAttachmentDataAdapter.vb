@@ -52,8 +52,8 @@ Public Class sAttachmentDataAdapter
         Return FillRows(dataSet, Search(intForeignID), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal intForeignID As Integer) As Search
-        Return New Search().Equal("TM1.[ForeignID]", intForeignID)
+    Private Shared Function Search(ByVal intForeignID As Integer) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[ForeignID]", intForeignID)
     End Function
 End Class
 End Namespace

@@ -55,8 +55,8 @@ Public Class sCompaniesDataAdapter
         Return FillRows(dataSet, Search(strCode, strName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCode As String, ByVal strName As String) As Search
-        Return New Search().StartsWith("TM1.[CompanyCode]", strCode).StartsWith("TM1.[CompanyName]", strName)
+    Private Shared Function Search(ByVal strCode As String, ByVal strName As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[CompanyCode]", strCode).StartsWith("TM1.[CompanyName]", strName)
     End Function
 End Class
 End Namespace

@@ -56,8 +56,8 @@ Public Class sLogonDataAdapter
         Return FillRows(dataSet, Search(strName, strPassword, blnIsActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strName As String, ByVal strPassword As String, ByVal blnIsActive As Boolean) As Search
-        Return New Search().Equal("TM1.[UserName]", strName) _
+    Private Shared Function Search(ByVal strName As String, ByVal strPassword As String, ByVal blnIsActive As Boolean) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[UserName]", strName) _
             .Equal("TM1.[UserPassword]", strPassword) _
             .Equal("TM1.[UserIsActive]", blnIsActive)
     End Function

@@ -59,8 +59,8 @@ Public Class vwAddressDataAdapter
         Return FillRows(dataSet, Search(intCompanyID), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal intCompanyID As Integer) As Search
-        Return New Search().Equal("TM1.[CompanyID]", intCompanyID)
+    Private Shared Function Search(ByVal intCompanyID As Integer) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[CompanyID]", intCompanyID)
     End Function
 End Class
 End Namespace

@@ -52,8 +52,8 @@ Public Class vwAddressTypesDataAdapter
         Return FillRows(dataSet, Search(strAddressType, blnIsActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strAddressType As String, ByVal blnIsActive As Boolean) As Search
-        Return New Search().StartsWith("TM1.[AddressTypeName]", strAddressType).Equal("TM1.[AddressTypeShow]", blnIsActive)
+    Private Shared Function Search(ByVal strAddressType As String, ByVal blnIsActive As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[AddressTypeName]", strAddressType).Equal("TM1.[AddressTypeShow]", blnIsActive)
     End Function
 End Class
 End Namespace

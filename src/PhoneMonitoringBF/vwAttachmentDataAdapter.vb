@@ -52,8 +52,8 @@ Public Class vwAttachmentDataAdapter
         Return FillRows(dataSet, Search(intAttachmentID), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal intAttachmentID As Integer) As Search
-        Return New Search().Equal("TM1.[AttachmentID]", intAttachmentID)
+    Private Shared Function Search(ByVal intAttachmentID As Integer) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[AttachmentID]", intAttachmentID)
     End Function
 End Class
 End Namespace

@@ -53,8 +53,8 @@ Public Class vwAttachmentTypeDataAdapter
         Return FillRows(dataSet, Search(strAttachmentTypeDescription, blnIsActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strAttachmentTypeDescription As String, ByVal blnIsActive As Boolean) As Search
-        Return New Search().StartsWith("TM1.[AttachmentTypeDescription]", strAttachmentTypeDescription).Equal("TM1.[AttachmentTypeIsActive]", blnIsActive)
+    Private Shared Function Search(ByVal strAttachmentTypeDescription As String, ByVal blnIsActive As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[AttachmentTypeDescription]", strAttachmentTypeDescription).Equal("TM1.[AttachmentTypeIsActive]", blnIsActive)
     End Function
 End Class
 End Namespace

@@ -51,8 +51,8 @@ Public Class vwCompaniesByNameDataAdapter
         Return FillRows(dataSet, Search(strCompanyName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCompanyName As String) As Search
-        Return New Search().StartsWith("TM1.[CompanyName]", strCompanyName)
+    Private Shared Function Search(ByVal strCompanyName As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[CompanyName]", strCompanyName)
     End Function
 End Class
 End Namespace

@@ -56,8 +56,8 @@ Public Class vwCompaniesDataAdapter
         Return FillRows(dataSet, Search(strCode, strName, strCompanyType, blnIsActive, blnShow), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCode As String, ByVal strName As String, ByVal strCompanyType As String, ByVal blnIsActive As Boolean, ByVal blnShow As Boolean) As Search
-        Return New Search().StartsWith("TM1.[CompanyCode]", strCode).StartsWith("TM1.[CompanyName]", strName).StartsWith("T2.[CompanyTypeName]", strCompanyType) _
+    Private Shared Function Search(ByVal strCode As String, ByVal strName As String, ByVal strCompanyType As String, ByVal blnIsActive As Boolean, ByVal blnShow As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[CompanyCode]", strCode).StartsWith("TM1.[CompanyName]", strName).StartsWith("T2.[CompanyTypeName]", strCompanyType) _
             .Equal("TM1.[CompanyIsActive]", blnIsActive).Equal("T2.[CompanyTypeShow]", blnShow)
     End Function
 End Class

@@ -55,8 +55,8 @@ Public Class vwCompanyInfoContactsDataAdapter
         Return FillRows(dataSet, Search(intCompanyID, blnActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal intCompanyID As Integer, ByVal blnActive As Boolean) As Search
-        Return New Search().Equal("TM1.[CompanyID]", intCompanyID).Equal("TM1.[ContactIsActive]", blnActive)
+    Private Shared Function Search(ByVal intCompanyID As Integer, ByVal blnActive As Boolean) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[CompanyID]", intCompanyID).Equal("TM1.[ContactIsActive]", blnActive)
     End Function
 End Class
 End Namespace

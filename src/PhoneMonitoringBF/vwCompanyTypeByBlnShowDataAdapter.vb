@@ -54,8 +54,8 @@ Public Class vwCompanyTypeByBlnShowDataAdapter
         Return FillRows(dataSet, Search(blnShow), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal blnShow As Boolean) As Search
-        Return New Search().Equal("TM1.[CompanyTypeShow]", blnShow)
+    Private Shared Function Search(ByVal blnShow As Boolean) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[CompanyTypeShow]", blnShow)
     End Function
 End Class
 End Namespace

@@ -55,8 +55,8 @@ Public Class vwCompanyTypesDataAdapter
         Return FillRows(dataSet, Search(strCompanyType, blnShow), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCompanyType As String, ByVal blnShow As Boolean) As Search
-        Return New Search().StartsWith("TM1.[CompanyTypeName]", strCompanyType).Equal("TM1.[CompanyTypeShow]", blnShow)
+    Private Shared Function Search(ByVal strCompanyType As String, ByVal blnShow As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[CompanyTypeName]", strCompanyType).Equal("TM1.[CompanyTypeShow]", blnShow)
     End Function
 End Class
 End Namespace

@@ -53,8 +53,8 @@ Public Class vwConfigurationsDataAdapter
         Return FillRows(dataSet, Search(strKey, strValue, strPC), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String) As Search
-        Return New Search().StartsWith("TM1.[ConfigurationKey]", strKey).StartsWith("TM1.[ConfigurationValue]", strValue).StartsWith("TM1.[ConfigurationPC]", strPC)
+    Private Shared Function Search(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[ConfigurationKey]", strKey).StartsWith("TM1.[ConfigurationValue]", strValue).StartsWith("TM1.[ConfigurationPC]", strPC)
     End Function
 End Class
 End Namespace

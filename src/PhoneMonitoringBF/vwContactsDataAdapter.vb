@@ -55,8 +55,8 @@ Public Class vwContactsDataAdapter
         Return FillRows(dataSet, Search(strCode, strFirstName, strLastName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCode As String, ByVal strFirstName As String, ByVal strLastName As String) As Search
-        Return New Search().StartsWith("TM1.[ContactCode]", strCode).StartsWith("TM1.[ContactFirstName]", strFirstName).StartsWith("TM1.[ContactLastName]", strLastName)
+    Private Shared Function Search(ByVal strCode As String, ByVal strFirstName As String, ByVal strLastName As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[ContactCode]", strCode).StartsWith("TM1.[ContactFirstName]", strFirstName).StartsWith("TM1.[ContactLastName]", strLastName)
     End Function
 End Class
 End Namespace

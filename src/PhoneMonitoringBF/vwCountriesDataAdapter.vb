@@ -52,8 +52,8 @@ Public Class vwCountriesDataAdapter
         Return FillRows(dataSet, Search(strCode, strName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCode As String, ByVal strName As String) As Search
-        Return New Search().StartsWith("TM1.[CountryCode]", strCode).StartsWith("TM1.[CountryName]", strName)
+    Private Shared Function Search(ByVal strCode As String, ByVal strName As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[CountryCode]", strCode).StartsWith("TM1.[CountryName]", strName)
     End Function
 End Class
 End Namespace

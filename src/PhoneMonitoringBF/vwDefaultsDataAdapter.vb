@@ -52,8 +52,8 @@ Public Class vwDefaultsDataAdapter
         Return FillRows(dataSet, Search(strKey), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strKey As String) As Search
-        Return New Search().StartsWith("TM1.[DefaultKey]", strKey)
+    Private Shared Function Search(ByVal strKey As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[DefaultKey]", strKey)
     End Function
 End Class
 End Namespace

@@ -55,8 +55,8 @@ Public Class vwDepartmentDataAdapter
         Return FillRows(dataSet, Search(strCode, strName, blnIsActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strCode As String, ByVal strName As String, ByVal blnIsActive As Boolean) As Search
-        Return New Search().StartsWith("TM1.[DepartmentCode]", strCode) _
+    Private Shared Function Search(ByVal strCode As String, ByVal strName As String, ByVal blnIsActive As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[DepartmentCode]", strCode) _
             .StartsWith("TM1.[DepartmentName]", strName) _
             .Equal("TM1.[DepartmentIsActive]", blnIsActive)
     End Function

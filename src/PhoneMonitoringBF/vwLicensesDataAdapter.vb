@@ -53,8 +53,8 @@ Public Class vwLicensesDataAdapter
         Return FillRows(dataSet, Search(strKey, strValue), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strKey As String, ByVal strValue As String) As Search
-        Return New Search().StartsWith("TM1.[LicenseKey]", strKey).StartsWith("TM1.[LicenseValue]", strValue)
+    Private Shared Function Search(ByVal strKey As String, ByVal strValue As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[LicenseKey]", strKey).StartsWith("TM1.[LicenseValue]", strValue)
     End Function
 End Class
 End Namespace

@@ -52,8 +52,8 @@ Public Class vwPostcodesDataAdapter
         Return FillRows(dataSet, Search(strPostcodeNumber), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strPostcodeNumber As String) As Search
-        Return New Search().StartsWith("TM1.[PostcodeNumber]", strPostcodeNumber)
+    Private Shared Function Search(ByVal strPostcodeNumber As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[PostcodeNumber]", strPostcodeNumber)
     End Function
 End Class
 End Namespace

@@ -55,8 +55,8 @@ Public Class vwPrivilegesDataAdapter
         Return FillRows(dataSet, Search(strDescription), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strDescription As String) As Search
-        Return New Search().StartsWith("TM1.[PrivilegeDescription]", strDescription)
+    Private Shared Function Search(ByVal strDescription As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[PrivilegeDescription]", strDescription)
     End Function
 End Class
 End Namespace

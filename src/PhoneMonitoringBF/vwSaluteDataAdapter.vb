@@ -54,8 +54,8 @@ Public Class vwSaluteDataAdapter
         Return FillRows(dataSet, Search(strSalute), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strSalute As String) As Search
-        Return New Search().StartsWith("TM1.[SalutationName]", strSalute)
+    Private Shared Function Search(ByVal strSalute As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[SalutationName]", strSalute)
     End Function
 End Class
 End Namespace

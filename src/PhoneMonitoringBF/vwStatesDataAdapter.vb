@@ -51,8 +51,8 @@ Public Class vwStatesDataAdapter
         Return FillRows(dataSet, Search(strName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strName As String) As Search
-        Return New Search().StartsWith("TM1.[StateName]", strName)
+    Private Shared Function Search(ByVal strName As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[StateName]", strName)
     End Function
 End Class
 End Namespace

@@ -52,8 +52,8 @@ Public Class vwStatusDataAdapter
         Return FillRows(dataSet, Search(strStatus), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strStatus As String) As Search
-        Return New Search().StartsWith("TM1.[StatusName]", strStatus)
+    Private Shared Function Search(ByVal strStatus As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[StatusName]", strStatus)
     End Function
 End Class
 End Namespace

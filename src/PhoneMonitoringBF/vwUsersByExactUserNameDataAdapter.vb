@@ -54,8 +54,8 @@ Public Class vwUsersByExactUserNameDataAdapter
         Return FillRows(dataSet, Search(strUserName), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strUserName As String) As Search
-        Return New Search().Equal("TM1.[UserName]", strUserName)
+    Private Shared Function Search(ByVal strUserName As String) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[UserName]", strUserName)
     End Function
 End Class
 End Namespace

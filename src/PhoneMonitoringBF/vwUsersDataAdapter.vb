@@ -55,8 +55,8 @@ Public Class vwUsersDataAdapter
         Return FillRows(dataSet, Search(strName, strDescription, blnIsActive), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strName As String, ByVal strDescription As String, ByVal blnIsActive As Boolean) As Search
-        Return New Search().StartsWith("TM1.[UserName]", strName) _
+    Private Shared Function Search(ByVal strName As String, ByVal strDescription As String, ByVal blnIsActive As Boolean) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[UserName]", strName) _
             .StartsWith("T2.[PrivilegeDescription]", strDescription) _
             .Equal("TM1.[UserIsActive]", blnIsActive)
     End Function

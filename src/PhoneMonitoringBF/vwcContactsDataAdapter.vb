@@ -54,8 +54,8 @@ Public Class vwcContactsDataAdapter
         Return FillRows(dataSet, Search(intCompanyID), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal intCompanyID As Long) As Search
-        Return New Search().Equal("TM1.[CompanyID]", intCompanyID)
+    Private Shared Function Search(ByVal intCompanyID As Long) As SearchCondition
+        Return New SearchCondition().Equal("TM1.[CompanyID]", intCompanyID)
     End Function
 End Class
 End Namespace

@@ -51,8 +51,8 @@ Public Class vwcSuburbsDataAdapter
         Return FillRows(dataSet, Search(strSuburb), 0, -1)
     End Function
 
-    Private Shared Function Search(ByVal strSuburb As String) As Search
-        Return New Search().StartsWith("TM1.[SuburbName]", strSuburb)
+    Private Shared Function Search(ByVal strSuburb As String) As SearchCondition
+        Return New SearchCondition().StartsWith("TM1.[SuburbName]", strSuburb)
     End Function
 End Class
 End Namespace
