@@ -1,5 +1,3 @@
-Imports System.Threading
-
 Namespace PhoneMonitoringBF
 
 ''' <summary>
@@ -9,7 +7,7 @@ Namespace PhoneMonitoringBF
 ''' them repeat the last search, or read every row when there was none.
 ''' </summary>
 Public MustInherit Class SearchDataAdapter
-    Implements IDataAdapter
+    Inherits DataAdapterBase
 
     Private ReadOnly m_TableName As String
     Private ReadOnly m_Columns() As String
@@ -17,7 +15,6 @@ Public MustInherit Class SearchDataAdapter
     Private ReadOnly m_FromString As String
     Private ReadOnly m_OrderString As String
 
-    Private daCurrentTransaction As IDbTransaction
     Private filterCondition As String
     Private lastSearch As New SearchCondition()
 
@@ -32,15 +29,6 @@ Public MustInherit Class SearchDataAdapter
         m_OrderString = orderString
     End Sub
 
-    Public Property Transaction() As IDbTransaction
-        Get
-            Return daCurrentTransaction
-        End Get
-        Set(ByVal Value As IDbTransaction)
-            daCurrentTransaction = Value
-        End Set
-    End Property
-
     ''' <summary>
     ''' A condition in the store's SQL that Fill and FillPage add to the search; the count leaves it
     ''' out.
@@ -54,46 +42,14 @@ Public MustInherit Class SearchDataAdapter
         End Set
     End Property
 
-    Public Property MissingMappingAction() As MissingMappingAction Implements IDataAdapter.MissingMappingAction
-        Get
-            Return System.Data.MissingMappingAction.Passthrough
-        End Get
-        Set(ByVal Value As MissingMappingAction)
-        End Set
-    End Property
-
-    Public Property MissingSchemaAction() As MissingSchemaAction Implements IDataAdapter.MissingSchemaAction
-        Get
-            Return System.Data.MissingSchemaAction.Ignore
-        End Get
-        Set(ByVal Value As MissingSchemaAction)
-        End Set
-    End Property
-
-    Public ReadOnly Property TableMappings() As ITableMappingCollection Implements IDataAdapter.TableMappings
-        Get
-            Return New System.Data.Common.DataTableMappingCollection
-        End Get
-    End Property
-
-    Public Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count - 1) As DataTable
-        dataSet.Tables.CopyTo(tables, 0)
-        Return tables
-    End Function
-
-    Public Function GetFillParameters() As IDataParameter() Implements IDataAdapter.GetFillParameters
-        Return New IDataParameter() {}
-    End Function
-
     ''' <summary>
     ''' Always throws; this adapter only reads.
     ''' </summary>
-    Public Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update
+    Public Overrides Function Update(ByVal dataSet As DataSet) As Integer
         Throw New InvalidOperationException
     End Function
 
-    Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill
+    Public Overrides Function Fill(ByVal dataSet As DataSet) As Integer
         Return FillRows(dataSet, lastSearch, 0, -1)
     End Function
 
@@ -162,16 +118,8 @@ Public MustInherit Class SearchDataAdapter
         End Try
     End Function
 
-    Private Function NewDataStore() As DataStore
-        Return New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
-    End Function
-
-    ''' <summary>
-    ''' With no transaction set, the one on the thread's named data slot is joined.
-    ''' </summary>
     Private Function Command(ByVal dsDefault As DataStore, ByVal scmdbuf As String, ByVal search As SearchCondition) As ReadWriteCommand
-        Dim connDefault As ReadWriteConnection = dsDefault.GetReadWriteConnection(
-            If(daCurrentTransaction, CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)))
+        Dim connDefault As ReadWriteConnection = GetConnection(dsDefault)
         Dim cm As ReadWriteCommand = connDefault.GetCommand(scmdbuf, False)
         For i As Integer = 0 To search.Values.Count - 1
             cm.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@p" & i.ToString(), search.Values(i)))

@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.Reflection
-Imports System.Threading
 
 Namespace PhoneMonitoringBF
 
@@ -10,7 +9,7 @@ Namespace PhoneMonitoringBF
 ''' the key. A null read from the store is kept as DBNull in the row.
 ''' </summary>
 Public MustInherit Class TableDataAdapter
-    Implements IDataAdapter
+    Inherits DataAdapterBase
 
     Private ReadOnly m_TableName As String
     Private ReadOnly m_IsIdentity As Boolean
@@ -19,7 +18,6 @@ Public MustInherit Class TableDataAdapter
     Private ReadOnly m_ForeignKeys() As String
     Private ReadOnly m_ReferencedBy() As String
 
-    Private daCurrentTransaction As IDbTransaction
     Private dsDefault As DataStore
     Private connDefault As ReadWriteConnection
     Private resourceManager As System.Resources.ResourceManager
@@ -40,55 +38,14 @@ Public MustInherit Class TableDataAdapter
         m_ReferencedBy = referencedBy
     End Sub
 
-    Public Property Transaction() As IDbTransaction
-        Get
-            Return daCurrentTransaction
-        End Get
-        Set(ByVal Value As IDbTransaction)
-            daCurrentTransaction = Value
-        End Set
-    End Property
-
-    Public Property MissingMappingAction() As MissingMappingAction Implements IDataAdapter.MissingMappingAction
-        Get
-            Return System.Data.MissingMappingAction.Passthrough
-        End Get
-        Set(ByVal Value As MissingMappingAction)
-        End Set
-    End Property
-
-    Public Property MissingSchemaAction() As MissingSchemaAction Implements IDataAdapter.MissingSchemaAction
-        Get
-            Return System.Data.MissingSchemaAction.Ignore
-        End Get
-        Set(ByVal Value As MissingSchemaAction)
-        End Set
-    End Property
-
-    Public ReadOnly Property TableMappings() As ITableMappingCollection Implements IDataAdapter.TableMappings
-        Get
-            Return New System.Data.Common.DataTableMappingCollection
-        End Get
-    End Property
-
-    Public Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count - 1) As DataTable
-        dataSet.Tables.CopyTo(tables, 0)
-        Return tables
-    End Function
-
-    Public Function GetFillParameters() As IDataParameter() Implements IDataAdapter.GetFillParameters
-        Return New IDataParameter() {}
-    End Function
-
     ''' <summary>
     ''' Loads every row of the table into the DataSet's table of the same name.
     ''' </summary>
-    Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill
+    Public Overrides Function Fill(ByVal dataSet As DataSet) As Integer
         Return FillRows(dataSet, Nothing, Nothing, 0, -1)
     End Function
 
-    Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update
+    Public Overrides Function Update(ByVal dataSet As DataSet) As Integer
         Return UpdateRows(dataSet)
     End Function
 
@@ -367,8 +324,8 @@ Public MustInherit Class TableDataAdapter
     Private Sub Initialize()
         resourceManager = Deklarit.Utils.ResourceManager.Instance
         resourceManagerTables = New System.Resources.ResourceManager("Tables", Assembly.GetExecutingAssembly)
-        dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
-        connDefault = dsDefault.GetReadWriteConnection(If(daCurrentTransaction, CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)))
+        dsDefault = NewDataStore()
+        connDefault = GetConnection(dsDefault)
     End Sub
 
     Private Sub Cleanup()
