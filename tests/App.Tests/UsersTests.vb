@@ -1,28 +1,24 @@
+Imports PhoneMonitoringBO
+
 Public Class UsersTests
     Inherits DatabaseTest
 
     Private Shared Function AddPrivilege(level As Integer, description As String) As Long
-        Dim ds As New xPrivilegesDataSet()
-        Dim row As xPrivilegesDataSet.xPrivilegesRow = ds.xPrivileges.NewxPrivilegesRow()
-        row.PrivilegeLevel = level
-        row.PrivilegeDescription = description
-        ds.xPrivileges.AddxPrivilegesRow(row)
-        Dim adapter As IxPrivilegesDataAdapter = New xPrivilegesDataAdapter()
-        adapter.Update(ds)
-        Return row.PrivilegeID
+        Dim privilege As New xPrivileges()
+        privilege.PrivilegeLevel = level
+        privilege.PrivilegeDescription = description
+        privilege.Update()
+        Return privilege.PrivilegeID
     End Function
 
     Private Shared Function AddUser(name As String, password As String, isActive As Boolean, privilegeID As Long) As Long
-        Dim ds As New xUsersDataSet()
-        Dim row As xUsersDataSet.xUsersRow = ds.xUsers.NewxUsersRow()
-        row.UserName = name
-        row.UserPassword = password
-        row.UserIsActive = isActive
-        row.PrivilegeID = privilegeID
-        ds.xUsers.AddxUsersRow(row)
-        Dim adapter As IxUsersDataAdapter = New xUsersDataAdapter()
-        adapter.Update(ds)
-        Return row.UserID
+        Dim user As New xUsers()
+        user.UserName = name
+        user.UserPassword = password
+        user.UserIsActive = isActive
+        user.PrivilegeID = privilegeID
+        user.Update()
+        Return user.UserID
     End Function
 
     <Fact>
@@ -33,35 +29,36 @@ Public Class UsersTests
         AddUser("bob", "pw", True, operatorID)
         AddUser("carl", "pw", False, operatorID)
         AddUser("root", "pw", True, admin)
-        Assert.True(anna > 0)
 
-        Dim adapter As IxUsersDataAdapter = New xUsersDataAdapter()
-        Dim ds As New xUsersDataSet()
-        adapter.Fill(ds, anna)
-        Assert.Equal("secret", ds.xUsers.FindByUserID(anna).UserPassword)
-        Assert.Equal(operatorID, ds.xUsers(0).PrivilegeID)
-        Assert.Equal(4, adapter.GetRecordCount())
-        Assert.Equal(3, adapter.GetRecordCountByPrivilegeID(operatorID))
-        Dim operators As New xUsersDataSet()
-        Assert.Equal(3, adapter.FillByPrivilegeID(operators, operatorID))
-        Dim page As New xUsersDataSet()
-        Assert.Equal(2, adapter.FillPageByPrivilegeID(page, operatorID, 1, 2))
-        Assert.Equal({"bob", "carl"}, {page.xUsers(0).UserName, page.xUsers(1).UserName})
+        Dim users As New xUsersCollection()
+        Assert.Equal(4, users.GetRecordCount())
+        Assert.Equal(4, users.Fill())
+        Assert.Equal("secret", users.FindByUserID(anna).UserPassword)
+        Dim page As New xUsersCollection()
+        page.FillPage(3, 5)
+        Assert.Equal("root", Assert.Single(page.Cast(Of xUsers)).UserName)
+        Assert.Equal(3, users.GetRecordCountByPrivilegeID(operatorID))
+        Assert.Equal(3, New xUsersCollection().FillByPrivilegeID(operatorID))
+        Dim operators As New xUsersCollection()
+        Assert.Equal(2, operators.FillPageByPrivilegeID(operatorID, 1, 2))
+        Assert.Equal({"bob", "carl"}, {operators(0).UserName, operators(1).UserName})
 
-        ds.xUsers(0).UserName = "annabel"
-        ds.xUsers(0).UserPassword = "changed"
-        ds.xUsers(0).UserIsActive = False
-        adapter.Update(ds)
-        Dim reread As New xUsersDataSet()
-        Assert.True(adapter.FillByUserID(reread, anna))
-        Assert.Equal("annabel", reread.xUsers(0).UserName)
-        Assert.Equal("changed", reread.xUsers(0).UserPassword)
-        Assert.False(reread.xUsers(0).UserIsActive)
+        Dim user As New xUsers()
+        user.Fill(anna)
+        user.UserName = "annabel"
+        user.UserPassword = "changed"
+        user.UserIsActive = False
+        user.Update()
+        Dim reread As New xUsers()
+        reread.Fill(anna)
+        Assert.Equal("annabel", reread.UserName)
+        Assert.Equal("changed", reread.UserPassword)
+        Assert.False(reread.UserIsActive)
+        Assert.Equal(operatorID, reread.PrivilegeID)
 
-        reread.xUsers(0).Delete()
-        adapter.Update(reread)
-        Assert.Equal(3, adapter.GetRecordCount())
-        Assert.False(adapter.FillByUserID(New xUsersDataSet(), anna))
+        reread.Delete()
+        Assert.Equal(3, users.GetRecordCount())
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() reread.Fill(anna))
     End Sub
 
     <Fact>
@@ -71,17 +68,20 @@ Public Class UsersTests
         AddUser("annabel", "secret", True, operatorID)
         AddUser("old", "secret", False, operatorID)
 
-        Dim adapter As IsLogonDataAdapter = New sLogonDataAdapter()
-        Dim ds As New sLogonDataSet()
-        Assert.Equal(1, adapter.Fill(ds, "anna", "secret", True))
-        Assert.Equal(anna, ds.xUsers(0).UserID)
-        Assert.Equal(2, ds.xUsers(0).PrivilegeLevel)
-        Assert.Equal("Operator", ds.xUsers(0).PrivilegeDescription)
-        Assert.True(ds.xUsers(0).UserIsActive)
+        Dim logon As New sLogonCollection()
+        Assert.Equal(1, logon.Fill("anna", "secret", True))
+        Dim found As sLogon = logon.Item(0)
+        Assert.Equal(anna, found.UserID)
+        Assert.Equal(2, found.PrivilegeLevel)
+        Assert.Equal("Operator", found.PrivilegeDescription)
+        Assert.True(found.UserIsActive)
 
-        Assert.Equal(0, adapter.GetRecordCount("anna", "wrong", True))
-        Assert.Equal(0, adapter.GetRecordCount("ann", "secret", True))
-        Assert.Equal(0, adapter.Fill(New sLogonDataSet(), "old", "secret", True))
+        Assert.Equal(0, logon.GetRecordCount("anna", "wrong", True))
+        Assert.Equal(0, logon.GetRecordCount("ann", "secret", True))
+        Assert.Equal(0, New sLogonCollection().Fill("old", "secret", True))
+        Dim filtered As New sLogonCollection()
+        filtered.Filter = "T2.[PrivilegeLevel] < 2"
+        Assert.Equal(0, filtered.FillPage("annabel", "secret", True, 0, 1))
     End Sub
 
     <Fact>
@@ -93,80 +93,95 @@ Public Class UsersTests
         AddUser("andrew", "pw", False, operatorID)
         AddUser("bob", "pw", True, operatorID)
 
-        Dim search As IvwUsersDataAdapter = New vwUsersDataAdapter()
-        Assert.Equal(3, search.GetRecordCount("", "", True))
-        Assert.Equal(2, search.GetRecordCount("ANN", "", True))
-        Assert.Equal(2, search.GetRecordCount("", "op", True))
-        Dim found As New vwUsersDataSet()
-        search.Fill(found, "an", "Op", True)
-        Assert.Equal("anna", found.xUsers(0).UserName)
-        Assert.Equal("Operator", found.xUsers(0).PrivilegeDescription)
-        Assert.Equal(1, found.xUsers.Count)
-        Dim inactive As New vwUsersDataSet()
-        search.Fill(inactive, "", "", False)
-        Assert.Equal("andrew", inactive.xUsers(0).UserName)
-        Assert.Equal(1, inactive.xUsers.Count)
-        Dim page As New vwUsersDataSet()
-        Assert.Equal(1, search.FillPage(page, "", "", True, 1, 1))
-        Assert.Equal("annabel", page.xUsers(0).UserName)
+        Dim users As New vwUsersCollection()
+        Assert.Equal(3, users.GetRecordCount("", "", True))
+        Assert.Equal(2, users.GetRecordCount("ANN", "", True))
+        Assert.Equal(2, users.GetRecordCount("", "op", True))
+        Assert.Equal(1, users.Fill("an", "Op", True))
+        Assert.Equal("anna", users(0).UserName)
+        Assert.Equal("Operator", users(0).PrivilegeDescription)
+        Dim inactive As New vwUsersCollection()
+        Assert.Equal(1, inactive.Fill("", "", False))
+        Assert.Equal("andrew", inactive(0).UserName)
+        Dim page As New vwUsersCollection()
+        page.Filter = "TM1.[UserName] <> 'anna'"
+        Assert.Equal(1, page.FillPage("", "", True, 1, 1))
+        Assert.Equal("bob", page(0).UserName)
 
-        Dim exact As IvwUsersByExactUserNameDataAdapter = New vwUsersByExactUserNameDataAdapter()
+        Dim exact As New vwUsersByExactUserNameCollection()
         Assert.Equal(1, exact.GetRecordCount("anna"))
         Assert.Equal(0, exact.GetRecordCount("ann"))
-        Dim byName As New vwUsersByExactUserNameDataSet()
-        exact.Fill(byName, "annabel")
-        Assert.Equal(admin, byName.xUsers(0).PrivilegeID)
-        Assert.Equal("Administrator", byName.xUsers(0).PrivilegeDescription)
-        Assert.Equal(1, byName.xUsers.Count)
+        Assert.Equal(1, exact.Fill("annabel"))
+        Assert.Equal(admin, exact(0).PrivilegeID)
+        Assert.Equal("Administrator", exact(0).PrivilegeDescription)
+        Dim active As New vwUsersByExactUserNameCollection()
+        active.Filter = "TM1.[UserIsActive] = 1"
+        Assert.Equal(0, active.FillPage("andrew", 0, 1))
     End Sub
 
     <Fact>
     Public Sub PrivilegesAndDepartmentsAreKeptAndListed()
         Dim supervisor As Long = AddPrivilege(3, "Supervisor")
-        AddPrivilege(2, "Operator")
-        Dim privileges As IxPrivilegesDataAdapter = New xPrivilegesDataAdapter()
-        Dim privilege As New xPrivilegesDataSet()
-        privileges.Fill(privilege, supervisor)
-        privilege.xPrivileges.FindByPrivilegeID(supervisor).PrivilegeLevel = 5
-        privileges.Update(privilege)
-        Dim privilegeList As New vwPrivilegesDataSet()
-        Dim privilegeSearch As IvwPrivilegesDataAdapter = New vwPrivilegesDataAdapter()
-        Assert.Equal(2, privilegeSearch.Fill(privilegeList, ""))
-        Assert.Equal("Operator", privilegeList.xPrivileges(0).PrivilegeDescription)
+        Dim operatorID As Long = AddPrivilege(2, "Operator")
+        Dim privilege As New xPrivileges()
+        privilege.Fill(supervisor)
+        privilege.PrivilegeLevel = 5
+        privilege.Update()
+        Dim privileges As New xPrivilegesCollection()
+        Assert.Equal(2, privileges.GetRecordCount())
+        Assert.Equal(2, privileges.Fill())
+        Assert.Equal(5, privileges.FindByPrivilegeID(supervisor).PrivilegeLevel)
+        Dim privilegePage As New xPrivilegesCollection()
+        Assert.Equal(1, privilegePage.FillPage(1, 1))
+        Assert.Equal("Operator", privilegePage(0).PrivilegeDescription)
+
+        Dim privilegeSearch As New vwPrivilegesCollection()
+        Assert.Equal(2, privilegeSearch.Fill(""))
+        Assert.Equal("Operator", privilegeSearch(0).PrivilegeDescription)
         Assert.Equal(1, privilegeSearch.GetRecordCount("sup"))
-        Dim supervisors As New vwPrivilegesDataSet()
-        privilegeSearch.Fill(supervisors, "Super")
-        Assert.Equal(5, supervisors.xPrivileges(0).PrivilegeLevel)
+        Dim senior As New vwPrivilegesCollection()
+        senior.Filter = "TM1.[PrivilegeLevel] > 4"
+        Assert.Equal(1, senior.FillPage("", 0, 5))
+        Assert.Equal("Supervisor", senior(0).PrivilegeDescription)
 
-        Dim departments As IxDepartmentDataAdapter = New xDepartmentDataAdapter()
-        Dim department As New xDepartmentDataSet()
+        Dim operatorPrivilege As New xPrivileges()
+        operatorPrivilege.Fill(operatorID)
+        operatorPrivilege.Delete()
+        Assert.Equal(1, privileges.GetRecordCount())
+
+        Dim departments As New xDepartmentCollection()
         For Each values As Object() In {New Object() {"SAL", "Sales", True}, New Object() {"SUP", "Support", True}, New Object() {"OLD", "Sales Archive", False}}
-            Dim row As xDepartmentDataSet.xDepartmentRow = department.xDepartment.NewxDepartmentRow()
-            row.DepartmentCode = CStr(values(0))
-            row.DepartmentName = CStr(values(1))
-            row.DepartmentIsActive = CBool(values(2))
-            department.xDepartment.AddxDepartmentRow(row)
+            Dim department As xDepartment = departments.NewxDepartment()
+            department.DepartmentCode = CStr(values(0))
+            department.DepartmentName = CStr(values(1))
+            department.DepartmentIsActive = CBool(values(2))
+            departments.Add(department)
         Next
-        departments.Update(department)
-        Dim sales As Long = department.xDepartment(0).DepartmentID
+        departments.Update()
+        Dim sales As Long = departments(0).DepartmentID
         Assert.Equal(3, departments.GetRecordCount())
-        Dim one As New xDepartmentDataSet()
-        departments.Fill(one, sales)
-        one.xDepartment.FindByDepartmentID(sales).DepartmentName = "Sales Desk"
-        departments.Update(one)
+        Assert.Equal(3, New xDepartmentCollection().Fill())
+        Dim departmentPage As New xDepartmentCollection()
+        Assert.Equal(1, departmentPage.FillPage(2, 1))
+        Assert.Equal("OLD", departmentPage(0).DepartmentCode)
+        Dim one As New xDepartment()
+        one.Fill(sales)
+        one.DepartmentName = "Sales Desk"
+        one.Update()
 
-        Dim departmentSearch As IvwDepartmentDataAdapter = New vwDepartmentDataAdapter()
+        Dim departmentSearch As New vwDepartmentCollection()
         Assert.Equal(2, departmentSearch.GetRecordCount("", "", True))
         Assert.Equal(1, departmentSearch.GetRecordCount("su", "", True))
         Assert.Equal(1, departmentSearch.GetRecordCount("", "sales", False))
-        Dim found As New vwDepartmentDataSet()
-        departmentSearch.Fill(found, "S", "Sales", True)
-        Assert.Equal("Sales Desk", found.xDepartment(0).DepartmentName)
-        Assert.Equal("SAL", found.xDepartment(0).DepartmentCode)
-        Assert.Equal(1, found.xDepartment.Count)
+        Assert.Equal(1, departmentSearch.Fill("S", "Sales", True))
+        Assert.Equal("Sales Desk", departmentSearch(0).DepartmentName)
+        Assert.Equal("SAL", departmentSearch(0).DepartmentCode)
+        Dim filtered As New vwDepartmentCollection()
+        filtered.Filter = "TM1.[DepartmentCode] <> 'SAL'"
+        Assert.Equal(1, filtered.FillPage("S", "", True, 0, 5))
+        Assert.Equal("Support", filtered(0).DepartmentName)
 
-        one.xDepartment(0).Delete()
-        departments.Update(one)
+        one.Delete()
         Assert.Equal(2, departments.GetRecordCount())
     End Sub
 
@@ -176,46 +191,54 @@ Public Class UsersTests
         Dim anna As Long = AddUser("anna", "pw", True, operatorID)
         Dim bob As Long = AddUser("bob", "pw", True, operatorID)
         Dim logged As New Date(2024, 5, 1, 10, 30, 0)
-        Dim log As New xErrorLoggingDataSet()
+        Dim first As Long = 0
         For Each entry As Object() In {New Object() {404, anna}, New Object() {500, bob}, New Object() {501, anna}, New Object() {502, anna}}
-            Dim row As xErrorLoggingDataSet.xErrorLoggingRow = log.xErrorLogging.NewxErrorLoggingRow()
-            row.LogDescription = CInt(entry(0))
-            row.LogDate = logged
-            row.UserID = CLng(entry(1))
-            log.xErrorLogging.AddxErrorLoggingRow(row)
+            Dim logEntry As New xErrorLogging()
+            logEntry.LogDescription = CInt(entry(0))
+            logEntry.LogDate = logged
+            logEntry.UserID = CLng(entry(1))
+            logEntry.Update()
+            If first = 0 Then first = logEntry.LogId
         Next
-        Dim adapter As IxErrorLoggingDataAdapter = New xErrorLoggingDataAdapter()
-        adapter.Update(log)
-        Dim first As Long = log.xErrorLogging(0).LogId
         Assert.True(first > 0)
+        Dim changed As New xErrorLogging()
+        changed.Fill(first)
+        changed.LogDescription = 410
+        changed.Update()
 
-        Assert.Equal(4, adapter.GetRecordCount())
-        Assert.Equal(3, adapter.GetRecordCountByUserID(anna))
-        Dim annas As New xErrorLoggingDataSet()
-        Assert.Equal(3, adapter.FillByUserID(annas, anna))
-        Assert.Equal(404, annas.xErrorLogging.FindByLogId(first).LogDescription)
-        Assert.Equal(logged, annas.xErrorLogging.FindByLogId(first).LogDate)
-        Dim page As New xErrorLoggingDataSet()
-        Assert.Equal(1, adapter.FillPageByUserID(page, anna, 2, 5))
-        Assert.Equal(502, page.xErrorLogging(0).LogDescription)
+        Dim log As New xErrorLoggingCollection()
+        Assert.Equal(4, log.GetRecordCount())
+        Assert.Equal(4, New xErrorLoggingCollection().Fill())
+        Dim second As New xErrorLoggingCollection()
+        Assert.Equal(1, second.FillPage(1, 1))
+        Assert.Equal(bob, second(0).UserID)
+        Assert.Equal(3, log.GetRecordCountByUserID(anna))
+        Assert.Equal(3, log.FillByUserID(anna))
+        Assert.Equal(410, log.FindByLogId(first).LogDescription)
+        Assert.Equal(logged, log.FindByLogId(first).LogDate)
+        Dim page As New xErrorLoggingCollection()
+        Assert.Equal(1, page.FillPageByUserID(anna, 2, 5))
+        Assert.Equal(502, page(0).LogDescription)
+
+        changed.Delete()
+        Assert.Equal(3, log.GetRecordCount())
     End Sub
 
     <Fact>
     Public Sub AChangedUserIsNotOverwritten()
         Dim anna As Long = AddUser("anna", "pw", True, AddPrivilege(2, "Operator"))
-        Dim adapter As IxUsersDataAdapter = New xUsersDataAdapter()
-        Dim stale As New xUsersDataSet()
-        adapter.Fill(stale, anna)
-        Dim other As New xUsersDataSet()
-        adapter.Fill(other, anna)
-        other.xUsers(0).UserIsActive = False
-        adapter.Update(other)
+        Dim stale As New xUsers()
+        stale.Fill(anna)
+        Dim other As New xUsers()
+        other.Fill(anna)
+        other.UserIsActive = False
+        other.Update()
 
-        stale.xUsers(0).UserPassword = "new"
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
-        Dim reread As New xUsersDataSet()
-        adapter.Fill(reread, anna)
-        Assert.Equal("pw", reread.xUsers(0).UserPassword)
+        stale.UserPassword = "new"
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
+        Dim reread As New xUsers()
+        reread.Fill(anna)
+        Assert.Equal("pw", reread.UserPassword)
     End Sub
 
     <Fact>
@@ -224,11 +247,9 @@ Public Class UsersTests
         Dim operatorID As Long = AddPrivilege(2, "Operator")
         AddUser("anna", "pw", True, operatorID)
 
-        Dim privileges As IxPrivilegesDataAdapter = New xPrivilegesDataAdapter()
-        Dim ds As New xPrivilegesDataSet()
-        privileges.Fill(ds, operatorID)
-        ds.xPrivileges(0).Delete()
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Function() privileges.Update(ds))
-        Assert.Equal(1, privileges.GetRecordCount())
+        Dim privilege As New xPrivileges()
+        privilege.Fill(operatorID)
+        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() privilege.Delete())
+        Assert.Equal(1, New xPrivilegesCollection().GetRecordCount())
     End Sub
 End Class
