@@ -1,69 +1,74 @@
+Imports PhoneMonitoringBO
+
 Public Class AttachmentsTests
     Inherits DatabaseTest
 
     Private Shared Function AddType(description As String, isActive As Boolean) As Long
-        Dim ds As New xAttachmentTypeDataSet()
-        Dim row As xAttachmentTypeDataSet.xAttachmentTypeRow = ds.xAttachmentType.NewxAttachmentTypeRow()
-        row.AttachmentTypeDescription = description
-        row.AttachmentTypeIsActive = isActive
-        ds.xAttachmentType.AddxAttachmentTypeRow(row)
-        Dim adapter As IxAttachmentTypeDataAdapter = New xAttachmentTypeDataAdapter()
-        adapter.Update(ds)
-        Return row.AttachmentTypeID
+        Dim type As New xAttachmentType()
+        type.AttachmentTypeDescription = description
+        type.AttachmentTypeIsActive = isActive
+        type.Update()
+        Return type.AttachmentTypeID
     End Function
 
     Private Shared Function AddAttachment(foreignID As Short, fileName As String, typeID As Long) As Long
-        Dim ds As New xAttachmentDataSet()
-        Dim row As xAttachmentDataSet.xAttachmentRow = ds.xAttachment.NewxAttachmentRow()
-        row.ForeignID = foreignID
-        row.AttachmentFileName = fileName
-        row.AttachmentTypeID = typeID
-        ds.xAttachment.AddxAttachmentRow(row)
-        Dim adapter As IxAttachmentDataAdapter = New xAttachmentDataAdapter()
-        adapter.Update(ds)
-        Return row.AttachmentID
+        Dim attachment As New xAttachment()
+        attachment.ForeignID = foreignID
+        attachment.AttachmentFileName = fileName
+        attachment.AttachmentTypeID = typeID
+        attachment.Update()
+        Return attachment.AttachmentID
     End Function
 
     <Fact>
     Public Sub AttachmentsAreKeptListedForTheirRecordAndLookedUp()
         Dim document As Long = AddType("Document", True)
         Dim picture As Long = AddType("Picture", True)
-        AddType("Fax", False)
+        Dim fax As Long = AddType("Fax", False)
         Dim letter As Long = AddAttachment(7, "letter.doc", document)
         AddAttachment(7, "photo.jpg", picture)
         AddAttachment(8, "other.doc", document)
-        Assert.True(letter > 0)
 
-        Dim adapter As IxAttachmentDataAdapter = New xAttachmentDataAdapter()
-        Dim one As New xAttachmentDataSet()
-        adapter.Fill(one, letter)
-        Assert.Equal(CShort(7), one.xAttachment(0).ForeignID)
-        Assert.Equal(2, adapter.GetRecordCountByAttachmentTypeID(document))
-        one.xAttachment(0).AttachmentFileName = "letter2.doc"
-        one.xAttachment(0).AttachmentTypeID = picture
-        adapter.Update(one)
+        Dim attachments As New xAttachmentCollection()
+        Assert.Equal(3, attachments.GetRecordCount())
+        Assert.Equal(2, attachments.GetRecordCountByAttachmentTypeID(document))
+        attachments.FillByAttachmentTypeID(document)
+        Assert.Equal(New String() {"letter.doc", "other.doc"}, attachments.Cast(Of xAttachment).Select(Function(a) a.AttachmentFileName))
+        Dim one As New xAttachment()
+        one.Fill(letter)
+        Assert.Equal(CShort(7), one.ForeignID)
+        one.AttachmentFileName = "letter2.doc"
+        one.AttachmentTypeID = picture
+        one.Update()
 
-        Dim list As New sAttachmentDataSet()
-        Dim lister As IsAttachmentDataAdapter = New sAttachmentDataAdapter()
-        Assert.Equal(2, lister.GetRecordCount(7))
-        lister.Fill(list, 7)
-        Assert.Equal(New String() {"letter2.doc", "photo.jpg"}, list.xAttachment.Rows.Cast(Of sAttachmentDataSet.xAttachmentRow).Select(Function(r) r.AttachmentFileName))
-        Assert.Equal("Picture", list.xAttachment(0).AttachmentTypeDescription)
+        Dim list As New sAttachmentCollection()
+        Assert.Equal(2, list.GetRecordCount(7))
+        list.Fill(7)
+        Assert.Equal(New String() {"letter2.doc", "photo.jpg"}, list.Cast(Of sAttachment).Select(Function(a) a.AttachmentFileName))
+        Assert.Equal("Picture", list(0).AttachmentTypeDescription)
+        Dim found As New vwAttachmentCollection()
+        Assert.Equal(1, found.GetRecordCount(CInt(letter)))
+        Assert.Equal(1, found.FillPage(CInt(letter), 0, 1))
+        Assert.Equal(picture, found(0).AttachmentTypeID)
 
-        Dim found As New vwAttachmentDataSet()
-        Dim lookup As IvwAttachmentDataAdapter = New vwAttachmentDataAdapter()
-        Assert.Equal(1, lookup.Fill(found, CInt(letter)))
-        Assert.Equal("letter2.doc", found.xAttachment(0).AttachmentFileName)
-        Assert.Equal(picture, found.xAttachment(0).AttachmentTypeID)
+        Dim type As New xAttachmentType()
+        type.Fill(fax)
+        type.AttachmentTypeIsActive = True
+        type.Update()
+        Dim active As New vwAttachmentTypeCollection()
+        active.Fill("", True)
+        Assert.Equal(New String() {"Document", "Fax", "Picture"}, active.Cast(Of vwAttachmentType).Select(Function(t) t.AttachmentTypeDescription))
+        type.Delete()
+        Dim types As New xAttachmentTypeCollection()
+        Assert.Equal(2, types.GetRecordCount())
+        types.Fill()
+        Assert.Equal("Picture", types(1).AttachmentTypeDescription)
 
-        Dim types As New vwAttachmentTypeDataSet()
-        Dim typeLookup As IvwAttachmentTypeDataAdapter = New vwAttachmentTypeDataAdapter()
-        typeLookup.Fill(types, "", True)
-        Assert.Equal(New String() {"Document", "Picture"}, types.xAttachmentType.Rows.Cast(Of vwAttachmentTypeDataSet.xAttachmentTypeRow).Select(Function(r) r.AttachmentTypeDescription))
-
-        one.xAttachment(0).Delete()
-        adapter.Update(one)
-        Assert.Equal(2, adapter.GetRecordCount())
+        one.Delete()
+        Dim rest As New xAttachmentCollection()
+        rest.Fill()
+        Assert.Equal(New String() {"photo.jpg", "other.doc"}, rest.Cast(Of xAttachment).Select(Function(a) a.AttachmentFileName))
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() one.Fill(letter))
     End Sub
 
     <Fact>
@@ -74,13 +79,22 @@ Public Class AttachmentsTests
         Dim letter As Long = AddAttachment(7, "letter.doc", document)
         AddAttachment(8, "other.doc", document)
 
-        Assert.Equal(1, New sAttachmentDataAdapter().GetRecordCount(8))
-        Assert.Equal(0, New sAttachmentDataAdapter().GetRecordCount(9))
-        Assert.Equal(1, New vwAttachmentDataAdapter().GetRecordCount(CInt(letter)))
-        Dim typeLookup As IvwAttachmentTypeDataAdapter = New vwAttachmentTypeDataAdapter()
-        Assert.Equal(1, typeLookup.GetRecordCount("d", True))
-        Assert.Equal(1, typeLookup.GetRecordCount("D", False))
-        Assert.Equal(0, typeLookup.GetRecordCount("Pic", False))
+        Dim list As New sAttachmentCollection()
+        Assert.Equal(1, list.GetRecordCount(8))
+        Assert.Equal(0, list.GetRecordCount(9))
+        list.Filter = "TM1.[AttachmentFileName] <> 'other.doc'"
+        Assert.Equal(0, list.Fill(8))
+        Dim lookup As New vwAttachmentCollection()
+        Assert.Equal(1, lookup.GetRecordCount(CInt(letter)))
+        lookup.Filter = "TM1.[ForeignID] = 8"
+        Assert.Equal(0, lookup.Fill(CInt(letter)))
+        Dim types As New vwAttachmentTypeCollection()
+        Assert.Equal(1, types.GetRecordCount("d", True))
+        Assert.Equal(1, types.GetRecordCount("D", False))
+        Assert.Equal(0, types.GetRecordCount("Pic", False))
+        types.Filter = "TM1.[AttachmentTypeDescription] <> 'Document'"
+        types.Fill("", True)
+        Assert.Equal("Picture", Assert.Single(types.Cast(Of vwAttachmentType)).AttachmentTypeDescription)
     End Sub
 
     <Fact>
@@ -91,40 +105,42 @@ Public Class AttachmentsTests
             AddAttachment(7, name, If(name.EndsWith(".doc"), document, picture))
         Next
 
-        Dim adapter As IxAttachmentDataAdapter = New xAttachmentDataAdapter()
-        Dim page As New xAttachmentDataSet()
-        Assert.Equal(2, adapter.FillPage(page, 1, 2))
-        Assert.Equal(New String() {"b.jpg", "c.doc"}, page.xAttachment.Rows.Cast(Of xAttachmentDataSet.xAttachmentRow).Select(Function(r) r.AttachmentFileName))
-        Dim byType As New xAttachmentDataSet()
-        Assert.Equal(1, adapter.FillPageByAttachmentTypeID(byType, document, 2, 5))
-        Assert.Equal("d.doc", byType.xAttachment(0).AttachmentFileName)
+        Dim page As New xAttachmentCollection()
+        Assert.Equal(2, page.FillPage(1, 2))
+        Assert.Equal(New String() {"b.jpg", "c.doc"}, page.Cast(Of xAttachment).Select(Function(a) a.AttachmentFileName))
+        Dim byType As New xAttachmentCollection()
+        Assert.Equal(1, byType.FillPageByAttachmentTypeID(document, 2, 5))
+        Assert.Equal("d.doc", byType(0).AttachmentFileName)
+        Dim list As New sAttachmentCollection()
+        Assert.Equal(1, list.FillPage(7, 3, 1))
+        Assert.Equal("d.doc", list(0).AttachmentFileName)
 
-        Dim list As New sAttachmentDataSet()
-        Assert.Equal(1, New sAttachmentDataAdapter().FillPage(list, 7, 3, 1))
-        Assert.Equal("d.doc", list.xAttachment(0).AttachmentFileName)
+        Dim types As New xAttachmentTypeCollection()
+        Assert.Equal(1, types.FillPage(1, 1))
+        Assert.Equal("Picture", types(0).AttachmentTypeDescription)
+        Dim found As New vwAttachmentTypeCollection()
+        Assert.Equal(1, found.FillPage("", True, 1, 5))
+        Assert.Equal("Picture", found(0).AttachmentTypeDescription)
     End Sub
 
     <Fact>
     Public Sub StaleRowsMissingTypesAndUsedTypesAreRefused()
         Dim document As Long = AddType("Document", True)
         Dim letter As Long = AddAttachment(7, "letter.doc", document)
-        Dim adapter As IxAttachmentDataAdapter = New xAttachmentDataAdapter()
-        Dim stale As New xAttachmentDataSet()
-        adapter.Fill(stale, letter)
-        Dim other As New xAttachmentDataSet()
-        adapter.Fill(other, letter)
-        other.xAttachment(0).ForeignID = 8
-        adapter.Update(other)
-        stale.xAttachment(0).AttachmentFileName = "mine.doc"
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
+        Dim stale As New xAttachment()
+        stale.Fill(letter)
+        Dim other As New xAttachment()
+        other.Fill(letter)
+        other.ForeignID = 8
+        other.Update()
+        stale.AttachmentFileName = "mine.doc"
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
 
         Assert.Throws(Of Deklarit.ForeignKeyNotFoundException)(Function() AddAttachment(7, "lost.doc", document + 100))
 
-        Dim typeAdapter As IxAttachmentTypeDataAdapter = New xAttachmentTypeDataAdapter()
-        Dim types As New xAttachmentTypeDataSet()
-        typeAdapter.Fill(types, document)
-        types.xAttachmentType(0).Delete()
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Function() typeAdapter.Update(types))
-        Assert.Equal(1, typeAdapter.GetRecordCount())
+        Dim used As New xAttachmentType()
+        used.Fill(document)
+        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() used.Delete())
+        Assert.Equal(1, New xAttachmentTypeCollection().GetRecordCount())
     End Sub
 End Class

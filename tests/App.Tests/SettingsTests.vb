@@ -1,45 +1,54 @@
+Imports PhoneMonitoringBO
+
 Public Class SettingsTests
     Inherits DatabaseTest
 
     Private Shared Sub AddConfiguration(key As String, value As String, pc As String)
-        Dim ds As New xConfigurationsDataSet()
-        Dim row As xConfigurationsDataSet.xConfigurationsRow = ds.xConfigurations.NewxConfigurationsRow()
-        row.ConfigurationKey = key
-        row.ConfigurationValue = value
-        row.ConfigurationPC = pc
-        ds.xConfigurations.AddxConfigurationsRow(row)
-        Dim adapter As IxConfigurationsDataAdapter = New xConfigurationsDataAdapter()
-        adapter.Update(ds)
+        Dim configuration As New xConfigurations()
+        configuration.ConfigurationKey = key
+        configuration.ConfigurationValue = value
+        configuration.ConfigurationPC = pc
+        configuration.Update()
+    End Sub
+
+    Private Shared Sub AddLicence(key As String, value As String)
+        Dim licence As New xLicenses()
+        licence.LicenseKey = key
+        licence.LicenseValue = value
+        licence.LicenseDate = New Date(2020, 3, 4, 5, 6, 7)
+        licence.Update()
     End Sub
 
     <Fact>
     Public Sub StatusValuesAreKeptAndListedByName()
-        Dim ds As New xStatusDataSet()
         For Each name As String In {"Open", "Closed", "On hold"}
-            Dim row As xStatusDataSet.xStatusRow = ds.xStatus.NewxStatusRow()
-            row.StatusName = name
-            ds.xStatus.AddxStatusRow(row)
+            Dim status As New xStatus()
+            status.StatusName = name
+            status.Update()
         Next
-        Dim adapter As IxStatusDataAdapter = New xStatusDataAdapter()
-        adapter.Update(ds)
-        Dim id As Long = ds.xStatus(0).StatusID
-        Assert.True(id > 0)
+        Dim statuses As New xStatusCollection()
+        Assert.Equal(3, statuses.GetRecordCount())
+        statuses.Fill()
+        Dim one As New xStatus()
+        one.Fill(statuses(0).StatusID)
+        one.StatusName = "Opened"
+        one.Update()
+        Dim page As New xStatusCollection()
+        Assert.Equal(1, page.FillPage(1, 1))
+        Assert.Equal("Closed", page(0).StatusName)
 
-        Dim one As New xStatusDataSet()
-        adapter.Fill(one, id)
-        one.xStatus(0).StatusName = "Opened"
-        adapter.Update(one)
+        Dim found As New vwStatusCollection()
+        Assert.Equal(2, found.GetRecordCount("o"))
+        found.Fill("O")
+        Assert.Equal(New String() {"On hold", "Opened"}, found.Cast(Of vwStatus).Select(Function(s) s.StatusName))
+        Dim filtered As New vwStatusCollection()
+        filtered.Filter = "TM1.[StatusName] <> 'Closed'"
+        Assert.Equal(1, filtered.FillPage("", 1, 5))
+        Assert.Equal("Opened", filtered(0).StatusName)
 
-        Dim found As New vwStatusDataSet()
-        Dim search As IvwStatusDataAdapter = New vwStatusDataAdapter()
-        Assert.Equal(2, search.GetRecordCount("o"))
-        search.Fill(found, "O")
-        Assert.Equal(New String() {"On hold", "Opened"}, found.xStatus.Rows.Cast(Of vwStatusDataSet.xStatusRow).Select(Function(r) r.StatusName))
-
-        one.xStatus(0).Delete()
-        adapter.Update(one)
-        Assert.False(adapter.FillByStatusID(New xStatusDataSet(), id))
-        Assert.Equal(2, adapter.GetRecordCount())
+        one.Delete()
+        Assert.Equal(2, statuses.GetRecordCount())
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() one.Fill(statuses(0).StatusID))
     End Sub
 
     <Fact>
@@ -48,127 +57,133 @@ Public Class SettingsTests
         AddConfiguration("ReportCopies", "2", "DESK2")
         AddConfiguration("Theme", "Dark", "DESK1")
 
-        Dim adapter As IxConfigurationsDataAdapter = New xConfigurationsDataAdapter()
-        Dim one As New xConfigurationsDataSet()
-        adapter.Fill(one, "ReportPath")
-        Assert.Equal("DESK1", one.xConfigurations(0).ConfigurationPC)
-        one.xConfigurations(0).ConfigurationValue = "D:\Reports"
-        adapter.Update(one)
-        Assert.False(adapter.FillByConfigurationKey(New xConfigurationsDataSet(), "Missing"))
+        Dim one As New xConfigurations()
+        one.Fill("ReportPath")
+        Assert.Equal("DESK1", one.ConfigurationPC)
+        one.ConfigurationValue = "D:\Reports"
+        one.Update()
 
-        Dim search As IvwConfigurationsDataAdapter = New vwConfigurationsDataAdapter()
-        Assert.Equal(2, search.GetRecordCount("report", "", ""))
-        Assert.Equal(1, search.GetRecordCount("Report", "", "DESK1"))
-        Assert.Equal(0, search.GetRecordCount("Report", "C:", ""))
-        Dim found As New vwConfigurationsDataSet()
-        search.Fill(found, "", "D:", "")
-        Assert.Equal("ReportPath", found.xConfigurations(0).ConfigurationKey)
-        Assert.Equal(1, found.xConfigurations.Count)
+        Dim found As New vwConfigurationsCollection()
+        Assert.Equal(2, found.GetRecordCount("report", "", ""))
+        Assert.Equal(1, found.GetRecordCount("Report", "", "DESK1"))
+        Assert.Equal(0, found.GetRecordCount("Report", "C:", ""))
+        found.Filter = "TM1.[ConfigurationPC] = 'DESK1'"
+        found.Fill("Re", "", "")
+        Assert.Equal("D:\Reports", Assert.Single(found.Cast(Of vwConfigurations)).ConfigurationValue)
 
-        one.xConfigurations(0).Delete()
-        adapter.Update(one)
-        Assert.Equal(2, adapter.GetRecordCount())
+        Dim all As New xConfigurationsCollection()
+        Assert.Equal(3, all.Fill())
+        one.Delete()
+        Assert.Equal(2, all.GetRecordCount())
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() one.Fill("ReportPath"))
     End Sub
 
     <Fact>
     Public Sub DefaultsAreKeptAndFoundByKey()
-        Dim ds As New xDefaultsDataSet()
         For Each key As String In {"Country", "State", "City"}
-            Dim row As xDefaultsDataSet.xDefaultsRow = ds.xDefaults.NewxDefaultsRow()
-            row.DefaultKey = key
-            row.DefaultValue = key & " value"
-            ds.xDefaults.AddxDefaultsRow(row)
+            Dim item As New xDefaults()
+            item.DefaultKey = key
+            item.DefaultValue = key & " value"
+            item.Update()
         Next
-        Dim adapter As IxDefaultsDataAdapter = New xDefaultsDataAdapter()
-        adapter.Update(ds)
-        Dim id As Long = ds.xDefaults(1).DefaultID
-        Assert.True(id > 0)
+        Dim defaults As New xDefaultsCollection()
+        Assert.Equal(3, defaults.GetRecordCount())
+        defaults.FillPage(1, 1)
+        Dim one As New xDefaults()
+        one.Fill(defaults(0).DefaultID)
+        Assert.Equal("State value", one.DefaultValue)
+        one.DefaultValue = "Vic"
+        one.Update()
 
-        Dim one As New xDefaultsDataSet()
-        adapter.Fill(one, id)
-        Assert.Equal("State value", one.xDefaults(0).DefaultValue)
+        Dim found As New vwDefaultsCollection()
+        Assert.Equal(2, found.GetRecordCount("C"))
+        Assert.Equal(1, found.FillPage("c", 1, 1))
+        Assert.Equal("Country", found(0).DefaultKey)
+        Dim filtered As New vwDefaultsCollection()
+        filtered.Filter = "TM1.[DefaultValue] = 'Vic'"
+        filtered.Fill("")
+        Assert.Equal("State", Assert.Single(filtered.Cast(Of vwDefaults)).DefaultKey)
 
-        Dim search As IvwDefaultsDataAdapter = New vwDefaultsDataAdapter()
-        Dim found As New vwDefaultsDataSet()
-        Assert.Equal(2, search.GetRecordCount("C"))
-        Assert.Equal(1, search.FillPage(found, "c", 1, 1))
-        Assert.Equal("Country", found.xDefaults(0).DefaultKey)
+        one.Delete()
+        Dim rest As New xDefaultsCollection()
+        rest.Fill()
+        Assert.Equal(New String() {"Country", "City"}, rest.Cast(Of xDefaults).Select(Function(d) d.DefaultKey))
     End Sub
 
     <Fact>
     Public Sub LicenceAndLicenceServerValuesAreStoredByKeyAndReadBack()
-        Dim licences As New xLicensesDataSet()
-        For Each key As String In {"KeyA", "KeyB"}
-            Dim row As xLicensesDataSet.xLicensesRow = licences.xLicenses.NewxLicensesRow()
-            row.LicenseKey = key
-            row.LicenseValue = "Value of " & key
-            row.LicenseDate = New Date(2020, 3, 4, 5, 6, 7)
-            licences.xLicenses.AddxLicensesRow(row)
-        Next
-        Dim adapter As IxLicensesDataAdapter = New xLicensesDataAdapter()
-        adapter.Update(licences)
-        Dim one As New xLicensesDataSet()
-        adapter.Fill(one, "KeyB")
-        Assert.Equal(New Date(2020, 3, 4, 5, 6, 7), one.xLicenses(0).LicenseDate)
+        AddLicence("KeyA", "Value of KeyA")
+        AddLicence("KeyB", "Value of KeyB")
+        Dim one As New xLicenses()
+        one.Fill("KeyB")
+        Assert.Equal(New Date(2020, 3, 4, 5, 6, 7), one.LicenseDate)
+        one.LicenseValue = "Other value"
+        one.Update()
 
-        Dim search As IvwLicensesDataAdapter = New vwLicensesDataAdapter()
-        Dim found As New vwLicensesDataSet()
-        Assert.Equal(2, search.GetRecordCount("key", ""))
-        search.Fill(found, "", "Value of KeyB")
-        Assert.Equal("KeyB", found.xLicenses(0).LicenseKey)
-        Assert.Equal(1, found.xLicenses.Count)
+        Dim found As New vwLicensesCollection()
+        Assert.Equal(2, found.GetRecordCount("key", ""))
+        found.Fill("", "Other")
+        Assert.Equal("KeyB", Assert.Single(found.Cast(Of vwLicenses)).LicenseKey)
+        Dim filtered As New vwLicensesCollection()
+        filtered.Filter = "TM1.[LicenseKey] <> 'KeyA'"
+        Assert.Equal(1, filtered.FillPage("Key", "", 0, 5))
+        Assert.Equal("KeyB", filtered(0).LicenseKey)
 
-        Dim servers As New xLicenseServerDataSet()
-        Dim server As xLicenseServerDataSet.xLicenseServerRow = servers.xLicenseServer.NewxLicenseServerRow()
+        Dim licences As New xLicensesCollection()
+        Assert.Equal(2, licences.GetRecordCount())
+        one.Delete()
+        licences.Fill()
+        Assert.Equal("KeyA", Assert.Single(licences.Cast(Of xLicenses)).LicenseKey)
+
+        Dim server As New xLicenseServer()
         server.LicenseServerKey = "ServerKeyA"
         server.LicenseServerValue = "Server value A"
         server.LicenseServerDate = New Date(2021, 1, 2)
-        servers.xLicenseServer.AddxLicenseServerRow(server)
-        Dim serverAdapter As IxLicenseServerDataAdapter = New xLicenseServerDataAdapter()
-        serverAdapter.Update(servers)
-        Dim reread As New xLicenseServerDataSet()
-        serverAdapter.Fill(reread, "ServerKeyA")
-        Assert.Equal("Server value A", reread.xLicenseServer(0).LicenseServerValue)
-        reread.xLicenseServer(0).Delete()
-        serverAdapter.Update(reread)
-        Assert.Equal(0, serverAdapter.GetRecordCount())
+        server.Update()
+        Dim reread As New xLicenseServer()
+        reread.Fill("ServerKeyA")
+        Assert.Equal(New Date(2021, 1, 2), reread.LicenseServerDate)
+        reread.LicenseServerValue = "Server value B"
+        reread.Update()
+        Dim servers As New xLicenseServerCollection()
+        Assert.Equal(1, servers.GetRecordCount())
+        servers.Fill()
+        Assert.Equal("Server value B", servers(0).LicenseServerValue)
+        reread.Delete()
+        Assert.Equal(0, New xLicenseServerCollection().FillPage(0, 5))
     End Sub
 
     <Fact>
     Public Sub StringKeyedPagesFollowKeyOrder()
         For Each key As String In {"D", "B", "A", "C"}
             AddConfiguration(key, key, "PC")
+            AddLicence(key, key)
         Next
-        Dim page As New xConfigurationsDataSet()
-        Assert.Equal(2, New xConfigurationsDataAdapter().FillPage(page, 1, 2))
-        Assert.Equal(New String() {"B", "C"}, page.xConfigurations.Rows.Cast(Of xConfigurationsDataSet.xConfigurationsRow).Select(Function(r) r.ConfigurationKey))
-        Dim found As New vwConfigurationsDataSet()
-        Assert.Equal(1, New vwConfigurationsDataAdapter().FillPage(found, "", "", "PC", 3, 2))
-        Assert.Equal("D", found.xConfigurations(0).ConfigurationKey)
+        Dim page As New xConfigurationsCollection()
+        Assert.Equal(2, page.FillPage(1, 2))
+        Assert.Equal(New String() {"B", "C"}, page.Cast(Of xConfigurations).Select(Function(c) c.ConfigurationKey))
+        Dim found As New vwConfigurationsCollection()
+        Assert.Equal(1, found.FillPage("", "", "PC", 3, 2))
+        Assert.Equal("D", found(0).ConfigurationKey)
+
+        Dim licences As New xLicensesCollection()
+        Assert.Equal(1, licences.FillPage(2, 1))
+        Assert.Equal("C", licences(0).LicenseKey)
     End Sub
 
     <Fact>
     Public Sub AStringKeyedRowChangedBySomeoneElseIsRefused()
-        Dim licences As New xLicensesDataSet()
-        Dim row As xLicensesDataSet.xLicensesRow = licences.xLicenses.NewxLicensesRow()
-        row.LicenseKey = "KeyA"
-        row.LicenseValue = "Value A"
-        row.LicenseDate = New Date(2020, 3, 4)
-        licences.xLicenses.AddxLicensesRow(row)
-        Dim adapter As IxLicensesDataAdapter = New xLicensesDataAdapter()
-        adapter.Update(licences)
-
-        Dim stale As New xLicensesDataSet()
-        adapter.Fill(stale, "KeyA")
-        Dim other As New xLicensesDataSet()
-        adapter.Fill(other, "KeyA")
-        other.xLicenses(0).LicenseDate = New Date(2020, 3, 5)
-        adapter.Update(other)
-        stale.xLicenses(0).LicenseValue = "Value B"
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
-        stale.xLicenses(0).RejectChanges()
-        stale.xLicenses(0).Delete()
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
-        Assert.Equal(1, adapter.GetRecordCount())
+        AddLicence("KeyA", "Value A")
+        Dim stale As New xLicenses()
+        stale.Fill("KeyA")
+        Dim other As New xLicenses()
+        other.Fill("KeyA")
+        other.LicenseDate = New Date(2020, 3, 5)
+        other.Update()
+        stale.LicenseValue = "Value B"
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
+        stale.xLicensesRow.RejectChanges()
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Delete())
+        Assert.Equal(1, New xLicensesCollection().GetRecordCount())
     End Sub
 End Class
