@@ -1,34 +1,32 @@
+Imports PhoneMonitoringBO
+
 Public Class CompaniesTests
     Inherits DatabaseTest
 
     Private Shared Function AddType(name As String, show As Boolean) As Long
-        Dim ds As New xCompanyTypesDataSet()
-        Dim row As xCompanyTypesDataSet.xCompanyTypesRow = ds.xCompanyTypes.NewxCompanyTypesRow()
-        row.CompanyTypeName = name
-        row.CompanyTypeShow = show
-        ds.xCompanyTypes.AddxCompanyTypesRow(row)
-        Call New xCompanyTypesDataAdapter().Update(ds)
-        Return row.CompanyTypeID
+        Dim type As New xCompanyTypes()
+        type.CompanyTypeName = name
+        type.CompanyTypeShow = show
+        type.Update()
+        Return type.CompanyTypeID
     End Function
 
     Private Shared Function AddCompany(code As String, name As String, typeID As Long, Optional isActive As Boolean = True) As Long
-        Dim ds As New xCompaniesDataSet()
-        Dim row As xCompaniesDataSet.xCompaniesRow = ds.xCompanies.NewxCompaniesRow()
-        row.CompanyCode = code
-        row.CompanyName = name
-        row.CompanyABN = "51 824 753 556"
-        row.CompanyDate = #2/3/2026 9:30:00 AM#
-        row.CompanyIsActive = isActive
-        row.CompanyNote = "note"
-        row.CompanyTypeID = typeID
-        row.CompanyWebsite = "example.com"
-        ds.xCompanies.AddxCompaniesRow(row)
-        Call New xCompaniesDataAdapter().Update(ds)
-        Return row.CompanyID
+        Dim company As New xCompanies()
+        company.CompanyCode = code
+        company.CompanyName = name
+        company.CompanyABN = "51 824 753 556"
+        company.CompanyDate = #2/3/2026 9:30:00 AM#
+        company.CompanyIsActive = isActive
+        company.CompanyNote = "note"
+        company.CompanyTypeID = typeID
+        company.CompanyWebsite = "example.com"
+        company.Update()
+        Return company.CompanyID
     End Function
 
-    Private Shared Function Names(table As DataTable, column As String) As String()
-        Return table.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(column))).ToArray()
+    Private Shared Function Names(Of T)(items As IEnumerable, name As Func(Of T, String)) As String()
+        Return items.Cast(Of T).Select(name).ToArray()
     End Function
 
     <Fact>
@@ -40,35 +38,36 @@ Public Class CompaniesTests
         AddCompany("CE", "Cedar", client)
         Assert.True(id > 0)
 
-        Dim adapter As IxCompaniesDataAdapter = New xCompaniesDataAdapter()
-        Dim ds As New xCompaniesDataSet()
-        adapter.Fill(ds, id)
-        Dim company As xCompaniesDataSet.xCompaniesRow = ds.xCompanies.FindByCompanyID(id)
+        Dim company As New xCompanies()
+        company.Fill(id)
         Assert.Equal("Acme", company.CompanyName)
         Assert.Equal(#2/3/2026 9:30:00 AM#, company.CompanyDate)
         Assert.True(company.CompanyIsActive)
         Assert.Equal(supplier, company.CompanyTypeID)
-        Assert.Equal(3, adapter.GetRecordCount())
 
-        Assert.Equal(2, adapter.GetRecordCountByCompanyTypeID(supplier))
-        Dim ofType As New xCompaniesDataSet()
-        Assert.Equal(2, adapter.FillByCompanyTypeID(ofType, supplier))
-        Dim page As New xCompaniesDataSet()
-        adapter.FillPageByCompanyTypeID(page, supplier, 1, 5)
-        Assert.Equal({"Bolt"}, Names(page.xCompanies, "CompanyName"))
+        Dim companies As New xCompaniesCollection()
+        Assert.Equal(3, companies.GetRecordCount())
+        Assert.Equal(3, companies.Fill())
+        Dim page As New xCompaniesCollection()
+        page.FillPage(2, 5)
+        Assert.Equal({"Cedar"}, Names(page, Function(c As xCompanies) c.CompanyName))
+        Assert.Equal(2, companies.GetRecordCountByCompanyTypeID(supplier))
+        Assert.Equal(2, New xCompaniesCollection().FillByCompanyTypeID(supplier))
+        Dim ofType As New xCompaniesCollection()
+        ofType.FillPageByCompanyTypeID(supplier, 1, 5)
+        Assert.Equal({"Bolt"}, Names(ofType, Function(c As xCompanies) c.CompanyName))
 
         company.CompanyName = "Acme Pty"
         company.CompanyTypeID = client
-        adapter.Update(ds)
-        Dim reread As New xCompaniesDataSet()
-        adapter.Fill(reread, id)
-        Assert.Equal("Acme Pty", reread.xCompanies(0).CompanyName)
-        Assert.Equal(2, adapter.GetRecordCountByCompanyTypeID(client))
+        company.Update()
+        Dim reread As New xCompanies()
+        reread.Fill(id)
+        Assert.Equal("Acme Pty", reread.CompanyName)
+        Assert.Equal(2, companies.GetRecordCountByCompanyTypeID(client))
 
-        reread.xCompanies(0).Delete()
-        adapter.Update(reread)
-        Assert.False(adapter.FillByCompanyID(New xCompaniesDataSet(), id))
-        Assert.Equal(2, adapter.GetRecordCount())
+        reread.Delete()
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() reread.Fill(id))
+        Assert.Equal(2, companies.GetRecordCount())
     End Sub
 
     <Fact>
@@ -76,33 +75,39 @@ Public Class CompaniesTests
         Dim id As Long = AddType("Supplier", True)
         AddType("Client", True)
         AddType("Archive", False)
-        AddType("Agent", True)
+        Dim agent As Long = AddType("Agent", True)
 
-        Dim adapter As IxCompanyTypesDataAdapter = New xCompanyTypesDataAdapter()
-        Dim ds As New xCompanyTypesDataSet()
-        adapter.Fill(ds, id)
-        ds.xCompanyTypes(0).CompanyTypeShow = False
-        adapter.Update(ds)
-        Assert.Equal(4, adapter.GetRecordCount())
+        Dim type As New xCompanyTypes()
+        type.Fill(id)
+        type.CompanyTypeShow = False
+        type.Update()
+        Dim types As New xCompanyTypesCollection()
+        Assert.Equal(4, types.GetRecordCount())
+        Assert.Equal(4, New xCompanyTypesCollection().Fill())
+        types.FillPage(1, 2)
+        Assert.Equal({"Client", "Archive"}, Names(types, Function(c As xCompanyTypes) c.CompanyTypeName))
 
-        Dim byShow As IvwCompanyTypeByBlnShowDataAdapter = New vwCompanyTypeByBlnShowDataAdapter()
+        Dim byShow As New vwCompanyTypeByBlnShowCollection()
         Assert.Equal(2, byShow.GetRecordCount(False))
-        Dim hidden As New vwCompanyTypeByBlnShowDataSet()
-        byShow.Fill(hidden, False)
-        Assert.Equal({"Archive", "Supplier"}, Names(hidden.xCompanyTypes, "CompanyTypeName"))
-        Assert.False(hidden.xCompanyTypes(0).CompanyTypeShow)
-        Dim shown As New vwCompanyTypeByBlnShowDataSet()
-        byShow.FillPage(shown, True, 1, 1)
-        Assert.Equal({"Client"}, Names(shown.xCompanyTypes, "CompanyTypeName"))
+        byShow.Filter = "TM1.[CompanyTypeName] <> 'Archive'"
+        byShow.Fill(False)
+        Assert.Equal("Supplier", Assert.Single(byShow.Cast(Of vwCompanyTypeByBlnShow)).CompanyTypeName)
+        Assert.False(byShow(0).CompanyTypeShow)
+        Dim shown As New vwCompanyTypeByBlnShowCollection()
+        shown.FillPage(True, 1, 1)
+        Assert.Equal({"Client"}, Names(shown, Function(c As vwCompanyTypeByBlnShow) c.CompanyTypeName))
 
-        Dim types As IvwCompanyTypesDataAdapter = New vwCompanyTypesDataAdapter()
-        Dim all As New vwCompanyTypesDataSet()
-        types.Fill(all)
-        Assert.Equal({"Agent", "Archive", "Client", "Supplier"}, Names(all.xCompanyTypes, "CompanyTypeName"))
-        Assert.Equal(1, types.GetRecordCount("a", True))
-        Dim found As New vwCompanyTypesDataSet()
-        types.Fill(found, "", False)
-        Assert.Equal({"Archive", "Supplier"}, Names(found.xCompanyTypes, "CompanyTypeName"))
+        Dim found As New vwCompanyTypesCollection()
+        Assert.Equal(1, found.GetRecordCount("a", True))
+        found.Fill("", False)
+        Assert.Equal({"Archive", "Supplier"}, Names(found, Function(c As vwCompanyTypes) c.CompanyTypeName))
+        Dim window As New vwCompanyTypesCollection()
+        window.Filter = "TM1.[CompanyTypeName] <> 'Client'"
+        window.FillPage("", True, 0, 5)
+        Assert.Equal(agent, Assert.Single(window.Cast(Of vwCompanyTypes)).CompanyTypeID)
+
+        type.Delete()
+        Assert.Equal(3, types.GetRecordCount())
     End Sub
 
     <Fact>
@@ -114,49 +119,55 @@ Public Class CompaniesTests
         AddCompany("BO1", "Bolt", supplier)
         AddCompany("AC3", "Acme Old", hidden)
 
-        Dim s As IsCompaniesDataAdapter = New sCompaniesDataAdapter()
+        Dim s As New sCompaniesCollection()
         Assert.Equal(3, s.GetRecordCount("ac", ""))
-        Dim bySearch As New sCompaniesDataSet()
-        s.Fill(bySearch, "AC", "Acme")
-        Assert.Equal({"Acme", "Acme Old"}, Names(bySearch.xCompanies, "CompanyName"))
-        Assert.Equal(acme, bySearch.xCompanies(0).CompanyID)
+        s.Fill("AC", "Acme")
+        Assert.Equal({"Acme", "Acme Old"}, Names(s, Function(c As sCompanies) c.xCompaniesRow.CompanyName))
+        Assert.Equal(acme, s(0).CompanyID)
+        Dim sPage As New sCompaniesCollection()
+        sPage.Filter = "TM1.[CompanyIsActive] = 1"
+        sPage.FillPage("ac", "", 1, 5)
+        Assert.Equal({"Acme Old"}, Names(sPage, Function(c As sCompanies) c.xCompaniesRow.CompanyName))
 
-        Dim byName As IvwCompaniesByNameDataAdapter = New vwCompaniesByNameDataAdapter()
+        Dim byName As New vwCompaniesByNameCollection()
         Assert.Equal(4, byName.GetRecordCount(""))
-        Dim byNames As New vwCompaniesByNameDataSet()
-        byName.FillPage(byNames, "ac", 1, 2)
-        Assert.Equal({"Acme Old", "Acorn"}, Names(byNames.xCompanies, "CompanyName"))
+        byName.FillPage("ac", 1, 2)
+        Assert.Equal({"Acme Old", "Acorn"}, Names(byName, Function(c As vwCompaniesByName) c.CompanyName))
+        Dim byNames As New vwCompaniesByNameCollection()
+        byNames.Filter = "TM1.[CompanyCode] <> 'AC1'"
+        byNames.Fill("Acme")
+        Assert.Equal({"Acme Old"}, Names(byNames, Function(c As vwCompaniesByName) c.CompanyName))
 
-        Dim vw As IvwCompaniesDataAdapter = New vwCompaniesDataAdapter()
-        Dim active As New vwCompaniesDataSet()
-        vw.Fill(active, "", "", "sup", True, True)
-        Assert.Equal({"Acme", "Bolt"}, Names(active.xCompanies, "CompanyName"))
-        Assert.Equal("Supplier", active.xCompanies(0).CompanyTypeName)
-        Assert.Equal(supplier, active.xCompanies(0).CompanyTypeID)
-        Assert.Equal(1, vw.GetRecordCount("AC", "", "", False, True))
-        Assert.Equal(1, vw.GetRecordCount("", "Acme", "", True, False))
-        Assert.Equal(0, vw.GetRecordCount("BO", "", "Arch", True, True))
+        Dim active As New vwCompaniesCollection()
+        active.Fill("", "", "sup", True, True)
+        Assert.Equal({"Acme", "Bolt"}, Names(active, Function(c As vwCompanies) c.CompanyName))
+        Assert.Equal("Supplier", active(0).CompanyTypeName)
+        Assert.Equal(supplier, active(0).CompanyTypeID)
+        Assert.Equal(1, active.GetRecordCount("AC", "", "", False, True))
+        Assert.Equal(1, active.GetRecordCount("", "Acme", "", True, False))
+        Assert.Equal(0, active.GetRecordCount("BO", "", "Arch", True, True))
+        Dim window As New vwCompaniesCollection()
+        window.Filter = "TM1.[CompanyCode] <> 'AC1'"
+        window.FillPage("", "", "", True, True, 0, 5)
+        Assert.Equal({"Bolt"}, Names(window, Function(c As vwCompanies) c.CompanyName))
     End Sub
 
     <Fact>
     Public Sub AStaleCompanyIsRefusedAndAUsedTypeCannotBeDeleted()
         Dim supplier As Long = AddType("Supplier", True)
         Dim id As Long = AddCompany("AC", "Acme", supplier)
-        Dim adapter As New xCompaniesDataAdapter()
-        Dim stale As New xCompaniesDataSet()
-        adapter.Fill(stale, id)
-        Dim fresh As New xCompaniesDataSet()
-        adapter.Fill(fresh, id)
-        fresh.xCompanies(0).CompanyIsActive = False
-        adapter.Update(fresh)
-        stale.xCompanies(0).CompanyName = "Acme Pty"
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
+        Dim stale As New xCompanies()
+        stale.Fill(id)
+        Dim fresh As New xCompanies()
+        fresh.Fill(id)
+        fresh.CompanyIsActive = False
+        fresh.Update()
+        stale.CompanyName = "Acme Pty"
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
 
-        Dim types As New xCompanyTypesDataAdapter()
-        Dim ds As New xCompanyTypesDataSet()
-        types.Fill(ds, supplier)
-        ds.xCompanyTypes(0).Delete()
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Function() types.Update(ds))
-        Assert.Equal(1, types.GetRecordCount())
+        Dim type As New xCompanyTypes()
+        type.Fill(supplier)
+        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() type.Delete())
+        Assert.Equal(1, New xCompanyTypesCollection().GetRecordCount())
     End Sub
 End Class

@@ -1,60 +1,51 @@
+Imports PhoneMonitoringBO
+
 Public Class ContactsTests
     Inherits DatabaseTest
 
     Private Shared Function AddSalutation(name As String) As Long
-        Dim ds As New xSalutationDataSet()
-        Dim row As xSalutationDataSet.xSalutationRow = ds.xSalutation.NewxSalutationRow()
-        row.SalutationName = name
-        ds.xSalutation.AddxSalutationRow(row)
-        Call New xSalutationDataAdapter().Update(ds)
-        Return row.SalutationID
+        Dim salutation As New xSalutation()
+        salutation.SalutationName = name
+        salutation.Update()
+        Return salutation.SalutationID
     End Function
 
     Private Shared Function AddCompany(name As String) As Long
-        Dim ds As New xCompaniesDataSet()
-        Dim row As xCompaniesDataSet.xCompaniesRow = ds.xCompanies.NewxCompaniesRow()
-        row.CompanyName = name
-        ds.xCompanies.AddxCompaniesRow(row)
-        Call New xCompaniesDataAdapter().Update(ds)
-        Return row.CompanyID
+        Dim company As New xCompanies()
+        company.CompanyName = name
+        company.Update()
+        Return company.CompanyID
     End Function
 
     ''' <summary>
     ''' Departments have an adapter of their own elsewhere; here they are inserted with plain SQL.
     ''' </summary>
     Private Shared Function AddDepartment(name As String) As Long
-        Using connection As IDbConnection = Deklarit.Data.DataStore.OpenConnection(Configuration.ConnectionString)
-            Using command As IDbCommand = connection.CreateCommand()
-                command.CommandText = "INSERT INTO xDepartment (DepartmentName, DepartmentIsActive) VALUES ('" & name & "', 1); SELECT last_insert_rowid()"
-                Return CLng(command.ExecuteScalar())
-            End Using
-        End Using
+        Return Execute("INSERT INTO xDepartment (DepartmentName, DepartmentIsActive) VALUES ('" & name & "', 1)")
     End Function
 
     Private Shared Function AddContact(code As String, first As String, last As String, companyID As Long, salutationID As Long,
                                        departmentID As Long, Optional isActive As Boolean = True, Optional picture As Byte() = Nothing) As Long
-        Dim ds As New xContactsDataSet()
-        Dim row As xContactsDataSet.xContactsRow = ds.xContacts.NewxContactsRow()
-        row.ContactCode = code
-        row.ContactFirstName = first
-        row.ContactLastName = last
-        row.ContactPosition = "Manager"
-        row.ContactPhone1 = "03 9000 0000"
-        row.ContactEmail = first.ToLower() & "@example.com"
-        row.ContactIsActive = isActive
-        row.CompanyID = companyID
-        row.SalutationID = salutationID
-        row.DepartmentID = departmentID
+        Dim contact As New xContacts()
+        contact.ContactCode = code
+        contact.ContactFirstName = first
+        contact.ContactLastName = last
+        contact.ContactPosition = "Manager"
+        contact.ContactPhone1 = "03 9000 0000"
+        contact.ContactEmail = first.ToLower() & "@example.com"
+        contact.ContactIsActive = isActive
+        contact.CompanyID = companyID
+        contact.SalutationID = salutationID
+        contact.DepartmentID = departmentID
         If picture IsNot Nothing Then
-            row.ContactPicture = picture
+            contact.ContactPicture = picture
         End If
-        ds.xContacts.AddxContactsRow(row)
-        Call New xContactsDataAdapter().Update(ds)
-        Return row.ContactID
+        contact.Update()
+        Return contact.ContactID
     End Function
 
-    Private Shared Function Names(table As DataTable, column As String) As String()
-        Return table.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(column))).ToArray()
+    Private Shared Function Names(Of T)(items As IEnumerable, name As Func(Of T, String)) As String()
+        Return items.Cast(Of T).Select(name).ToArray()
     End Function
 
     <Fact>
@@ -71,40 +62,45 @@ Public Class ContactsTests
         AddContact("C3", "Cat", "Fox", acme, ms, sales)
         AddContact("C4", "Dan", "Orr", bolt, mr, sales)
 
-        Dim adapter As IxContactsDataAdapter = New xContactsDataAdapter()
-        Dim ds As New xContactsDataSet()
-        adapter.Fill(ds, id)
-        Dim contact As xContactsDataSet.xContactsRow = ds.xContacts.FindByContactID(id)
+        Dim contact As New xContacts()
+        contact.Fill(id)
         Assert.Equal("Ann", contact.ContactFirstName)
         Assert.Equal(picture, contact.ContactPicture)
         Assert.Equal(ms, contact.SalutationID)
         Assert.Equal(sales, contact.DepartmentID)
-        Assert.Equal(4, adapter.GetRecordCount())
 
-        Assert.Equal(3, adapter.GetRecordCountByCompanyID(acme))
-        Assert.Equal(3, adapter.GetRecordCountByDepartmentID(sales))
-        Assert.Equal(2, adapter.GetRecordCountBySalutationID(mr))
-        Dim byCompany As New xContactsDataSet()
-        adapter.FillPageByCompanyID(byCompany, acme, 1, 1)
-        Assert.Equal({"Bob"}, Names(byCompany.xContacts, "ContactFirstName"))
-        Dim byDepartment As New xContactsDataSet()
-        adapter.FillPageByDepartmentID(byDepartment, sales, 1, 2)
-        Assert.Equal({"Cat", "Dan"}, Names(byDepartment.xContacts, "ContactFirstName"))
-        Dim bySalutation As New xContactsDataSet()
-        Assert.Equal(2, adapter.FillBySalutationID(bySalutation, ms))
+        Dim contacts As New xContactsCollection()
+        Assert.Equal(4, contacts.GetRecordCount())
+        Assert.Equal(4, New xContactsCollection().Fill())
+        contacts.FillPage(2, 1)
+        Assert.Equal({"Cat"}, Names(contacts, Function(c As xContacts) c.ContactFirstName))
+        Assert.Equal(3, contacts.GetRecordCountByCompanyID(acme))
+        Assert.Equal(3, contacts.GetRecordCountByDepartmentID(sales))
+        Assert.Equal(2, contacts.GetRecordCountBySalutationID(mr))
+        Assert.Equal(1, New xContactsCollection().FillByCompanyID(bolt))
+        Assert.Equal(1, New xContactsCollection().FillByDepartmentID(accounts))
+        Assert.Equal(2, New xContactsCollection().FillBySalutationID(ms))
+        Dim byCompany As New xContactsCollection()
+        byCompany.FillPageByCompanyID(acme, 1, 1)
+        Assert.Equal({"Bob"}, Names(byCompany, Function(c As xContacts) c.ContactFirstName))
+        Dim byDepartment As New xContactsCollection()
+        byDepartment.FillPageByDepartmentID(sales, 1, 2)
+        Assert.Equal({"Cat", "Dan"}, Names(byDepartment, Function(c As xContacts) c.ContactFirstName))
+        Dim bySalutation As New xContactsCollection()
+        bySalutation.FillPageBySalutationID(mr, 0, 1)
+        Assert.Equal({"Bob"}, Names(bySalutation, Function(c As xContacts) c.ContactFirstName))
 
         contact.ContactPicture = New Byte() {9, 8, 7}
         contact.DepartmentID = accounts
-        adapter.Update(ds)
-        Dim reread As New xContactsDataSet()
-        adapter.Fill(reread, id)
-        Assert.Equal(New Byte() {9, 8, 7}, reread.xContacts(0).ContactPicture)
-        Assert.Equal(2, adapter.GetRecordCountByDepartmentID(accounts))
+        contact.Update()
+        Dim reread As New xContacts()
+        reread.Fill(id)
+        Assert.Equal(New Byte() {9, 8, 7}, reread.ContactPicture)
+        Assert.Equal(2, contacts.GetRecordCountByDepartmentID(accounts))
 
-        reread.xContacts(0).Delete()
-        adapter.Update(reread)
-        Assert.False(adapter.FillByContactID(New xContactsDataSet(), id))
-        Assert.Equal(3, adapter.GetRecordCount())
+        reread.Delete()
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() reread.Fill(id))
+        Assert.Equal(3, contacts.GetRecordCount())
     End Sub
 
     <Fact>
@@ -114,28 +110,27 @@ Public Class ContactsTests
         AddSalutation("Dr")
         AddSalutation("Ms")
 
-        Dim adapter As IxSalutationDataAdapter = New xSalutationDataAdapter()
-        Dim ds As New xSalutationDataSet()
-        adapter.Fill(ds, id)
-        ds.xSalutation(0).SalutationName = "Miss"
-        adapter.Update(ds)
-        Dim page As New xSalutationDataSet()
-        adapter.FillPage(page, 0, 2)
-        Assert.Equal({"Miss", "Mr"}, Names(page.xSalutation, "SalutationName"))
-        Assert.Equal(4, adapter.GetRecordCount())
+        Dim salutation As New xSalutation()
+        salutation.Fill(id)
+        salutation.SalutationName = "Miss"
+        salutation.Update()
+        Dim salutations As New xSalutationCollection()
+        salutations.FillPage(0, 2)
+        Assert.Equal({"Miss", "Mr"}, Names(salutations, Function(s As xSalutation) s.SalutationName))
+        Assert.Equal(4, salutations.GetRecordCount())
+        Assert.Equal(4, New xSalutationCollection().Fill())
 
-        Dim salute As IvwSaluteDataAdapter = New vwSaluteDataAdapter()
+        Dim salute As New vwSaluteCollection()
         Assert.Equal(4, salute.GetRecordCount(""))
-        Dim found As New vwSaluteDataSet()
-        salute.Fill(found, "m")
-        Assert.Equal({"Miss", "Mr", "Ms"}, Names(found.xSalutation, "SalutationName"))
-        Dim window As New vwSaluteDataSet()
-        salute.FillPage(window, "M", 1, 1)
-        Assert.Equal({"Mr"}, Names(window.xSalutation, "SalutationName"))
+        salute.Filter = "TM1.[SalutationName] <> 'Mr'"
+        salute.Fill("m")
+        Assert.Equal({"Miss", "Ms"}, Names(salute, Function(s As vwSalute) s.SalutationName))
+        Dim window As New vwSaluteCollection()
+        window.FillPage("M", 1, 1)
+        Assert.Equal({"Mr"}, Names(window, Function(s As vwSalute) s.SalutationName))
 
-        ds.xSalutation(0).Delete()
-        adapter.Update(ds)
-        Assert.Equal(3, adapter.GetRecordCount())
+        salutation.Delete()
+        Assert.Equal(3, salutations.GetRecordCount())
     End Sub
 
     <Fact>
@@ -150,30 +145,34 @@ Public Class ContactsTests
         AddContact("AC3", "Bob", "Ray", acme, mr, sales)
         AddContact("BO1", "Anna", "Long", bolt, ms, sales)
 
-        Dim vw As IvwContactsDataAdapter = New vwContactsDataAdapter()
-        Assert.Equal(4, vw.GetRecordCount("", "", ""))
-        Dim found As New vwContactsDataSet()
-        vw.Fill(found, "AC", "an", "L")
-        Assert.Equal({"Andy", "Ann"}, Names(found.xContacts, "ContactFirstName"))
-        Assert.Equal("Mr", found.xContacts(0).SalutationName)
-        Assert.Equal(acme, found.xContacts(0).CompanyID)
-        Assert.Equal(1, vw.GetRecordCount("", "", "Ra"))
+        Dim found As New vwContactsCollection()
+        Assert.Equal(4, found.GetRecordCount("", "", ""))
+        found.Fill("AC", "an", "L")
+        Assert.Equal({"Andy", "Ann"}, Names(found, Function(c As vwContacts) c.ContactFirstName))
+        Assert.Equal("Mr", found(0).SalutationName)
+        Assert.Equal(acme, found(0).CompanyID)
+        Assert.Equal(1, found.GetRecordCount("", "", "Ra"))
+        Dim window As New vwContactsCollection()
+        window.Filter = "TM1.[ContactIsActive] = 1"
+        window.FillPage("", "An", "", 0, 5)
+        Assert.Equal({"Ann", "Anna"}, Names(window, Function(c As vwContacts) c.ContactFirstName))
 
-        Dim ofCompany As IvwcContactsDataAdapter = New vwcContactsDataAdapter()
-        Assert.Equal(1, ofCompany.GetRecordCount(bolt))
-        Dim page As New vwcContactsDataSet()
-        ofCompany.FillPage(page, acme, 1, 5)
-        Assert.Equal({"Ann", "Bob"}, Names(page.xContacts, "ContactFirstName"))
+        Dim ofCompany As New vwcContactsCollection()
+        Assert.Equal(3, ofCompany.GetRecordCount(acme))
+        Assert.Equal(1, New vwcContactsCollection().Fill(bolt))
+        ofCompany.Filter = "TM1.[ContactIsActive] = 1"
+        ofCompany.FillPage(acme, 0, 5)
+        Assert.Equal({"Ann", "Bob"}, Names(ofCompany, Function(c As vwcContacts) c.ContactFirstName))
 
-        Dim info As IvwCompanyInfoContactsDataAdapter = New vwCompanyInfoContactsDataAdapter()
-        Dim active As New vwCompanyInfoContactsDataSet()
-        info.Fill(active, CInt(acme), True)
-        Assert.Equal({"Ann", "Bob"}, Names(active.xContacts, "ContactFirstName"))
-        Assert.Equal("Ms", active.xContacts(0).SalutationName)
-        Dim inactive As New vwCompanyInfoContactsDataSet()
-        info.Fill(inactive, CInt(acme), False)
-        Assert.Equal({"Andy"}, Names(inactive.xContacts, "ContactFirstName"))
-        Assert.Equal(0, info.GetRecordCount(CInt(bolt), False))
+        Dim active As New vwCompanyInfoContactsCollection()
+        Assert.Equal(2, active.GetRecordCount(CInt(acme), True))
+        active.Filter = "TM1.[ContactCode] <> 'AC1'"
+        active.Fill(CInt(acme), True)
+        Assert.Equal("Mr", Assert.Single(active.Cast(Of vwCompanyInfoContacts)).SalutationName)
+        Dim inactive As New vwCompanyInfoContactsCollection()
+        inactive.FillPage(CInt(acme), False, 0, 5)
+        Assert.Equal({"Andy"}, Names(inactive, Function(c As vwCompanyInfoContacts) c.ContactFirstName))
+        Assert.Equal(0, inactive.GetRecordCount(CInt(bolt), False))
     End Sub
 
     <Fact>
@@ -181,6 +180,6 @@ Public Class ContactsTests
         Dim ms As Long = AddSalutation("Ms")
         Dim sales As Long = AddDepartment("Sales")
         Assert.Throws(Of Deklarit.ForeignKeyNotFoundException)(Function() AddContact("C1", "Ann", "Lee", 99, ms, sales))
-        Assert.Equal(0, New xContactsDataAdapter().GetRecordCount())
+        Assert.Equal(0, New xContactsCollection().GetRecordCount())
     End Sub
 End Class
