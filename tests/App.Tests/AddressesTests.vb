@@ -1,4 +1,4 @@
-Imports Microsoft.Data.Sqlite
+Imports PhoneMonitoringBO
 
 Public Class AddressesTests
     Inherits DatabaseTest
@@ -8,55 +8,33 @@ Public Class AddressesTests
     End Structure
 
     Private Shared Function AddType(name As String, show As Boolean) As Long
-        Dim ds As New xAddressTypesDataSet()
-        Dim row As xAddressTypesDataSet.xAddressTypesRow = ds.xAddressTypes.NewxAddressTypesRow()
-        row.AddressTypeName = name
-        row.AddressTypeShow = show
-        ds.xAddressTypes.AddxAddressTypesRow(row)
-        Dim adapter As IxAddressTypesDataAdapter = New xAddressTypesDataAdapter()
-        adapter.Update(ds)
-        Return row.AddressTypeID
+        Dim type As New xAddressTypes() With {.AddressTypeName = name, .AddressTypeShow = show}
+        type.Update()
+        Return type.AddressTypeID
     End Function
 
     Private Shared Function AddSuburb(name As String) As Long
-        Dim ds As New xSuburbsDataSet()
-        Dim row As xSuburbsDataSet.xSuburbsRow = ds.xSuburbs.NewxSuburbsRow()
-        row.SuburbName = name
-        ds.xSuburbs.AddxSuburbsRow(row)
-        Dim adapter As IxSuburbsDataAdapter = New xSuburbsDataAdapter()
-        adapter.Update(ds)
-        Return row.SuburbID
+        Dim suburb As New xSuburbs() With {.SuburbName = name}
+        suburb.Update()
+        Return suburb.SuburbID
     End Function
 
     Private Shared Function AddState(name As String) As Long
-        Dim ds As New xStatesDataSet()
-        Dim row As xStatesDataSet.xStatesRow = ds.xStates.NewxStatesRow()
-        row.StateName = name
-        ds.xStates.AddxStatesRow(row)
-        Dim adapter As IxStatesDataAdapter = New xStatesDataAdapter()
-        adapter.Update(ds)
-        Return row.StateID
+        Dim state As New xStates() With {.StateName = name}
+        state.Update()
+        Return state.StateID
     End Function
 
     Private Shared Function AddPostcode(number As String) As Long
-        Dim ds As New xPostcodesDataSet()
-        Dim row As xPostcodesDataSet.xPostcodesRow = ds.xPostcodes.NewxPostcodesRow()
-        row.PostcodeNumber = number
-        ds.xPostcodes.AddxPostcodesRow(row)
-        Dim adapter As IxPostcodesDataAdapter = New xPostcodesDataAdapter()
-        adapter.Update(ds)
-        Return row.PostcodeID
+        Dim postcode As New xPostcodes() With {.PostcodeNumber = number}
+        postcode.Update()
+        Return postcode.PostcodeID
     End Function
 
     Private Shared Function AddCountry(code As String, name As String) As Long
-        Dim ds As New xCountriesDataSet()
-        Dim row As xCountriesDataSet.xCountriesRow = ds.xCountries.NewxCountriesRow()
-        row.CountryCode = code
-        row.CountryName = name
-        ds.xCountries.AddxCountriesRow(row)
-        Dim adapter As IxCountriesDataAdapter = New xCountriesDataAdapter()
-        adapter.Update(ds)
-        Return row.CountryID
+        Dim country As New xCountries() With {.CountryCode = code, .CountryName = name}
+        country.Update()
+        Return country.CountryID
     End Function
 
     Private Shared Function AddPlaces(tag As String) As Places
@@ -65,108 +43,97 @@ Public Class AddressesTests
     End Function
 
     ''' <summary>
-    ''' xCompanies' adapter belongs to another entity group, so the company goes in as plain SQL;
-    ''' an adapter has built the database by then.
+    ''' xCompanies belongs to another entity group, so the company goes in as plain SQL.
     ''' </summary>
     Private Shared Function AddCompany(name As String) As Long
-        Using connection As New SqliteConnection(Configuration.ConnectionString)
-            connection.Open()
-            Dim command As SqliteCommand = connection.CreateCommand()
-            command.CommandText = "INSERT INTO xCompanies (CompanyName) VALUES (@name); SELECT last_insert_rowid()"
-            command.Parameters.AddWithValue("@name", name)
-            Return CLng(command.ExecuteScalar())
-        End Using
-    End Function
-
-    Private Shared Function AddAddress(line1 As String, places As Places, companyID As Long) As Long
-        Dim ds As New xAddressesDataSet()
-        Dim row As xAddressesDataSet.xAddressesRow = ds.xAddresses.NewxAddressesRow()
-        row.AddressLine1 = line1
-        row.AddressLine2 = ""
-        row.AddressTypeID = places.AddressTypeID
-        row.SuburbID = places.SuburbID
-        row.StateID = places.StateID
-        row.PostcodeID = places.PostcodeID
-        row.CountryID = places.CountryID
-        row.CompanyID = companyID
-        ds.xAddresses.AddxAddressesRow(row)
-        Dim adapter As IxAddressesDataAdapter = New xAddressesDataAdapter()
-        adapter.Update(ds)
-        Return row.AddressID
+        Return Execute("INSERT INTO xCompanies (CompanyName) VALUES ('" & name & "')")
     End Function
 
     ''' <summary>
-    ''' The key's fill, count and page find the first and third address but not the second, which
-    ''' refers to other places and another company.
+    ''' Leading rows make each table's keys start at another number, so that a key read from or
+    ''' sent to the wrong column finds another row or none.
     ''' </summary>
-    Private Shared Sub AssertListedBy(fill As Func(Of xAddressesDataSet, Long, Integer), count As Func(Of Long, Integer),
-                                      page As Func(Of xAddressesDataSet, Long, Integer, Integer, Integer), key As Long, first As Long, third As Long)
-        Assert.Equal(2, count(key))
-        Dim all As New xAddressesDataSet()
-        Assert.Equal(2, fill(all, key))
-        Assert.Equal(first, all.xAddresses(0).AddressID)
-        Assert.Equal(third, all.xAddresses(1).AddressID)
-        Dim rest As New xAddressesDataSet()
-        page(rest, key, 1, 5)
-        Assert.Equal(1, rest.xAddresses.Count)
-        Assert.Equal(third, rest.xAddresses(0).AddressID)
+    Private Shared Sub StaggerKeys()
+        Execute("INSERT INTO xAddressTypes (AddressTypeName) VALUES ('-'); INSERT INTO xSuburbs (SuburbName) VALUES ('-'), ('-');" &
+                " INSERT INTO xStates (StateName) VALUES ('-'), ('-'), ('-'); INSERT INTO xPostcodes (PostcodeNumber) VALUES ('-'), ('-'), ('-'), ('-');" &
+                " INSERT INTO xCountries (CountryName) VALUES ('-'), ('-'), ('-'), ('-'), ('-'); INSERT INTO xCompanies (CompanyName) VALUES ('-'), ('-'), ('-'), ('-'), ('-'), ('-')")
+    End Sub
+
+    Private Shared Function AddAddress(line1 As String, places As Places, companyID As Long) As Long
+        Dim address As New xAddresses() With {.AddressLine1 = line1, .AddressLine2 = "", .AddressTypeID = places.AddressTypeID,
+            .SuburbID = places.SuburbID, .StateID = places.StateID, .PostcodeID = places.PostcodeID, .CountryID = places.CountryID, .CompanyID = companyID}
+        address.Update()
+        Return address.AddressID
+    End Function
+
+    ''' <summary>
+    ''' The key's count, fill and page (from row 1) find the first and third address but not the
+    ''' second, which refers to other places and another company.
+    ''' </summary>
+    Private Shared Sub AssertListedBy(count As Func(Of xAddressesCollection, Integer), fill As Func(Of xAddressesCollection, Integer),
+                                      page As Func(Of xAddressesCollection, Integer), first As Long, third As Long)
+        Assert.Equal(2, count(New xAddressesCollection()))
+        Dim all As New xAddressesCollection()
+        Assert.Equal(2, fill(all))
+        Assert.Equal({first, third}, all.Cast(Of xAddresses)().Select(Function(a) a.AddressID).ToArray())
+        Dim rest As New xAddressesCollection()
+        Assert.Equal(1, page(rest))
+        Assert.Equal(third, rest(0).AddressID)
     End Sub
 
     <Fact>
     Public Sub AddressesAreKeptWithTheirPlacesAndListedByEachKey()
+        StaggerKeys()
         Dim home As Places = AddPlaces("A")
         Dim away As Places = AddPlaces("B")
         Dim company As Long = AddCompany("Acme")
         Dim first As Long = AddAddress("1 High St", home, company)
-        AddAddress("2 Low Rd", away, AddCompany("Other"))
+        Dim second As Long = AddAddress("2 Low Rd", away, AddCompany("Other"))
         Dim third As Long = AddAddress("3 High St", home, company)
 
-        Dim adapter As IxAddressesDataAdapter = New xAddressesDataAdapter()
-        Assert.Equal(3, adapter.GetRecordCount())
-        AssertListedBy(AddressOf adapter.FillByCompanyID, AddressOf adapter.GetRecordCountByCompanyID, AddressOf adapter.FillPageByCompanyID, company, first, third)
-        AssertListedBy(AddressOf adapter.FillByAddressTypeID, AddressOf adapter.GetRecordCountByAddressTypeID, AddressOf adapter.FillPageByAddressTypeID, home.AddressTypeID, first, third)
-        AssertListedBy(AddressOf adapter.FillBySuburbID, AddressOf adapter.GetRecordCountBySuburbID, AddressOf adapter.FillPageBySuburbID, home.SuburbID, first, third)
-        AssertListedBy(AddressOf adapter.FillByStateID, AddressOf adapter.GetRecordCountByStateID, AddressOf adapter.FillPageByStateID, home.StateID, first, third)
-        AssertListedBy(AddressOf adapter.FillByPostcodeID, AddressOf adapter.GetRecordCountByPostcodeID, AddressOf adapter.FillPageByPostcodeID, home.PostcodeID, first, third)
-        AssertListedBy(AddressOf adapter.FillByCountryID, AddressOf adapter.GetRecordCountByCountryID, AddressOf adapter.FillPageByCountryID, home.CountryID, first, third)
+        Dim addresses As New xAddressesCollection()
+        Assert.Equal(3, addresses.GetRecordCount())
+        Assert.Equal(3, New xAddressesCollection().Fill())
+        Assert.Equal(1, addresses.FillPage(1, 1))
+        Assert.Equal(second, addresses(0).AddressID)
+        AssertListedBy(Function(c) c.GetRecordCountByCompanyID(company), Function(c) c.FillByCompanyID(company), Function(c) c.FillPageByCompanyID(company, 1, 5), first, third)
+        AssertListedBy(Function(c) c.GetRecordCountByAddressTypeID(home.AddressTypeID), Function(c) c.FillByAddressTypeID(home.AddressTypeID), Function(c) c.FillPageByAddressTypeID(home.AddressTypeID, 1, 5), first, third)
+        AssertListedBy(Function(c) c.GetRecordCountBySuburbID(home.SuburbID), Function(c) c.FillBySuburbID(home.SuburbID), Function(c) c.FillPageBySuburbID(home.SuburbID, 1, 5), first, third)
+        AssertListedBy(Function(c) c.GetRecordCountByStateID(home.StateID), Function(c) c.FillByStateID(home.StateID), Function(c) c.FillPageByStateID(home.StateID, 1, 5), first, third)
+        AssertListedBy(Function(c) c.GetRecordCountByPostcodeID(home.PostcodeID), Function(c) c.FillByPostcodeID(home.PostcodeID), Function(c) c.FillPageByPostcodeID(home.PostcodeID, 1, 5), first, third)
+        AssertListedBy(Function(c) c.GetRecordCountByCountryID(home.CountryID), Function(c) c.FillByCountryID(home.CountryID), Function(c) c.FillPageByCountryID(home.CountryID, 1, 5), first, third)
 
-        Dim ds As New xAddressesDataSet()
-        Assert.True(adapter.FillByAddressID(ds, first))
-        Dim row As xAddressesDataSet.xAddressesRow = ds.xAddresses(0)
-        Assert.Equal("1 High St", row.AddressLine1)
-        Assert.Equal(company, row.CompanyID)
-        row.AddressLine2 = "Level 2"
-        row.SuburbID = away.SuburbID
-        adapter.Update(ds)
-        Dim reread As New xAddressesDataSet()
-        adapter.Fill(reread, first)
-        Assert.Equal("Level 2", reread.xAddresses(0).AddressLine2)
-        Assert.Equal(away.SuburbID, reread.xAddresses(0).SuburbID)
+        Dim address As New xAddresses()
+        address.Fill(first)
+        Assert.Equal("1 High St", address.AddressLine1)
+        Assert.Equal(company, address.CompanyID)
+        address.AddressLine2 = "Level 2"
+        address.SuburbID = away.SuburbID
+        address.Update()
+        Dim reread As New xAddresses()
+        reread.Fill(first)
+        Assert.Equal("Level 2", reread.AddressLine2)
+        Assert.Equal(away.SuburbID, reread.SuburbID)
 
-        reread.xAddresses(0).Delete()
-        adapter.Update(reread)
-        Assert.False(adapter.FillByAddressID(New xAddressesDataSet(), first))
-        Assert.Equal(1, adapter.GetRecordCountByCompanyID(company))
+        reread.Delete()
+        Assert.Equal(1, addresses.GetRecordCountByCompanyID(company))
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() reread.Fill(first))
     End Sub
 
     <Fact>
     Public Sub CompanyAddressesAreListedWithTheNamesOfTheirPlaces()
+        StaggerKeys()
         Dim places As Places = AddPlaces("A")
         Dim company As Long = AddCompany("Acme")
         Dim id As Long = AddAddress("1 High St", places, company)
         AddAddress("2 Low Rd", places, AddCompany("Other"))
-        Dim bare As New xAddressesDataSet()
-        Dim row As xAddressesDataSet.xAddressesRow = bare.xAddresses.NewxAddressesRow()
-        row.AddressLine1 = "PO Box 9"
-        row.CompanyID = company
-        bare.xAddresses.AddxAddressesRow(row)
-        Call New xAddressesDataAdapter().Update(bare)
+        Dim bare As New xAddresses() With {.AddressLine1 = "PO Box 9", .CompanyID = company}
+        bare.Update()
 
-        Dim search As IvwAddressDataAdapter = New vwAddressDataAdapter()
-        Assert.Equal(2, search.GetRecordCount(CInt(company)))
-        Dim ds As New vwAddressDataSet()
-        Assert.Equal(2, search.Fill(ds, CInt(company)))
-        Dim listed As vwAddressDataSet.xAddressesRow = ds.xAddresses(0)
+        Dim found As New vwAddressCollection()
+        Assert.Equal(2, found.GetRecordCount(CInt(company)))
+        Assert.Equal(2, found.Fill(CInt(company)))
+        Dim listed As vwAddress = found.Item(0)
         Assert.Equal(id, listed.AddressID)
         Assert.Equal("1 High St", listed.AddressLine1)
         Assert.Equal("A type", listed.AddressTypeName)
@@ -175,79 +142,126 @@ Public Class AddressesTests
         Assert.Equal("A state", listed.StateName)
         Assert.Equal("A00", listed.PostcodeNumber)
         Assert.Equal("A land", listed.CountryName)
+        Assert.Equal("PO Box 9", found.Item(1).AddressLine1)
         ' An address without places is still listed, with no names.
-        Assert.Equal("PO Box 9", ds.xAddresses(1).AddressLine1)
-        Assert.True(ds.xAddresses(1).IsNull("SuburbName"))
-        Assert.True(ds.xAddresses(1).IsNull("CountryName"))
+        Dim placeless As New vwAddressCollection() With {.Filter = "T3.[SuburbName] IS NULL AND T6.[CountryName] IS NULL"}
+        Assert.Equal(1, placeless.FillPage(CInt(company), 0, 5))
+        Assert.Equal(bare.AddressID, placeless.Item(0).AddressID)
     End Sub
 
     <Fact>
-    Public Sub PlacesAreKeptAndFoundThroughTheirSearches()
+    Public Sub AddressTypesAreKeptAndFoundByNameAndShow()
         AddType("Postal", True)
         Dim street As Long = AddType("Street", True)
         AddType("Old", False)
-        Dim types As IvwAddressTypesDataAdapter = New vwAddressTypesDataAdapter()
-        Assert.Equal(2, types.GetRecordCount("", True))
-        Dim shown As New vwAddressTypesDataSet()
-        types.Fill(shown, "st", True)
-        Assert.Equal(street, shown.xAddressTypes(0).AddressTypeID)
-        Assert.Equal(1, shown.xAddressTypes.Count)
-        Assert.Equal(0, types.GetRecordCount("Old", True))
-        Dim hidden As New vwAddressTypesDataSet()
-        types.Fill(hidden, "", False)
-        Assert.Equal("Old", hidden.xAddressTypes(0).AddressTypeName)
-        Assert.False(hidden.xAddressTypes(0).AddressTypeShow)
+        Dim types As New xAddressTypesCollection()
+        Assert.Equal(3, types.GetRecordCount())
+        Assert.Equal(3, New xAddressTypesCollection().Fill())
+        types.FillPage(1, 1)
+        Assert.Equal(street, Assert.Single(types.Cast(Of xAddressTypes)).AddressTypeID)
 
-        Dim typeAdapter As IxAddressTypesDataAdapter = New xAddressTypesDataAdapter()
-        Dim streetRow As New xAddressTypesDataSet()
-        typeAdapter.Fill(streetRow, street)
-        streetRow.xAddressTypes(0).AddressTypeShow = False
-        typeAdapter.Update(streetRow)
-        Assert.Equal(2, types.GetRecordCount("", False))
+        Dim shown As New vwAddressTypesCollection()
+        Assert.Equal(2, shown.GetRecordCount("", True))
+        Assert.Equal(0, shown.GetRecordCount("Old", True))
+        Assert.Equal(1, shown.Fill("st", True))
+        Assert.Equal(street, shown(0).AddressTypeID)
+        Dim postal As New vwAddressTypesCollection() With {.Filter = "TM1.[AddressTypeName] <> 'Street'"}
+        Assert.Equal(1, postal.FillPage("", True, 0, 5))
+        Assert.Equal("Postal", postal(0).AddressTypeName)
+        Assert.True(postal(0).AddressTypeShow)
 
+        Dim type As New xAddressTypes()
+        type.Fill(street)
+        type.AddressTypeShow = False
+        type.Update()
+        Assert.Equal(2, shown.GetRecordCount("", False))
+        type.Delete()
+        Assert.Equal(2, types.GetRecordCount())
+    End Sub
+
+    <Fact>
+    Public Sub SuburbsAreKeptAndFoundByName()
         Dim carlton As Long = AddSuburb("Carlton")
-        AddSuburb("Richmond")
+        Dim richmond As Long = AddSuburb("Richmond")
         AddSuburb("Ringwood")
-        Dim suburbs As IvwSuburbsDataAdapter = New vwSuburbsDataAdapter()
-        Dim found As New vwSuburbsDataSet()
-        Assert.Equal(2, suburbs.Fill(found, "ri"))
-        Assert.Equal("Richmond", found.xSuburbs(0).SuburbName)
-        Assert.Equal("Ringwood", found.xSuburbs(1).SuburbName)
-        Dim keys As IvwcSuburbsDataAdapter = New vwcSuburbsDataAdapter()
+        Dim found As New vwSuburbsCollection() With {.Filter = "TM1.[SuburbName] <> 'Ringwood'"}
+        Assert.Equal(2, found.GetRecordCount("ri"))
+        Assert.Equal(1, found.Fill("ri"))
+        Assert.Equal("Richmond", found(0).SuburbName)
+        Dim keys As New vwcSuburbsCollection()
         Assert.Equal(1, keys.GetRecordCount("Carl"))
-        Dim keyRows As New vwcSuburbsDataSet()
-        keys.Fill(keyRows, "carl")
-        Assert.Equal(carlton, keyRows.xSuburbs(0).SuburbID)
         Assert.Equal(0, keys.GetRecordCount("Fitzroy"))
+        keys.Fill("carl")
+        Assert.Equal(carlton, keys(0).SuburbID)
+        Dim others As New vwcSuburbsCollection() With {.Filter = "TM1.[SuburbName] <> 'Ringwood'"}
+        Assert.Equal(1, others.FillPage("ri", 0, 5))
+        Assert.Equal(richmond, others(0).SuburbID)
 
+        Dim suburbs As New xSuburbsCollection()
+        Assert.Equal(3, suburbs.Fill())
+        Dim suburb As New xSuburbs()
+        suburb.Fill(carlton)
+        suburb.SuburbName = "Carlton North"
+        suburb.Update()
+        Assert.Equal(1, found.GetRecordCount("carlton n"))
+        suburb.Delete()
+        Assert.Equal(2, suburbs.GetRecordCount())
+    End Sub
+
+    <Fact>
+    Public Sub PostcodesAreKeptAndFoundByNumber()
         AddPostcode("3121")
         Dim darwin As Long = AddPostcode("0800")
-        Dim postcodes As IvwPostcodesDataAdapter = New vwPostcodesDataAdapter()
-        Dim codes As New vwPostcodesDataSet()
-        Assert.Equal(1, postcodes.Fill(codes, "08"))
-        Assert.Equal("0800", codes.xPostcodes(0).PostcodeNumber)
-        Assert.Equal(darwin, codes.xPostcodes(0).PostcodeID)
-        Dim postcodeAdapter As IxPostcodesDataAdapter = New xPostcodesDataAdapter()
-        Dim darwinRow As New xPostcodesDataSet()
-        Assert.True(postcodeAdapter.FillByPostcodeID(darwinRow, darwin))
-        darwinRow.xPostcodes(0).Delete()
-        postcodeAdapter.Update(darwinRow)
-        Assert.Equal(1, postcodeAdapter.GetRecordCount())
+        Dim found As New vwPostcodesCollection()
+        Assert.Equal(1, found.GetRecordCount("08"))
+        Assert.Equal(1, found.Fill("08"))
+        Assert.Equal(darwin, found(0).PostcodeID)
+        Assert.Equal("0800", found(0).PostcodeNumber)
+        Dim others As New vwPostcodesCollection() With {.Filter = "TM1.[PostcodeNumber] <> '0800'"}
+        Assert.Equal(1, others.FillPage("", 0, 5))
+        Assert.Equal("3121", others(0).PostcodeNumber)
 
+        Dim postcodes As New xPostcodesCollection()
+        Assert.Equal(2, postcodes.GetRecordCount())
+        Assert.Equal(2, New xPostcodesCollection().Fill())
+        postcodes.FillPage(1, 1)
+        Assert.Equal(darwin, Assert.Single(postcodes.Cast(Of xPostcodes)).PostcodeID)
+        Dim postcode As New xPostcodes()
+        postcode.Fill(darwin)
+        postcode.PostcodeNumber = "0810"
+        postcode.Update()
+        Assert.Equal(1, found.GetRecordCount("081"))
+        postcode.Delete()
+        Assert.Equal(1, postcodes.GetRecordCount())
+    End Sub
+
+    <Fact>
+    Public Sub CountriesAreKeptAndFoundByCodeAndName()
         AddCountry("AU", "Australia")
-        AddCountry("AT", "Austria")
+        Dim austria As Long = AddCountry("AT", "Austria")
         Dim nz As Long = AddCountry("NZ", "New Zealand")
-        Dim countries As IvwCountriesDataAdapter = New vwCountriesDataAdapter()
-        Assert.Equal(2, countries.GetRecordCount("a", "aus"))
-        Assert.Equal(0, countries.GetRecordCount("NZ", "Aus"))
-        Dim byCode As New vwCountriesDataSet()
-        countries.Fill(byCode, "AU", "")
-        Assert.Equal("Australia", byCode.xCountries(0).CountryName)
-        Assert.Equal(1, byCode.xCountries.Count)
-        Dim byName As New vwCountriesDataSet()
-        countries.Fill(byName, "", "new")
-        Assert.Equal(nz, byName.xCountries(0).CountryID)
-        Assert.Equal("NZ", byName.xCountries(0).CountryCode)
+        Dim found As New vwCountriesCollection() With {.Filter = "TM1.[CountryCode] <> 'AT'"}
+        Assert.Equal(2, found.GetRecordCount("a", "aus"))
+        Assert.Equal(0, found.GetRecordCount("NZ", "Aus"))
+        Assert.Equal(1, found.Fill("a", "aus"))
+        Assert.Equal("Australia", found(0).CountryName)
+        Dim byName As New vwCountriesCollection()
+        Assert.Equal(1, byName.FillPage("", "new", 0, 5))
+        Assert.Equal(nz, byName(0).CountryID)
+        Assert.Equal("NZ", byName(0).CountryCode)
+
+        Dim countries As New xCountriesCollection()
+        Assert.Equal(3, countries.GetRecordCount())
+        Assert.Equal(3, New xCountriesCollection().Fill())
+        countries.FillPage(1, 1)
+        Assert.Equal(austria, Assert.Single(countries.Cast(Of xCountries)).CountryID)
+        Dim country As New xCountries()
+        country.Fill(nz)
+        country.CountryName = "Aotearoa"
+        country.Update()
+        Assert.Equal(1, byName.GetRecordCount("", "aot"))
+        country.Delete()
+        Assert.Equal(2, countries.GetRecordCount())
     End Sub
 
     <Fact>
@@ -255,41 +269,34 @@ Public Class AddressesTests
         For Each name As String In {"E", "C", "A", "D", "B"}
             AddSuburb(name)
         Next
-        Dim suburbs As IvwSuburbsDataAdapter = New vwSuburbsDataAdapter()
         Dim names As New List(Of String)
         For start As Integer = 0 To 4 Step 2
-            Dim page As New vwSuburbsDataSet()
-            Assert.Equal(If(start = 4, 1, 2), suburbs.FillPage(page, "", start, 2))
-            For Each row As vwSuburbsDataSet.xSuburbsRow In page.xSuburbs
-                names.Add(row.SuburbName)
-            Next
+            Dim page As New vwSuburbsCollection()
+            Assert.Equal(If(start = 4, 1, 2), page.FillPage("", start, 2))
+            names.AddRange(page.Cast(Of vwSuburbs)().Select(Function(s) s.SuburbName))
         Next
         Assert.Equal({"A", "B", "C", "D", "E"}, names.ToArray())
 
-        Dim adapter As IxSuburbsDataAdapter = New xSuburbsDataAdapter()
-        Dim firstTwo As New xSuburbsDataSet()
-        Assert.Equal(2, adapter.FillPage(firstTwo, 0, 2))
-        Assert.Equal("E", firstTwo.xSuburbs(0).SuburbName)
-        Assert.Equal("C", firstTwo.xSuburbs(1).SuburbName)
+        Dim firstTwo As New xSuburbsCollection()
+        Assert.Equal(2, firstTwo.FillPage(0, 2))
+        Assert.Equal("E", firstTwo(0).SuburbName)
+        Assert.Equal("C", firstTwo(1).SuburbName)
     End Sub
 
     <Fact>
     Public Sub StaleAddressesAreRefused()
-        Dim places As Places = AddPlaces("A")
-        Dim id As Long = AddAddress("1 High St", places, AddCompany("Acme"))
-        Dim adapter As IxAddressesDataAdapter = New xAddressesDataAdapter()
-        Dim stale As New xAddressesDataSet()
-        adapter.Fill(stale, id)
-        Dim other As New xAddressesDataSet()
-        adapter.Fill(other, id)
-        other.xAddresses(0).PostcodeID = AddPostcode("3000")
-        adapter.Update(other)
+        Dim id As Long = AddAddress("1 High St", AddPlaces("A"), AddCompany("Acme"))
+        Dim stale As New xAddresses()
+        stale.Fill(id)
+        Dim other As New xAddresses()
+        other.Fill(id)
+        other.PostcodeID = AddPostcode("3000")
+        other.Update()
 
-        stale.xAddresses(0).AddressLine1 = "1A High St"
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
-        stale.xAddresses(0).Delete()
-        Assert.Throws(Of Deklarit.DataChangedException)(Function() adapter.Update(stale))
-        Assert.True(adapter.FillByAddressID(New xAddressesDataSet(), id))
+        stale.AddressLine1 = "1A High St"
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
+        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Delete())
+        Assert.Equal(1, New xAddressesCollection().GetRecordCount())
     End Sub
 
     <Fact>
@@ -297,18 +304,15 @@ Public Class AddressesTests
         Dim places As Places = AddPlaces("A")
         Dim company As Long = AddCompany("Acme")
         AddAddress("1 High St", places, company)
-        Dim adapter As IxAddressesDataAdapter = New xAddressesDataAdapter()
 
-        Dim lost As New Places With {.AddressTypeID = places.AddressTypeID, .SuburbID = places.SuburbID + 100, .StateID = places.StateID,
-            .PostcodeID = places.PostcodeID, .CountryID = places.CountryID}
+        Dim lost As Places = places
+        lost.SuburbID += 100
         Assert.Throws(Of Deklarit.ForeignKeyNotFoundException)(Function() AddAddress("2 Nowhere Rd", lost, company))
-        Assert.Equal(1, adapter.GetRecordCount())
+        Assert.Equal(1, New xAddressesCollection().GetRecordCount())
 
-        Dim countryAdapter As IxCountriesDataAdapter = New xCountriesDataAdapter()
-        Dim country As New xCountriesDataSet()
-        countryAdapter.Fill(country, places.CountryID)
-        country.xCountries(0).Delete()
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Function() countryAdapter.Update(country))
-        Assert.True(countryAdapter.FillByCountryID(New xCountriesDataSet(), places.CountryID))
+        Dim country As New xCountries()
+        country.Fill(places.CountryID)
+        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() country.Delete())
+        Assert.Equal(1, New xCountriesCollection().GetRecordCount())
     End Sub
 End Class
