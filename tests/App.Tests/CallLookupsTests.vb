@@ -1,98 +1,81 @@
+Imports PhoneMonitoringBO
+
 Public Class CallLookupsTests
     Inherits DatabaseTest
 
     <Fact>
     Public Sub CallStatusesAreAddedChangedAndDeletedWhileUnused()
-        Dim adapter As ICallStatusDataAdapter = New CallStatusDataAdapter()
-        Dim calls As New CallsDataSet()
-        Dim used As Long = CallsTests.NewCall(calls, "Acme", #3/1/2024#).CallStatusID
-        Call New CallsDataAdapter().Update(calls)
-        Dim id As Long = CallsTests.AddStatus("Waiting")
+        Dim used As Calls = CallsTests.NewCall("Acme", #3/1/2024#)
+        used.Update()
+        Dim status As New CallStatus()
+        status.Fill(CallsTests.AddStatus("Waiting"))
+        Assert.Equal("Waiting", status.CallStatus)
+        status.CallStatus = "On hold"
+        status.Update()
+        Dim statuses As New CallStatusCollection()
+        statuses.FillPage(1, 1)
+        Assert.Equal("On hold", Assert.Single(statuses.Cast(Of CallStatus)()).CallStatus)
+        statuses = New CallStatusCollection()
+        statuses.Fill()
+        Assert.Equal({"Open", "On hold"}, statuses.Cast(Of CallStatus)().Select(Function(s) s.CallStatus))
 
-        Dim ds As New CallStatusDataSet()
-        adapter.Fill(ds, id)
-        Assert.Equal("Waiting", ds.CallStatus(0).CallStatus)
-        ds.CallStatus(0).CallStatus = "On hold"
-        adapter.Update(ds)
-        Dim page As New CallStatusDataSet()
-        adapter.FillPage(page, 1, 1)
-        Assert.Equal("On hold", Assert.Single(page.CallStatus.Rows.Cast(Of CallStatusDataSet.CallStatusRow)()).CallStatus)
+        Dim inUse As New CallStatus()
+        inUse.Fill(used.CallStatusID)
+        Assert.Throws(Of CallStatusDataAdapter.CallInvalidDeleteException)(Sub() inUse.Delete())
+        Dim message As New CallMessage() With {.CallStatusID = status.CallStatusID, .xUsersFromUserID = used.UserID, .xUsersToUserID = used.UserID}
+        message.Update()
+        Assert.Throws(Of CallStatusDataAdapter.CallMessageInvalidDeleteException)(Sub() status.Delete())
 
-        Dim inUse As New CallStatusDataSet()
-        adapter.Fill(inUse, used)
-        inUse.CallStatus(0).Delete()
-        Assert.Throws(Of CallStatusDataAdapter.CallInvalidDeleteException)(Function() adapter.Update(inUse))
-        Dim message As New CallMessageDataSet()
-        Dim row As CallMessageDataSet.CallMessageRow = message.CallMessage.NewCallMessageRow()
-        row.CallStatusID = id
-        row.xUsersFromUserID = calls.Call(0).UserID
-        row.xUsersToUserID = calls.Call(0).UserID
-        message.CallMessage.AddCallMessageRow(row)
-        Call New CallMessageDataAdapter().Update(message)
-        ds.CallStatus(0).Delete()
-        Assert.Throws(Of CallStatusDataAdapter.CallMessageInvalidDeleteException)(Function() adapter.Update(ds))
-
-        message.CallMessage(0).Delete()
-        Call New CallMessageDataAdapter().Update(message)
-        adapter.Update(ds)
-        Assert.Equal(1, adapter.GetRecordCount())
+        message.Delete()
+        status.Delete()
+        Assert.Equal(1, statuses.GetRecordCount())
     End Sub
 
     <Fact>
     Public Sub CallReferralsAreAddedChangedAndDeletedWhileUnused()
-        Dim adapter As ICallReferralDataAdapter = New CallReferralDataAdapter()
-        Dim calls As New CallsDataSet()
-        Dim used As Long = CallsTests.NewCall(calls, "Acme", #3/1/2024#).CallReferralID
-        Call New CallsDataAdapter().Update(calls)
+        Dim used As Calls = CallsTests.NewCall("Acme", #3/1/2024#)
+        used.Update()
+        Dim added As New CallReferral() With {.CallReferralSource = "Radio"}
+        added.Update()
+        Dim one As New CallReferral()
+        one.Fill(added.CallReferralID)
+        one.CallReferralSource = "Local radio"
+        one.Update()
+        Dim referrals As New CallReferralCollection()
+        referrals.Fill()
+        Assert.Equal({"Web", "Local radio"}, referrals.Cast(Of CallReferral)().Select(Function(r) r.CallReferralSource))
+        referrals = New CallReferralCollection()
+        referrals.FillPage(1, 1)
+        Assert.Equal("Local radio", Assert.Single(referrals.Cast(Of CallReferral)()).CallReferralSource)
 
-        Dim ds As New CallReferralDataSet()
-        Dim row As CallReferralDataSet.CallReferralRow = ds.CallReferral.NewCallReferralRow()
-        row.CallReferralSource = "Radio"
-        ds.CallReferral.AddCallReferralRow(row)
-        adapter.Update(ds)
-        Dim one As New CallReferralDataSet()
-        adapter.Fill(one, row.CallReferralID)
-        one.CallReferral(0).CallReferralSource = "Local radio"
-        adapter.Update(one)
-        Dim all As New CallReferralDataSet()
-        adapter.Fill(all)
-        Assert.Equal({"Web", "Local radio"}, all.CallReferral.Rows.Cast(Of CallReferralDataSet.CallReferralRow)().Select(Function(r) r.CallReferralSource))
-
-        Dim inUse As New CallReferralDataSet()
-        adapter.Fill(inUse, used)
-        inUse.CallReferral(0).Delete()
-        Assert.Throws(Of CallReferralDataAdapter.CallInvalidDeleteException)(Function() adapter.Update(inUse))
-        one.CallReferral(0).Delete()
-        adapter.Update(one)
-        Assert.Equal(1, adapter.GetRecordCount())
+        Dim inUse As New CallReferral()
+        inUse.Fill(used.CallReferralID)
+        Assert.Throws(Of CallReferralDataAdapter.CallInvalidDeleteException)(Sub() inUse.Delete())
+        one.Delete()
+        Assert.Equal(1, referrals.GetRecordCount())
     End Sub
 
     <Fact>
     Public Sub CallEnquiryTypesAreAddedChangedAndDeletedWhileUnused()
-        Dim adapter As ICallEnquiryTypeDataAdapter = New CallEnquiryTypeDataAdapter()
-        Dim calls As New CallsDataSet()
-        Dim used As Long = CallsTests.NewCall(calls, "Acme", #3/1/2024#).CallEnquiryTypeID
-        Call New CallsDataAdapter().Update(calls)
+        Dim used As Calls = CallsTests.NewCall("Acme", #3/1/2024#)
+        used.Update()
+        Dim added As New CallEnquiryType() With {.CallEnquiryType = "Support"}
+        added.Update()
+        Dim one As New CallEnquiryType()
+        one.Fill(added.CallEnquiryTypeID)
+        one.CallEnquiryType = "Repairs"
+        one.Update()
+        Dim types As New CallEnquiryTypeCollection()
+        types.FillPage(1, 1)
+        Assert.Equal("Repairs", Assert.Single(types.Cast(Of CallEnquiryType)()).CallEnquiryType)
+        types = New CallEnquiryTypeCollection()
+        types.Fill()
+        Assert.Equal({"Sales", "Repairs"}, types.Cast(Of CallEnquiryType)().Select(Function(t) t.CallEnquiryType))
 
-        Dim ds As New CallEnquiryTypeDataSet()
-        Dim row As CallEnquiryTypeDataSet.CallEnquiryTypeRow = ds.CallEnquiryType.NewCallEnquiryTypeRow()
-        row.CallEnquiryType = "Support"
-        ds.CallEnquiryType.AddCallEnquiryTypeRow(row)
-        adapter.Update(ds)
-        Dim one As New CallEnquiryTypeDataSet()
-        adapter.Fill(one, row.CallEnquiryTypeID)
-        one.CallEnquiryType(0).CallEnquiryType = "Repairs"
-        adapter.Update(one)
-        Dim page As New CallEnquiryTypeDataSet()
-        adapter.FillPage(page, 1, 1)
-        Assert.Equal("Repairs", Assert.Single(page.CallEnquiryType.Rows.Cast(Of CallEnquiryTypeDataSet.CallEnquiryTypeRow)()).CallEnquiryType)
-
-        Dim inUse As New CallEnquiryTypeDataSet()
-        adapter.Fill(inUse, used)
-        inUse.CallEnquiryType(0).Delete()
-        Assert.Throws(Of CallEnquiryTypeDataAdapter.CallInvalidDeleteException)(Function() adapter.Update(inUse))
-        one.CallEnquiryType(0).Delete()
-        adapter.Update(one)
-        Assert.Equal(1, adapter.GetRecordCount())
+        Dim inUse As New CallEnquiryType()
+        inUse.Fill(used.CallEnquiryTypeID)
+        Assert.Throws(Of CallEnquiryTypeDataAdapter.CallInvalidDeleteException)(Sub() inUse.Delete())
+        one.Delete()
+        Assert.Equal(1, types.GetRecordCount())
     End Sub
 End Class

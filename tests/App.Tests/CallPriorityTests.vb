@@ -1,3 +1,5 @@
+Imports PhoneMonitoringBO
+
 Public Class CallPriorityTests
     Inherits DatabaseTest
 
@@ -11,28 +13,35 @@ Public Class CallPriorityTests
         Return row.CallPriorityID
     End Function
 
+    Private Shared Function PriorityNames(fill As Action(Of CallPriorityCollection)) As String()
+        Dim priorities As New CallPriorityCollection()
+        fill(priorities)
+        Return priorities.Cast(Of CallPriority)().Select(Function(p) p.CallPriority).ToArray()
+    End Function
+
     <Fact>
     Public Sub PrioritiesAreAddedFilledCountedChangedAndDeleted()
-        Dim id As Long = AddPriority("High")
-        AddPriority("Low")
-        Assert.True(id > 0)
+        Dim high As New CallPriority() With {.CallPriority = "High"}
+        high.Update()
+        Call New CallPriority() With {.CallPriority = "Low"}.Update()
+        Assert.True(high.CallPriorityID > 0)
 
-        Dim ds As New CallPriorityDataSet()
-        Dim adapter As New CallPriorityDataAdapter()
-        adapter.Fill(ds, id)
-        Assert.Equal("High", ds.CallPriority(0).CallPriority)
-        Assert.Equal(2, adapter.GetRecordCount())
+        Dim one As New CallPriority()
+        one.Fill(high.CallPriorityID)
+        Assert.Equal("High", one.CallPriority)
+        Dim priorities As New CallPriorityCollection()
+        Assert.Equal(2, priorities.GetRecordCount())
+        Assert.Equal({"High", "Low"}, PriorityNames(Sub(p) p.Fill()))
 
-        ds.CallPriority(0).CallPriority = "Urgent"
-        adapter.Update(ds)
-        Dim reread As New CallPriorityDataSet()
-        adapter.Fill(reread, id)
-        Assert.Equal("Urgent", reread.CallPriority(0).CallPriority)
+        one.CallPriority = "Urgent"
+        one.Update()
+        Dim reread As New CallPriority()
+        reread.Fill(high.CallPriorityID)
+        Assert.Equal("Urgent", reread.CallPriority)
 
-        reread.CallPriority(0).Delete()
-        adapter.Update(reread)
-        Assert.Equal(1, adapter.GetRecordCount())
-        Assert.False(adapter.FillByCallPriorityID(New CallPriorityDataSet(), id))
+        reread.Delete()
+        Assert.Equal(1, priorities.GetRecordCount())
+        Assert.Throws(Of CallPriorityDataAdapter.CallPriorityNotFoundException)(Sub() reread.Fill(high.CallPriorityID))
     End Sub
 
     <Fact>
@@ -40,42 +49,34 @@ Public Class CallPriorityTests
         For Each name As String In {"A", "B", "C", "D", "E"}
             AddPriority(name)
         Next
-        Dim ds As New CallPriorityDataSet()
-        Call New CallPriorityDataAdapter().FillPage(ds, 1, 3)
-        Assert.Equal({"B", "C", "D"}, ds.CallPriority.Rows.Cast(Of CallPriorityDataSet.CallPriorityRow).Select(Function(r) r.CallPriority))
-        Dim first As New CallPriorityDataSet()
-        Call New CallPriorityDataAdapter().FillPage(first, 0, 2)
-        Assert.Equal(2, first.CallPriority.Count)
+        Assert.Equal({"B", "C", "D"}, PriorityNames(Sub(p) p.FillPage(1, 3)))
+        Assert.Equal({"A", "B"}, PriorityNames(Sub(p) p.FillPage(0, 2)))
     End Sub
 
     <Fact>
     Public Sub AStaleRowIsRefused()
         Dim id As Long = AddPriority("High")
-        Dim adapter As New CallPriorityDataAdapter()
-        Dim stale As New CallPriorityDataSet()
-        adapter.Fill(stale, id)
-        Dim fresh As New CallPriorityDataSet()
-        adapter.Fill(fresh, id)
-        fresh.CallPriority(0).CallPriority = "Urgent"
-        adapter.Update(fresh)
+        Dim stale As New CallPriority(), fresh As New CallPriority()
+        stale.Fill(id)
+        fresh.Fill(id)
+        fresh.CallPriority = "Urgent"
+        fresh.Update()
 
-        stale.CallPriority(0).CallPriority = "Low"
-        Assert.Throws(Of CallPriorityDataAdapter.CallPriorityDataChangedException)(Function() adapter.Update(stale))
-        Dim reread As New CallPriorityDataSet()
-        adapter.Fill(reread, id)
-        Assert.Equal("Urgent", reread.CallPriority(0).CallPriority)
+        stale.CallPriority = "Low"
+        Assert.Throws(Of CallPriorityDataAdapter.CallPriorityDataChangedException)(Sub() stale.Update())
+        Dim reread As New CallPriority()
+        reread.Fill(id)
+        Assert.Equal("Urgent", reread.CallPriority)
     End Sub
 
     <Fact>
     Public Sub APriorityThatACallUsesCannotBeDeleted()
         Dim id As Long = AddPriority("High")
         Execute("INSERT INTO [Call] (CallDate, CallPriorityID) VALUES ('2026-01-05 10:00:00', " & id & ")")
-        Dim ds As New CallPriorityDataSet()
-        Dim adapter As New CallPriorityDataAdapter()
-        adapter.Fill(ds, id)
-        ds.CallPriority(0).Delete()
-        Assert.Throws(Of CallPriorityDataAdapter.CallInvalidDeleteException)(Function() adapter.Update(ds))
-        Assert.Equal(1, adapter.GetRecordCount())
+        Dim used As New CallPriority()
+        used.Fill(id)
+        Assert.Throws(Of CallPriorityDataAdapter.CallInvalidDeleteException)(Sub() used.Delete())
+        Assert.Equal(1, New CallPriorityCollection().GetRecordCount())
     End Sub
 
     <Fact>

@@ -1,3 +1,5 @@
+Imports PhoneMonitoringBO
+
 Public Class CallSearchProcedureTests
     Inherits DatabaseTest
 
@@ -12,21 +14,17 @@ Public Class CallSearchProcedureTests
         Execute("INSERT INTO [Call] (CallDate, CallEnquiry, CallPriorityID) VALUES ('2026-03-02 09:00:00', 'Quote', " & priority & ")")
         Execute("INSERT INTO [Call] (CallDate, CallEnquiry) VALUES ('2026-05-01 09:00:00', 'Later')")
 
-        Dim adapter As IvwCallDataAdapter = New vwCallDataAdapter()
-        Dim ds As New vwCallDataSet()
-        adapter.Fill(ds, #3/1/2026#, #3/31/2026#, True, 0, 0, 0, priority, 0, 0, 0)
-        Assert.Equal(2, ds.vwCall.Count)
-        Assert.Equal("Quote", ds.vwCall(0).Enquiry)
-        Assert.Equal("Acme", ds.vwCall(1).Customer)
-        Assert.Equal("High", ds.vwCall(1).Priority)
-        Assert.Equal("ann", ds.vwCall(1).LoggedByUserName)
-        Assert.Equal(2, adapter.GetRecordCount(#3/1/2026#, #3/31/2026#, True, 0, 0, 0, 0, 0, 0, 0))
-        Assert.Equal(3, adapter.GetRecordCount(Date.MinValue, Date.MinValue, False, 0, 0, 0, 0, 0, 0, 0))
-        Assert.Equal(1, adapter.GetRecordCount(Date.MinValue, Date.MinValue, False, company, 0, 0, 0, 0, 0, 0))
+        Dim found As New vwCallCollection()
+        found.Fill(#3/1/2026#, #3/31/2026#, True, 0, 0, 0, priority, 0, 0, 0)
+        Assert.Equal(2, found.Count)
+        Assert.Equal("Quote", found(0).Enquiry)
+        Assert.Equal(("Acme", "High", "ann"), (found(1).Customer, found(1).Priority, found(1).LoggedByUserName))
+        Assert.Equal(2, found.GetRecordCount(#3/1/2026#, #3/31/2026#, True, 0, 0, 0, 0, 0, 0, 0))
+        Assert.Equal(3, found.GetRecordCount(Date.MinValue, Date.MinValue, False, 0, 0, 0, 0, 0, 0, 0))
+        Assert.Equal(1, found.GetRecordCount(Date.MinValue, Date.MinValue, False, company, 0, 0, 0, 0, 0, 0))
 
-        Dim page As New vwCallDataSet()
-        adapter.FillPage(page, Date.MinValue, Date.MinValue, False, 0, 0, 0, 0, 0, 0, 0, 1, 1)
-        Assert.Equal("Quote", page.vwCall(0).Enquiry)
-        Assert.Equal(1, page.vwCall.Count)
+        Dim page As New vwCallCollection()
+        page.FillPage(Date.MinValue, Date.MinValue, False, 0, 0, 0, 0, 0, 0, 0, 1, 1)
+        Assert.Equal("Quote", Assert.Single(page.Cast(Of vwCall)()).Enquiry)
     End Sub
 End Class

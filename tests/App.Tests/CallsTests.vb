@@ -1,295 +1,228 @@
+Imports PhoneMonitoringBO
+
 Public Class CallsTests
     Inherits DatabaseTest
 
-    ''' <summary>
-    ''' Runs one statement on the database (built from Schema.sql if new) and returns the key it
-    ''' inserted; for the xUsers, xCompanies and xContacts rows, which have no adapter yet.
-    ''' </summary>
-    Friend Shared Function Sql(text As String) As Long
-        Using connection As IDbConnection = Deklarit.Data.DataStore.OpenConnection(Configuration.ConnectionString)
-            Using command As IDbCommand = connection.CreateCommand()
-                command.CommandText = text & "; SELECT last_insert_rowid()"
-                Return CLng(command.ExecuteScalar())
-            End Using
-        End Using
-    End Function
-
     Friend Shared Function AddUser(name As String) As Long
-        Return Sql("INSERT INTO xUsers (UserName, UserIsActive) VALUES ('" & name & "', 1)")
+        Return Execute("INSERT INTO xUsers (UserName, UserIsActive) VALUES ('" & name & "', 1)")
     End Function
 
     Friend Shared Function AddStatus(name As String) As Long
-        Dim ds As New CallStatusDataSet()
-        Dim row As CallStatusDataSet.CallStatusRow = ds.CallStatus.NewCallStatusRow()
-        row.CallStatus = name
-        ds.CallStatus.AddCallStatusRow(row)
-        Call New CallStatusDataAdapter().Update(ds)
-        Return row.CallStatusID
+        Dim status As New CallStatus() With {.CallStatus = name}
+        status.Update()
+        Return status.CallStatusID
     End Function
 
     ''' <summary>
-    ''' A call referred to one new user and logged by another, for a new contact of a new company
-    ''' (with a trade-as) and with a new priority, status, referral and enquiry type each.
+    ''' A call, not yet saved, referred to one new user and logged by another, for a new contact of a
+    ''' new company (with a trade-as) and with a new priority, status, referral and enquiry type each.
     ''' </summary>
-    Friend Shared Function NewCall(ds As CallsDataSet, companyName As String, callDate As Date) As CallsDataSet.CallRow
-        Dim companyID As Long = Sql("INSERT INTO xCompanies (CompanyName) VALUES ('" & companyName & "')")
-        Dim tradeAs As New CompanyTradeAsDataSet()
-        Dim tradeAsRow As CompanyTradeAsDataSet.CompanyTradeAsRow = tradeAs.CompanyTradeAs.NewCompanyTradeAsRow()
-        tradeAsRow.CompanyID = companyID
-        tradeAsRow.TradeAsID = 1
-        tradeAs.CompanyTradeAs.AddCompanyTradeAsRow(tradeAsRow)
-        Call New CompanyTradeAsDataAdapter().Update(tradeAs)
-        Dim priority As New CallPriorityDataSet()
-        Dim priorityRow As CallPriorityDataSet.CallPriorityRow = priority.CallPriority.NewCallPriorityRow()
-        priorityRow.CallPriority = "High"
-        priority.CallPriority.AddCallPriorityRow(priorityRow)
-        Call New CallPriorityDataAdapter().Update(priority)
-        Dim referral As New CallReferralDataSet()
-        Dim referralRow As CallReferralDataSet.CallReferralRow = referral.CallReferral.NewCallReferralRow()
-        referralRow.CallReferralSource = "Web"
-        referral.CallReferral.AddCallReferralRow(referralRow)
-        Call New CallReferralDataAdapter().Update(referral)
-        Dim enquiry As New CallEnquiryTypeDataSet()
-        Dim enquiryRow As CallEnquiryTypeDataSet.CallEnquiryTypeRow = enquiry.CallEnquiryType.NewCallEnquiryTypeRow()
-        enquiryRow.CallEnquiryType = "Sales"
-        enquiry.CallEnquiryType.AddCallEnquiryTypeRow(enquiryRow)
-        Call New CallEnquiryTypeDataAdapter().Update(enquiry)
-
-        Dim row As CallsDataSet.CallRow = ds.Call.NewCallRow()
-        row.CallDate = callDate
-        row.CallEnquiry = "Price list"
-        row.CallNotes = "Asked for a call back"
-        row.CustomerID = 7
-        row.CallCompletedDate = Date.MinValue
-        row.CallPendingDate = Date.MinValue
-        row.CallFollowupDate = Date.MinValue
-        row.CallContactPhone = "555 0100"
-        row.CallContactFax = ""
-        row.CallContactMobile = ""
-        row.CallContactEmail = "jo@example.com"
-        row.CallReferralID = referralRow.CallReferralID
-        row.CallPriorityID = priorityRow.CallPriorityID
-        row.CallStatusID = AddStatus("Open")
-        row.UserID = AddUser("Referred " & companyName)
-        row.xUserLoggedByUserID = AddUser("Logger " & companyName)
-        row.ContactID = Sql("INSERT INTO xContacts (ContactFirstName, CompanyID) VALUES ('Jo', " & companyID & ")")
-        row.CompanyTradeAsID = tradeAsRow.CompanyTradeAsID
-        row.CallEnquiryTypeID = enquiryRow.CallEnquiryTypeID
-        ds.Call.AddCallRow(row)
-        Return row
+    Friend Shared Function NewCall(companyName As String, callDate As Date) As Calls
+        Dim companyID As Long = Execute("INSERT INTO xCompanies (CompanyName) VALUES ('" & companyName & "')")
+        Dim tradeAs As New CompanyTradeAs() With {.CompanyID = companyID, .TradeAsID = 1}
+        tradeAs.Update()
+        Dim priority As New CallPriority() With {.CallPriority = "High"}
+        priority.Update()
+        Dim referral As New CallReferral() With {.CallReferralSource = "Web"}
+        referral.Update()
+        Dim enquiry As New CallEnquiryType() With {.CallEnquiryType = "Sales"}
+        enquiry.Update()
+        Return New Calls() With {
+            .CallDate = callDate, .CallEnquiry = "Price list", .CallNotes = "Asked for a call back", .CustomerID = 7,
+            .CallCompletedDate = Date.MinValue, .CallPendingDate = Date.MinValue, .CallFollowupDate = Date.MinValue,
+            .CallContactPhone = "555 0100", .CallContactFax = "", .CallContactMobile = "", .CallContactEmail = "jo@example.com",
+            .CallReferralID = referral.CallReferralID, .CallPriorityID = priority.CallPriorityID, .CallStatusID = AddStatus("Open"),
+            .UserID = AddUser("Referred " & companyName), .xUserLoggedByUserID = AddUser("Logger " & companyName),
+            .ContactID = Execute("INSERT INTO xContacts (ContactFirstName, CompanyID) VALUES ('Jo', " & companyID & ")"),
+            .CompanyTradeAsID = tradeAs.CompanyTradeAsID, .CallEnquiryTypeID = enquiry.CallEnquiryTypeID}
     End Function
 
     ''' <summary>
-    ''' Another call with the same values and references as the given one.
+    ''' Another call, not yet saved, with the same values and references as the given one.
     ''' </summary>
-    Friend Shared Function CopyCall(ds As CallsDataSet, source As CallsDataSet.CallRow) As CallsDataSet.CallRow
-        Dim row As CallsDataSet.CallRow = ds.Call.NewCallRow()
-        Dim values As Object() = source.ItemArray
+    Friend Shared Function CopyCall(source As Calls) As Calls
+        Dim copy As New Calls()
+        Dim values As Object() = source.CallRow.ItemArray
         values(0) = Nothing
-        row.ItemArray = values
-        ds.Call.AddCallRow(row)
-        Return row
+        copy.CallRow.ItemArray = values
+        Return copy
+    End Function
+
+    Private Shared Function CallIDs(fill As Action(Of CallsCollection)) As Long()
+        Dim calls As New CallsCollection()
+        fill(calls)
+        Return calls.Cast(Of Calls)().Select(Function(c) c.callID).ToArray()
     End Function
 
     <Fact>
     Public Sub CallsAreLoggedFilledPagedCountedChangedAndDeleted()
-        Dim adapter As ICallsDataAdapter = New CallsDataAdapter()
-        Dim ds As New CallsDataSet()
-        Dim first As CallsDataSet.CallRow = NewCall(ds, "Acme", #3/1/2024 9:30:00 AM#)
-        adapter.Update(ds)
-        Dim second As CallsDataSet.CallRow = CopyCall(ds, first)
+        Dim first As Calls = NewCall("Acme", #3/1/2024 9:30:00 AM#)
+        first.Update()
+        Dim second As Calls = CopyCall(first)
         second.CallEnquiry = "Second call"
-        adapter.Update(ds)
+        second.Update()
         Assert.True(first.callID > 0 AndAlso second.callID > first.callID)
 
-        Dim one As New CallsDataSet()
-        adapter.Fill(one, first.callID)
-        Assert.Equal(#3/1/2024 9:30:00 AM#, one.Call(0).CallDate)
-        Assert.Equal("Price list", one.Call(0).CallEnquiry)
-        Assert.Equal("Logger Acme", one.Call(0).xUserLoggedByUserName)
-        Assert.Equal(first.ContactID, one.Call(0).ContactID)
-        Assert.Equal(2, adapter.GetRecordCount())
+        Dim one As New Calls()
+        one.Fill(first.callID)
+        Assert.Equal((#3/1/2024 9:30:00 AM#, "Price list", "Logger Acme", first.ContactID), (one.CallDate, one.CallEnquiry, one.xUserLoggedByUserName, one.ContactID))
+        Dim calls As New CallsCollection()
+        Assert.Equal(2, calls.GetRecordCount())
+        Assert.Equal({first.callID, second.callID}, CallIDs(Sub(c) c.Fill()))
 
-        ' Every foreign key counts both calls and pages to the second one.
-        Dim keys As New Dictionary(Of Func(Of Integer), Action(Of CallsDataSet)) From {
-            {Function() adapter.GetRecordCountByCallStatusID(first.CallStatusID), Sub(page) adapter.FillPageByCallStatusID(page, first.CallStatusID, 1, 1)},
-            {Function() adapter.GetRecordCountByCallPriorityID(first.CallPriorityID), Sub(page) adapter.FillPageByCallPriorityID(page, first.CallPriorityID, 1, 1)},
-            {Function() adapter.GetRecordCountByCallReferralID(first.CallReferralID), Sub(page) adapter.FillPageByCallReferralID(page, first.CallReferralID, 1, 1)},
-            {Function() adapter.GetRecordCountByCallEnquiryTypeID(first.CallEnquiryTypeID), Sub(page) adapter.FillPageByCallEnquiryTypeID(page, first.CallEnquiryTypeID, 1, 1)},
-            {Function() adapter.GetRecordCountByUserID(first.UserID), Sub(page) adapter.FillPageByUserID(page, first.UserID, 1, 1)},
-            {Function() adapter.GetRecordCountByxUserLoggedByUserID(first.xUserLoggedByUserID), Sub(page) adapter.FillPageByxUserLoggedByUserID(page, first.xUserLoggedByUserID, 1, 1)},
-            {Function() adapter.GetRecordCountByContactID(first.ContactID), Sub(page) adapter.FillPageByContactID(page, first.ContactID, 1, 1)},
-            {Function() adapter.GetRecordCountByCompanyTradeAsID(first.CompanyTradeAsID), Sub(page) adapter.FillPageByCompanyTradeAsID(page, first.CompanyTradeAsID, 1, 1)}}
+        ' Every foreign key counts and fills both calls, and its second page holds the second one.
+        Dim keys As (Count As Func(Of Integer), Fill As Action(Of CallsCollection), Page As Action(Of CallsCollection))() = {
+            (Function() calls.GetRecordCountByCallStatusID(first.CallStatusID), Sub(c) c.FillByCallStatusID(first.CallStatusID), Sub(c) c.FillPageByCallStatusID(first.CallStatusID, 1, 1)),
+            (Function() calls.GetRecordCountByCallPriorityID(first.CallPriorityID), Sub(c) c.FillByCallPriorityID(first.CallPriorityID), Sub(c) c.FillPageByCallPriorityID(first.CallPriorityID, 1, 1)),
+            (Function() calls.GetRecordCountByCallReferralID(first.CallReferralID), Sub(c) c.FillByCallReferralID(first.CallReferralID), Sub(c) c.FillPageByCallReferralID(first.CallReferralID, 1, 1)),
+            (Function() calls.GetRecordCountByCallEnquiryTypeID(first.CallEnquiryTypeID), Sub(c) c.FillByCallEnquiryTypeID(first.CallEnquiryTypeID), Sub(c) c.FillPageByCallEnquiryTypeID(first.CallEnquiryTypeID, 1, 1)),
+            (Function() calls.GetRecordCountByUserID(first.UserID), Sub(c) c.FillByUserID(first.UserID), Sub(c) c.FillPageByUserID(first.UserID, 1, 1)),
+            (Function() calls.GetRecordCountByxUserLoggedByUserID(first.xUserLoggedByUserID), Sub(c) c.FillByxUserLoggedByUserID(first.xUserLoggedByUserID), Sub(c) c.FillPageByxUserLoggedByUserID(first.xUserLoggedByUserID, 1, 1)),
+            (Function() calls.GetRecordCountByContactID(first.ContactID), Sub(c) c.FillByContactID(first.ContactID), Sub(c) c.FillPageByContactID(first.ContactID, 1, 1)),
+            (Function() calls.GetRecordCountByCompanyTradeAsID(first.CompanyTradeAsID), Sub(c) c.FillByCompanyTradeAsID(first.CompanyTradeAsID), Sub(c) c.FillPageByCompanyTradeAsID(first.CompanyTradeAsID, 1, 1))}
         For Each key In keys
-            Assert.Equal(2, key.Key.Invoke())
-            Dim page As New CallsDataSet()
-            key.Value.Invoke(page)
-            Assert.Equal(second.callID, Assert.Single(page.Call.Rows.Cast(Of CallsDataSet.CallRow)()).callID)
+            Assert.Equal(2, key.Count())
+            Assert.Equal({first.callID, second.callID}, CallIDs(key.Fill))
+            Assert.Equal({second.callID}, CallIDs(key.Page))
         Next
-        Dim byStatus As New CallsDataSet()
-        adapter.FillByCallStatusID(byStatus, first.CallStatusID)
-        Assert.Equal(2, byStatus.Call.Count)
 
-        one.Call(0).CallEnquiry = "Price list and brochure"
-        one.Call(0).CallCompletedDate = #3/2/2024 4:00:00 PM#
-        adapter.Update(one)
-        Dim reread As New CallsDataSet()
-        adapter.Fill(reread, first.callID)
-        Assert.Equal("Price list and brochure", reread.Call(0).CallEnquiry)
-        Assert.Equal(#3/2/2024 4:00:00 PM#, reread.Call(0).CallCompletedDate)
+        one.CallEnquiry = "Price list and brochure"
+        one.CallCompletedDate = #3/2/2024 4:00:00 PM#
+        one.Update()
+        Dim reread As New Calls()
+        reread.Fill(first.callID)
+        Assert.Equal(("Price list and brochure", #3/2/2024 4:00:00 PM#), (reread.CallEnquiry, reread.CallCompletedDate))
 
-        reread.Call(0).Delete()
-        adapter.Update(reread)
-        Assert.Equal(1, adapter.GetRecordCount())
-        Assert.False(adapter.FillBycallID(New CallsDataSet(), first.callID))
-        Assert.Throws(Of CallsDataAdapter.CallNotFoundException)(Function() adapter.Fill(New CallsDataSet(), first.callID))
+        reread.Delete()
+        Assert.Equal(1, calls.GetRecordCount())
+        Assert.Throws(Of CallsDataAdapter.CallNotFoundException)(Sub() reread.Fill(first.callID))
     End Sub
 
     <Fact>
     Public Sub CallsWithAMissingReferenceAreRefused()
-        Dim adapter As New CallsDataAdapter()
-        Dim ds As New CallsDataSet()
-        Dim row As CallsDataSet.CallRow = NewCall(ds, "Acme", #3/1/2024#)
-        row.CallStatusID = 999
-        Assert.Throws(Of CallsDataAdapter.CallStatusForeignKeyNotFoundException)(Function() adapter.Update(ds))
-        ds = New CallsDataSet()
-        row = NewCall(ds, "Beta", #3/1/2024#)
-        row.xUserLoggedByUserID = 999
-        Assert.Throws(Of CallsDataAdapter.xUsersForeignKeyNotFoundException)(Function() adapter.Update(ds))
-        Assert.Equal(0, adapter.GetRecordCount())
+        Dim unknownStatus As Calls = NewCall("Acme", #3/1/2024#)
+        unknownStatus.CallStatusID = 999
+        Assert.Throws(Of CallsDataAdapter.CallStatusForeignKeyNotFoundException)(Sub() unknownStatus.Update())
+        Dim unknownLogger As Calls = NewCall("Beta", #3/1/2024#)
+        unknownLogger.xUserLoggedByUserID = 999
+        Assert.Throws(Of CallsDataAdapter.xUsersForeignKeyNotFoundException)(Sub() unknownLogger.Update())
+        Assert.Equal(0, New CallsCollection().GetRecordCount())
     End Sub
 
     <Fact>
     Public Sub CallChangedSinceItWasReadIsNotOverwrittenOrDeleted()
-        Dim adapter As New CallsDataAdapter()
-        Dim ds As New CallsDataSet()
-        NewCall(ds, "Acme", #3/1/2024#)
-        adapter.Update(ds)
-        Dim id As Long = ds.Call(0).callID
-        Dim stale As New CallsDataSet()
-        adapter.Fill(stale, id)
-        Dim other As New CallsDataSet()
-        adapter.Fill(other, id)
-        other.Call(0).CallNotes = "Called back"
-        adapter.Update(other)
+        Dim saved As Calls = NewCall("Acme", #3/1/2024#)
+        saved.Update()
+        Dim stale As New Calls(), other As New Calls()
+        stale.Fill(saved.callID)
+        other.Fill(saved.callID)
+        other.CallNotes = "Called back"
+        other.Update()
 
-        stale.Call(0).CallNotes = "No answer"
-        Assert.Throws(Of CallsDataAdapter.CallDataChangedException)(Function() adapter.Update(stale))
-        stale.Call(0).Delete()
-        Assert.Throws(Of CallsDataAdapter.CallDataChangedException)(Function() adapter.Update(stale))
-        Assert.Equal(1, adapter.GetRecordCount())
+        stale.CallNotes = "No answer"
+        Assert.Throws(Of CallsDataAdapter.CallDataChangedException)(Sub() stale.Update())
+        Assert.Throws(Of CallsDataAdapter.CallDataChangedException)(Sub() stale.Delete())
+        Assert.Equal(1, New CallsCollection().GetRecordCount())
     End Sub
 
     <Fact>
     Public Sub CallPagesCoverEveryCountedCall()
-        Dim adapter As New CallsDataAdapter()
-        Dim ds As New CallsDataSet()
-        NewCall(ds, "Acme", #3/1/2024#)
-        NewCall(ds, "Beta", #3/2/2024#)
-        adapter.Update(ds)
+        Dim acme As Calls = NewCall("Acme", #3/1/2024#), beta As Calls = NewCall("Beta", #3/2/2024#)
+        acme.Update()
+        beta.Update()
         ' A call without a logging user is counted, and loaded as well.
-        Dim unlogged As Long = Sql("INSERT INTO [Call] (CallDate, CallEnquiry) VALUES ('2024-03-03 00:00:00', 'Walk-in')")
-        Assert.Equal(3, adapter.GetRecordCount())
+        Dim unlogged As Long = Execute("INSERT INTO [Call] (CallDate, CallEnquiry) VALUES ('2024-03-03 00:00:00', 'Walk-in')")
+        Assert.Equal(3, New CallsCollection().GetRecordCount())
 
-        Dim page As New CallsDataSet()
-        adapter.FillPage(page, 0, 2)
-        Assert.Equal({ds.Call(0).callID, ds.Call(1).callID}, page.Call.Rows.Cast(Of CallsDataSet.CallRow)().Select(Function(r) r.callID))
-        page = New CallsDataSet()
-        adapter.FillPage(page, 1, 1)
-        Assert.Equal(ds.Call(1).callID, Assert.Single(page.Call.Rows.Cast(Of CallsDataSet.CallRow)()).callID)
-        page = New CallsDataSet()
-        adapter.FillPage(page, 2, 5)
-        Assert.Equal("Walk-in", Assert.Single(page.Call.Rows.Cast(Of CallsDataSet.CallRow)()).CallEnquiry)
-        Assert.Equal("", page.Call(0).xUserLoggedByUserName)
-        Assert.True(adapter.FillBycallID(New CallsDataSet(), unlogged))
+        Assert.Equal({acme.callID, beta.callID}, CallIDs(Sub(c) c.FillPage(0, 2)))
+        Assert.Equal({beta.callID}, CallIDs(Sub(c) c.FillPage(1, 1)))
+        Dim last As New CallsCollection()
+        last.FillPage(2, 5)
+        Assert.Equal(("Walk-in", ""), (Assert.Single(last.Cast(Of Calls)()).CallEnquiry, last(0).xUserLoggedByUserName))
+        Dim walkIn As New Calls()
+        walkIn.Fill(unlogged)
+        Assert.Equal("Walk-in", walkIn.CallEnquiry)
     End Sub
+
+    Private Shared Function Titles(fill As Action(Of CallMessageCollection)) As String()
+        Dim messages As New CallMessageCollection()
+        fill(messages)
+        Return messages.Cast(Of CallMessage)().Select(Function(m) m.CallMessageTitle).ToArray()
+    End Function
 
     <Fact>
     Public Sub MessagesBetweenUsersAreSentFilledPagedChangedAndDeleted()
         Dim ann As Long = AddUser("Ann"), bob As Long = AddUser("Bob")
         Dim open As Long = AddStatus("Open"), closed As Long = AddStatus("Closed")
-        Dim adapter As ICallMessageDataAdapter = New CallMessageDataAdapter()
-        Dim ds As New CallMessageDataSet()
+        Dim sent As New List(Of Long)
         For Each message In {(ann, bob, open, "Call Acme"), (bob, ann, open, "Done"), (ann, bob, closed, "Old")}
-            Dim row As CallMessageDataSet.CallMessageRow = ds.CallMessage.NewCallMessageRow()
-            row.CallMessageDate = #3/1/2024 10:00:00 AM#
-            row.xUsersFromUserID = message.Item1
-            row.xUsersToUserID = message.Item2
-            row.CallStatusID = message.Item3
-            row.CallMessageTitle = message.Item4
-            row.CallMessage = "About the order"
-            ds.CallMessage.AddCallMessageRow(row)
+            Dim saved As New CallMessage() With {.CallMessageDate = #3/1/2024 10:00:00 AM#, .xUsersFromUserID = message.Item1,
+                .xUsersToUserID = message.Item2, .CallStatusID = message.Item3, .CallMessageTitle = message.Item4, .CallMessage = "About the order"}
+            saved.Update()
+            sent.Add(saved.CallMessageID)
         Next
-        adapter.Update(ds)
-        Dim id As Long = ds.CallMessage(0).CallMessageID
-        Assert.True(id > 0)
+        Assert.True(sent(0) > 0)
 
-        Dim one As New CallMessageDataSet()
-        adapter.Fill(one, id)
-        Assert.Equal("Call Acme", one.CallMessage(0).CallMessageTitle)
-        Assert.Equal(bob, one.CallMessage(0).xUsersToUserID)
-        Assert.Equal(2, adapter.GetRecordCountByCallStatusID(open))
-        Assert.Equal(2, adapter.GetRecordCountByxUsersFromUserID(ann))
-        Assert.Equal(1, adapter.GetRecordCountByxUsersToUserID(ann))
-        Dim page As New CallMessageDataSet()
-        adapter.FillPageByCallStatusID(page, open, 1, 1)
-        Assert.Equal("Done", Assert.Single(page.CallMessage.Rows.Cast(Of CallMessageDataSet.CallMessageRow)()).CallMessageTitle)
-        page = New CallMessageDataSet()
-        adapter.FillPageByxUsersFromUserID(page, ann, 1, 1)
-        Assert.Equal("Old", Assert.Single(page.CallMessage.Rows.Cast(Of CallMessageDataSet.CallMessageRow)()).CallMessageTitle)
-        page = New CallMessageDataSet()
-        adapter.FillPageByxUsersToUserID(page, bob, 0, 1)
-        Assert.Equal("Call Acme", Assert.Single(page.CallMessage.Rows.Cast(Of CallMessageDataSet.CallMessageRow)()).CallMessageTitle)
+        Dim one As New CallMessage()
+        one.Fill(sent(0))
+        Assert.Equal(("Call Acme", bob), (one.CallMessageTitle, one.xUsersToUserID))
+        Dim messages As New CallMessageCollection()
+        Assert.Equal((3, 2, 2, 1), (messages.GetRecordCount(), messages.GetRecordCountByCallStatusID(open),
+                                    messages.GetRecordCountByxUsersFromUserID(ann), messages.GetRecordCountByxUsersToUserID(ann)))
+        Assert.Equal({"Call Acme", "Done", "Old"}, Titles(Sub(m) m.Fill()))
+        Assert.Equal({"Done"}, Titles(Sub(m) m.FillPage(1, 1)))
+        Assert.Equal({"Call Acme", "Done"}, Titles(Sub(m) m.FillByCallStatusID(open)))
+        Assert.Equal({"Done"}, Titles(Sub(m) m.FillPageByCallStatusID(open, 1, 1)))
+        Assert.Equal({"Call Acme", "Old"}, Titles(Sub(m) m.FillByxUsersFromUserID(ann)))
+        Assert.Equal({"Old"}, Titles(Sub(m) m.FillPageByxUsersFromUserID(ann, 1, 1)))
+        Assert.Equal({"Done"}, Titles(Sub(m) m.FillByxUsersToUserID(ann)))
+        Assert.Equal({"Call Acme"}, Titles(Sub(m) m.FillPageByxUsersToUserID(bob, 0, 1)))
 
-        one.CallMessage(0).CallStatusID = closed
-        adapter.Update(one)
-        Assert.Equal(2, adapter.GetRecordCountByCallStatusID(closed))
-        one.CallMessage(0).xUsersToUserID = 999
-        Assert.Throws(Of CallMessageDataAdapter.xUsersForeignKeyNotFoundException)(Function() adapter.Update(one))
-        one.RejectChanges()
-        one.CallMessage(0).Delete()
-        adapter.Update(one)
-        Assert.Equal(2, adapter.GetRecordCount())
-        Assert.False(adapter.FillByCallMessageID(New CallMessageDataSet(), id))
+        one.CallStatusID = closed
+        one.Update()
+        Assert.Equal(2, messages.GetRecordCountByCallStatusID(closed))
+        one.xUsersToUserID = 999
+        Assert.Throws(Of CallMessageDataAdapter.xUsersForeignKeyNotFoundException)(Sub() one.Update())
+        one.xUsersToUserID = bob
+        one.Delete()
+        Assert.Equal(2, messages.GetRecordCount())
+        Assert.Throws(Of CallMessageDataAdapter.CallMessageNotFoundException)(Sub() one.Fill(sent(0)))
 
-        Dim stray As CallMessageDataSet.CallMessageRow = one.CallMessage.NewCallMessageRow()
-        stray.CallStatusID = open
-        stray.xUsersFromUserID = ann
-        stray.xUsersToUserID = 999
-        one.CallMessage.AddCallMessageRow(stray)
-        Assert.Throws(Of CallMessageDataAdapter.xUsersForeignKeyNotFoundException)(Function() adapter.Update(one))
+        Dim stray As New CallMessage() With {.CallStatusID = open, .xUsersFromUserID = ann, .xUsersToUserID = 999}
+        Assert.Throws(Of CallMessageDataAdapter.xUsersForeignKeyNotFoundException)(Sub() stray.Update())
     End Sub
+
+    Private Shared Function Emails(fill As Action(Of UserInfoCollection)) As String()
+        Dim infos As New UserInfoCollection()
+        fill(infos)
+        Return infos.Cast(Of UserInfo)().Select(Function(i) i.UserInfoEmail).ToArray()
+    End Function
 
     <Fact>
     Public Sub UserInfoIsKeptForAUser()
         Dim ann As Long = AddUser("Ann"), bob As Long = AddUser("Bob")
-        Dim adapter As IUserInfoDataAdapter = New UserInfoDataAdapter()
-        Dim ds As New UserInfoDataSet()
-        Dim row As UserInfoDataSet.UserInfoRow = ds.UserInfo.NewUserInfoRow()
-        row.UserID = ann
-        row.UserInfoFirstName = "Ann"
-        row.UserInfoLastName = "Lee"
-        row.UserInfoEmail = "ann@example.com"
-        row.UserInfoIsSendNotification = True
-        row.UserInfoEnableDesktopAlert = False
-        ds.UserInfo.AddUserInfoRow(row)
-        adapter.Update(ds)
-        Assert.True(row.UserInfoID > 0)
+        Dim info As New UserInfo() With {.UserID = ann, .UserInfoFirstName = "Ann", .UserInfoLastName = "Lee",
+            .UserInfoEmail = "ann@example.com", .UserInfoIsSendNotification = True, .UserInfoEnableDesktopAlert = False}
+        info.Update()
+        Assert.True(info.UserInfoID > 0)
+        Dim other As New UserInfo() With {.UserID = bob, .UserInfoEmail = "bob@example.com"}
+        other.Update()
 
-        Dim mine As New UserInfoDataSet()
-        adapter.FillByUserID(mine, ann)
-        Assert.Equal("ann@example.com", mine.UserInfo(0).UserInfoEmail)
-        Assert.True(mine.UserInfo(0).UserInfoIsSendNotification)
-        Assert.Equal(0, adapter.GetRecordCountByUserID(bob))
+        Dim infos As New UserInfoCollection()
+        Assert.Equal((2, 1), (infos.GetRecordCount(), infos.GetRecordCountByUserID(ann)))
+        infos.FillByUserID(ann)
+        Assert.Equal(("ann@example.com", True), (Assert.Single(infos.Cast(Of UserInfo)()).UserInfoEmail, infos.Item(0).UserInfoIsSendNotification))
+        Assert.Equal({"bob@example.com"}, Emails(Sub(i) i.FillPageByUserID(bob, 0, 1)))
+        Assert.Equal({"bob@example.com"}, Emails(Sub(i) i.FillPage(1, 1)))
+        Assert.Equal({"ann@example.com", "bob@example.com"}, Emails(Sub(i) i.Fill()))
 
-        mine.UserInfo(0).UserInfoEnableDesktopAlert = True
-        adapter.Update(mine)
-        Dim reread As New UserInfoDataSet()
-        adapter.Fill(reread, row.UserInfoID)
-        Assert.True(reread.UserInfo(0).UserInfoEnableDesktopAlert)
+        info.UserInfoEnableDesktopAlert = True
+        info.Update()
+        Dim reread As New UserInfo()
+        reread.Fill(info.UserInfoID)
+        Assert.True(reread.UserInfoEnableDesktopAlert)
 
-        reread.UserInfo(0).Delete()
-        adapter.Update(reread)
-        Assert.Equal(0, adapter.GetRecordCount())
+        reread.Delete()
+        Assert.Equal(1, infos.GetRecordCount())
     End Sub
 End Class

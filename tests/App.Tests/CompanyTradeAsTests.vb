@@ -1,50 +1,49 @@
+Imports PhoneMonitoringBO
+
 Public Class CompanyTradeAsTests
     Inherits DatabaseTest
 
-    Private Shared Function AddTradeAs(adapter As ICompanyTradeAsDataAdapter, companyID As Long, tradeAsID As Long) As Long
-        Dim ds As New CompanyTradeAsDataSet()
-        Dim row As CompanyTradeAsDataSet.CompanyTradeAsRow = ds.CompanyTradeAs.NewCompanyTradeAsRow()
-        row.CompanyID = companyID
-        row.TradeAsID = tradeAsID
-        ds.CompanyTradeAs.AddCompanyTradeAsRow(row)
-        adapter.Update(ds)
-        Return row.CompanyTradeAsID
+    Private Shared Function AddTradeAs(companyID As Long, tradeAsID As Long) As Long
+        Dim tradeAs As New CompanyTradeAs() With {.CompanyID = companyID, .TradeAsID = tradeAsID}
+        tradeAs.Update()
+        Return tradeAs.CompanyTradeAsID
+    End Function
+
+    Private Shared Function TradeAsIDs(fill As Action(Of CompanyTradeAsCollection)) As Long()
+        Dim tradeAs As New CompanyTradeAsCollection()
+        fill(tradeAs)
+        Return tradeAs.Cast(Of CompanyTradeAs)().Select(Function(t) t.TradeAsID).ToArray()
     End Function
 
     <Fact>
     Public Sub TradingNamesAreKeptPerCompany()
         Dim company As Long = Execute("INSERT INTO xCompanies (CompanyName) VALUES ('Acme')")
         Dim other As Long = Execute("INSERT INTO xCompanies (CompanyName) VALUES ('Other')")
-        Dim adapter As ICompanyTradeAsDataAdapter = New CompanyTradeAsDataAdapter()
-        Dim id As Long = AddTradeAs(adapter, company, 7)
-        AddTradeAs(adapter, company, 8)
-        AddTradeAs(adapter, other, 9)
+        Dim id As Long = AddTradeAs(company, 7)
+        AddTradeAs(company, 8)
+        AddTradeAs(other, 9)
 
-        Dim ds As New CompanyTradeAsDataSet()
-        adapter.Fill(ds, id)
-        Assert.Equal(7L, ds.CompanyTradeAs(0).TradeAsID)
-        Assert.Equal(3, adapter.GetRecordCount())
-        Assert.Equal(2, adapter.GetRecordCountByCompanyID(company))
-        Dim page As New CompanyTradeAsDataSet()
-        adapter.FillPageByCompanyID(page, company, 1, 5)
-        Assert.Equal(8L, page.CompanyTradeAs(0).TradeAsID)
-        Assert.Equal(1, page.CompanyTradeAs.Count)
+        Dim one As New CompanyTradeAs()
+        one.Fill(id)
+        Assert.Equal((company, 7L), (one.CompanyID, one.TradeAsID))
+        Dim tradeAs As New CompanyTradeAsCollection()
+        Assert.Equal((3, 2), (tradeAs.GetRecordCount(), tradeAs.GetRecordCountByCompanyID(company)))
+        Assert.Equal({7L, 8L, 9L}, TradeAsIDs(Sub(t) t.Fill()))
+        Assert.Equal({8L, 9L}, TradeAsIDs(Sub(t) t.FillPage(1, 5)))
+        Assert.Equal({8L}, TradeAsIDs(Sub(t) t.FillPageByCompanyID(company, 1, 5)))
 
-        ds.CompanyTradeAs(0).TradeAsID = 70
-        adapter.Update(ds)
-        Dim reread As New CompanyTradeAsDataSet()
-        adapter.FillByCompanyID(reread, company)
-        Assert.Equal(70L, reread.CompanyTradeAs(0).TradeAsID)
+        one.TradeAsID = 70
+        one.Update()
+        Assert.Equal({70L, 8L}, TradeAsIDs(Sub(t) t.FillByCompanyID(company)))
 
-        reread.CompanyTradeAs(0).Delete()
-        adapter.Update(reread)
-        Assert.False(adapter.FillByCompanyTradeAsID(New CompanyTradeAsDataSet(), id))
+        one.Delete()
+        Assert.Equal(2, tradeAs.GetRecordCount())
+        Assert.Throws(Of CompanyTradeAsDataAdapter.CompanyTradeAsNotFoundException)(Sub() one.Fill(id))
     End Sub
 
     <Fact>
     Public Sub AMissingCompanyIsRefused()
-        Dim adapter As New CompanyTradeAsDataAdapter()
-        Assert.Throws(Of CompanyTradeAsDataAdapter.xCompaniesForeignKeyNotFoundException)(Function() AddTradeAs(adapter, 42, 1))
-        Assert.Equal(0, adapter.GetRecordCount())
+        Assert.Throws(Of CompanyTradeAsDataAdapter.xCompaniesForeignKeyNotFoundException)(Function() AddTradeAs(42, 1))
+        Assert.Equal(0, New CompanyTradeAsCollection().GetRecordCount())
     End Sub
 End Class
