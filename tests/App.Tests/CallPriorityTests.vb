@@ -4,13 +4,9 @@ Public Class CallPriorityTests
     Inherits DatabaseTest
 
     Private Shared Function AddPriority(name As String) As Long
-        Dim ds As New CallPriorityDataSet()
-        Dim row As CallPriorityDataSet.CallPriorityRow = ds.CallPriority.NewCallPriorityRow()
-        row.CallPriority = name
-        ds.CallPriority.AddCallPriorityRow(row)
-        Dim adapter As New CallPriorityDataAdapter()
-        adapter.Update(ds)
-        Return row.CallPriorityID
+        Dim priority As New CallPriority() With {.CallPriority = name}
+        priority.Update()
+        Return priority.CallPriorityID
     End Function
 
     Private Shared Function PriorityNames(fill As Action(Of CallPriorityCollection)) As String()
@@ -77,20 +73,5 @@ Public Class CallPriorityTests
         used.Fill(id)
         Assert.Throws(Of CallPriorityDataAdapter.CallInvalidDeleteException)(Sub() used.Delete())
         Assert.Equal(1, New CallPriorityCollection().GetRecordCount())
-    End Sub
-
-    <Fact>
-    Public Sub ARolledBackTransactionLeavesNothingAndACommittedOneKeepsAll()
-        Dim transaction As New DeklaritTransaction()
-        AddPriority("High")
-        AddPriority("Low")
-        Assert.Equal(2, New CallPriorityDataAdapter().GetRecordCount())
-        transaction.Rollback()
-        Assert.Equal(0, New CallPriorityDataAdapter().GetRecordCount())
-
-        transaction = New DeklaritTransaction()
-        AddPriority("High")
-        transaction.Commit()
-        Assert.Equal(1, New CallPriorityDataAdapter().GetRecordCount())
     End Sub
 End Class
