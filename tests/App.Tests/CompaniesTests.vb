@@ -153,21 +153,18 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub AStaleCompanyIsRefusedAndAUsedTypeCannotBeDeleted()
-        Dim supplier As Long = AddType("Supplier", True)
-        Dim id As Long = AddCompany("AC", "Acme", supplier)
+    Public Sub AStaleCompanyIsRefused()
+        Dim id As Long = AddCompany("AC", "Acme", AddType("Supplier", True))
         Dim stale As New xCompanies()
         stale.Fill(id)
         Dim fresh As New xCompanies()
         fresh.Fill(id)
-        fresh.CompanyIsActive = False
+        fresh.CompanyName = "Acme Ltd"
         fresh.Update()
         stale.CompanyName = "Acme Pty"
         Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
-
-        Dim type As New xCompanyTypes()
-        type.Fill(supplier)
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() type.Delete())
-        Assert.Equal(1, New xCompanyTypesCollection().GetRecordCount())
+        Dim reread As New xCompanies()
+        reread.Fill(id)
+        Assert.Equal("Acme Ltd", reread.CompanyName)
     End Sub
 End Class

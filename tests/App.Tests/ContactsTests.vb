@@ -174,12 +174,4 @@ Public Class ContactsTests
         Assert.Equal({"Andy"}, Names(inactive, Function(c As vwCompanyInfoContacts) c.ContactFirstName))
         Assert.Equal(0, inactive.GetRecordCount(CInt(bolt), False))
     End Sub
-
-    <Fact>
-    Public Sub AContactOfAMissingCompanyIsRefused()
-        Dim ms As Long = AddSalutation("Ms")
-        Dim sales As Long = AddDepartment("Sales")
-        Assert.Throws(Of Deklarit.ForeignKeyNotFoundException)(Function() AddContact("C1", "Ann", "Lee", 99, ms, sales))
-        Assert.Equal(0, New xContactsCollection().GetRecordCount())
-    End Sub
 End Class

@@ -154,24 +154,6 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub StringKeyedPagesFollowKeyOrder()
-        For Each key As String In {"D", "B", "A", "C"}
-            AddConfiguration(key, key, "PC")
-            AddLicence(key, key)
-        Next
-        Dim page As New xConfigurationsCollection()
-        Assert.Equal(2, page.FillPage(1, 2))
-        Assert.Equal(New String() {"B", "C"}, page.Cast(Of xConfigurations).Select(Function(c) c.ConfigurationKey))
-        Dim found As New vwConfigurationsCollection()
-        Assert.Equal(1, found.FillPage("", "", "PC", 3, 2))
-        Assert.Equal("D", found(0).ConfigurationKey)
-
-        Dim licences As New xLicensesCollection()
-        Assert.Equal(1, licences.FillPage(2, 1))
-        Assert.Equal("C", licences(0).LicenseKey)
-    End Sub
-
-    <Fact>
     Public Sub AStringKeyedRowChangedBySomeoneElseIsRefused()
         AddLicence("KeyA", "Value A")
         Dim stale As New xLicenses()

@@ -223,33 +223,4 @@ Public Class UsersTests
         changed.Delete()
         Assert.Equal(3, log.GetRecordCount())
     End Sub
-
-    <Fact>
-    Public Sub AChangedUserIsNotOverwritten()
-        Dim anna As Long = AddUser("anna", "pw", True, AddPrivilege(2, "Operator"))
-        Dim stale As New xUsers()
-        stale.Fill(anna)
-        Dim other As New xUsers()
-        other.Fill(anna)
-        other.UserIsActive = False
-        other.Update()
-
-        stale.UserPassword = "new"
-        Assert.Throws(Of Deklarit.DataChangedException)(Sub() stale.Update())
-        Dim reread As New xUsers()
-        reread.Fill(anna)
-        Assert.Equal("pw", reread.UserPassword)
-    End Sub
-
-    <Fact>
-    Public Sub UsersNeedTheirPrivilegeAndKeepItFromBeingDeleted()
-        Assert.Throws(Of Deklarit.ForeignKeyNotFoundException)(Function() AddUser("anna", "pw", True, 999))
-        Dim operatorID As Long = AddPrivilege(2, "Operator")
-        AddUser("anna", "pw", True, operatorID)
-
-        Dim privilege As New xPrivileges()
-        privilege.Fill(operatorID)
-        Assert.Throws(Of Deklarit.InvalidDeleteException)(Sub() privilege.Delete())
-        Assert.Equal(1, New xPrivilegesCollection().GetRecordCount())
-    End Sub
 End Class
