@@ -68,7 +68,7 @@ Public MustInherit Class TableDataAdapter
 
     ''' <summary>
     ''' Loads the rows whose column holds the value (all rows when column is Nothing), ordered by
-    ''' key; startRow rows are skipped and at most maxRows loaded, none when maxRows is negative.
+    ''' key; startRow rows are skipped and at most maxRows loaded, all when maxRows is negative.
     ''' Returns the number of rows loaded.
     ''' </summary>
     Protected Function FillRows(ByVal dataSet As DataSet, ByVal column As String, ByVal value As Object,
@@ -95,7 +95,6 @@ Public MustInherit Class TableDataAdapter
                 cm.SetParameter(0, value)
             End If
             Dim reader As IDataReader = cm.FetchData()
-            Dim enforceConstraints As Boolean = dataSet.EnforceConstraints
             table.BeginLoadData()
             While cm.HasMoreRows
                 Dim row As DataRow = table.NewRow()
@@ -108,7 +107,6 @@ Public MustInherit Class TableDataAdapter
             End While
             reader.Close()
             table.EndLoadData()
-            dataSet.EnforceConstraints = enforceConstraints
             dataSet.AcceptChanges()
         Finally
             Cleanup()
@@ -313,8 +311,7 @@ Public MustInherit Class TableDataAdapter
     End Function
 
     Private Function Message(ByVal key As String) As String
-        Return String.Format(CultureInfo.InvariantCulture, Deklarit.Utils.ResourceManager.Instance.GetString(key),
-            New System.Resources.ResourceManager("Tables", Assembly.GetExecutingAssembly).GetString(m_TableName))
+        Return String.Format(CultureInfo.InvariantCulture, resourceManager.GetString(key), resourceManagerTables.GetString(m_TableName))
     End Function
 
     ''' <summary>
