@@ -20,11 +20,10 @@ Public Class CallEnquiryTypeDataSet
     End Sub
 
     Public Class CallEnquiryTypeDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of CallEnquiryTypeRow)
 
         Public Sub New()
-            MyBase.New("CallEnquiryType")
+            MyBase.New("CallEnquiryType", Function(builder) New CallEnquiryTypeRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCallEnquiryTypeID As DataColumn = Me.Columns.Add("CallEnquiryTypeID", GetType(Int64))
             columnCallEnquiryTypeID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class CallEnquiryTypeDataSet
             Me.PrimaryKey = New DataColumn() {columnCallEnquiryTypeID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As CallEnquiryTypeRow
-            Get
-                Return CType(Me.Rows(index), CallEnquiryTypeRow)
-            End Get
-        End Property
-
         Public Sub AddCallEnquiryTypeRow(row As CallEnquiryTypeRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class CallEnquiryTypeDataSet
             Return CType(Me.Rows.Find(New Object() {callEnquiryTypeID}), CallEnquiryTypeRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewCallEnquiryTypeRow() As CallEnquiryTypeRow
             Return CType(Me.NewRow, CallEnquiryTypeRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New CallEnquiryTypeRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(CallEnquiryTypeRow)
         End Function
     End Class
 

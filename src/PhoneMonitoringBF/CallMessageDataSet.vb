@@ -20,11 +20,10 @@ Public Class CallMessageDataSet
     End Sub
 
     Public Class CallMessageDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of CallMessageRow)
 
         Public Sub New()
-            MyBase.New("CallMessage")
+            MyBase.New("CallMessage", Function(builder) New CallMessageRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCallMessageID As DataColumn = Me.Columns.Add("CallMessageID", GetType(Int64))
             columnCallMessageID.AllowDBNull = False
@@ -41,18 +40,6 @@ Public Class CallMessageDataSet
             Me.PrimaryKey = New DataColumn() {columnCallMessageID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As CallMessageRow
-            Get
-                Return CType(Me.Rows(index), CallMessageRow)
-            End Get
-        End Property
-
         Public Sub AddCallMessageRow(row As CallMessageRow)
             Me.Rows.Add(row)
         End Sub
@@ -61,20 +48,8 @@ Public Class CallMessageDataSet
             Return CType(Me.Rows.Find(New Object() {callMessageID}), CallMessageRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewCallMessageRow() As CallMessageRow
             Return CType(Me.NewRow, CallMessageRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New CallMessageRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(CallMessageRow)
         End Function
     End Class
 

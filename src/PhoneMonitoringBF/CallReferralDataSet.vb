@@ -20,11 +20,10 @@ Public Class CallReferralDataSet
     End Sub
 
     Public Class CallReferralDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of CallReferralRow)
 
         Public Sub New()
-            MyBase.New("CallReferral")
+            MyBase.New("CallReferral", Function(builder) New CallReferralRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCallReferralID As DataColumn = Me.Columns.Add("CallReferralID", GetType(Int64))
             columnCallReferralID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class CallReferralDataSet
             Me.PrimaryKey = New DataColumn() {columnCallReferralID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As CallReferralRow
-            Get
-                Return CType(Me.Rows(index), CallReferralRow)
-            End Get
-        End Property
-
         Public Sub AddCallReferralRow(row As CallReferralRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class CallReferralDataSet
             Return CType(Me.Rows.Find(New Object() {callReferralID}), CallReferralRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewCallReferralRow() As CallReferralRow
             Return CType(Me.NewRow, CallReferralRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New CallReferralRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(CallReferralRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class CallStatusDataSet
     End Sub
 
     Public Class CallStatusDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of CallStatusRow)
 
         Public Sub New()
-            MyBase.New("CallStatus")
+            MyBase.New("CallStatus", Function(builder) New CallStatusRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCallStatusID As DataColumn = Me.Columns.Add("CallStatusID", GetType(Int64))
             columnCallStatusID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class CallStatusDataSet
             Me.PrimaryKey = New DataColumn() {columnCallStatusID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As CallStatusRow
-            Get
-                Return CType(Me.Rows(index), CallStatusRow)
-            End Get
-        End Property
-
         Public Sub AddCallStatusRow(row As CallStatusRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class CallStatusDataSet
             Return CType(Me.Rows.Find(New Object() {callStatusID}), CallStatusRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewCallStatusRow() As CallStatusRow
             Return CType(Me.NewRow, CallStatusRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New CallStatusRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(CallStatusRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class UserInfoDataSet
     End Sub
 
     Public Class UserInfoDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of UserInfoRow)
 
         Public Sub New()
-            MyBase.New("UserInfo")
+            MyBase.New("UserInfo", Function(builder) New UserInfoRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnUserInfoID As DataColumn = Me.Columns.Add("UserInfoID", GetType(Int64))
             columnUserInfoID.AllowDBNull = False
@@ -41,18 +40,6 @@ Public Class UserInfoDataSet
             Me.PrimaryKey = New DataColumn() {columnUserInfoID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As UserInfoRow
-            Get
-                Return CType(Me.Rows(index), UserInfoRow)
-            End Get
-        End Property
-
         Public Sub AddUserInfoRow(row As UserInfoRow)
             Me.Rows.Add(row)
         End Sub
@@ -61,20 +48,8 @@ Public Class UserInfoDataSet
             Return CType(Me.Rows.Find(New Object() {userInfoID}), UserInfoRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewUserInfoRow() As UserInfoRow
             Return CType(Me.NewRow, UserInfoRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New UserInfoRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(UserInfoRow)
         End Function
     End Class
 

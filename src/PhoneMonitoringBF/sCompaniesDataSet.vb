@@ -20,46 +20,21 @@ Public Class sCompaniesDataSet
     End Sub
 
     Public Class xCompaniesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xCompaniesRow)
 
         Public Sub New()
-            MyBase.New("xCompanies")
+            MyBase.New("xCompanies", Function(builder) New xCompaniesRow(builder))
             Me.Columns.Add("CompanyID", GetType(Int64))
             Me.Columns.Add("CompanyCode", GetType(String))
             Me.Columns.Add("CompanyName", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xCompaniesRow
-            Get
-                Return CType(Me.Rows(index), xCompaniesRow)
-            End Get
-        End Property
-
         Public Sub AddxCompaniesRow(row As xCompaniesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxCompaniesRow() As xCompaniesRow
             Return CType(Me.NewRow, xCompaniesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xCompaniesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xCompaniesRow)
         End Function
     End Class
 

@@ -20,47 +20,22 @@ Public Class sLogonDataSet
     End Sub
 
     Public Class xUsersDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xUsersRow)
 
         Public Sub New()
-            MyBase.New("xUsers")
+            MyBase.New("xUsers", Function(builder) New xUsersRow(builder))
             Me.Columns.Add("UserID", GetType(Int64))
             Me.Columns.Add("PrivilegeLevel", GetType(Int32))
             Me.Columns.Add("PrivilegeDescription", GetType(String))
             Me.Columns.Add("UserIsActive", GetType(Boolean))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xUsersRow
-            Get
-                Return CType(Me.Rows(index), xUsersRow)
-            End Get
-        End Property
-
         Public Sub AddxUsersRow(row As xUsersRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxUsersRow() As xUsersRow
             Return CType(Me.NewRow, xUsersRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xUsersRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xUsersRow)
         End Function
     End Class
 

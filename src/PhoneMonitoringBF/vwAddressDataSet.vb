@@ -21,11 +21,10 @@ Public Class vwAddressDataSet
     End Sub
 
     Public Class xAddressesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAddressesRow)
 
         Public Sub New()
-            MyBase.New("xAddresses")
+            MyBase.New("xAddresses", Function(builder) New xAddressesRow(builder))
             Me.Columns.Add("AddressID", GetType(Int64))
             Me.Columns.Add("AddressTypeName", GetType(String))
             Me.Columns.Add("AddressLine1", GetType(String))
@@ -37,36 +36,12 @@ Public Class vwAddressDataSet
             Me.Columns.Add("AddressTypeID", GetType(Int64))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAddressesRow
-            Get
-                Return CType(Me.Rows(index), xAddressesRow)
-            End Get
-        End Property
-
         Public Sub AddxAddressesRow(row As xAddressesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAddressesRow() As xAddressesRow
             Return CType(Me.NewRow, xAddressesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAddressesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAddressesRow)
         End Function
     End Class
 

@@ -20,46 +20,21 @@ Public Class vwAddressTypesDataSet
     End Sub
 
     Public Class xAddressTypesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAddressTypesRow)
 
         Public Sub New()
-            MyBase.New("xAddressTypes")
+            MyBase.New("xAddressTypes", Function(builder) New xAddressTypesRow(builder))
             Me.Columns.Add("AddressTypeID", GetType(Int64))
             Me.Columns.Add("AddressTypeName", GetType(String))
             Me.Columns.Add("AddressTypeShow", GetType(Boolean))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAddressTypesRow
-            Get
-                Return CType(Me.Rows(index), xAddressTypesRow)
-            End Get
-        End Property
-
         Public Sub AddxAddressTypesRow(row As xAddressTypesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAddressTypesRow() As xAddressTypesRow
             Return CType(Me.NewRow, xAddressTypesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAddressTypesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAddressTypesRow)
         End Function
     End Class
 

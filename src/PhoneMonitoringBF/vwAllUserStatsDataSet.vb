@@ -20,11 +20,10 @@ Public Class vwAllUserStatsDataSet
     End Sub
 
     Public Class vwAllUserStatsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of vwAllUserStatsRow)
 
         Public Sub New()
-            MyBase.New("vwAllUserStats")
+            MyBase.New("vwAllUserStats", Function(builder) New vwAllUserStatsRow(builder))
             Me.Columns.Add("Name", GetType(String))
             Me.Columns.Add("Unprocessed", GetType(Int32))
             Me.Columns.Add("Completed", GetType(Int32))
@@ -33,36 +32,12 @@ Public Class vwAllUserStatsDataSet
             Me.Columns.Add("All", GetType(Int32))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As vwAllUserStatsRow
-            Get
-                Return CType(Me.Rows(index), vwAllUserStatsRow)
-            End Get
-        End Property
-
         Public Sub AddvwAllUserStatsRow(row As vwAllUserStatsRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewvwAllUserStatsRow() As vwAllUserStatsRow
             Return CType(Me.NewRow, vwAllUserStatsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New vwAllUserStatsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(vwAllUserStatsRow)
         End Function
     End Class
 

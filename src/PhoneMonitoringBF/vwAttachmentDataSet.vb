@@ -20,47 +20,22 @@ Public Class vwAttachmentDataSet
     End Sub
 
     Public Class xAttachmentDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAttachmentRow)
 
         Public Sub New()
-            MyBase.New("xAttachment")
+            MyBase.New("xAttachment", Function(builder) New xAttachmentRow(builder))
             Me.Columns.Add("AttachmentID", GetType(Int64))
             Me.Columns.Add("ForeignID", GetType(Int16))
             Me.Columns.Add("AttachmentTypeID", GetType(Int64))
             Me.Columns.Add("AttachmentFileName", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAttachmentRow
-            Get
-                Return CType(Me.Rows(index), xAttachmentRow)
-            End Get
-        End Property
-
         Public Sub AddxAttachmentRow(row As xAttachmentRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAttachmentRow() As xAttachmentRow
             Return CType(Me.NewRow, xAttachmentRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAttachmentRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAttachmentRow)
         End Function
     End Class
 

@@ -20,45 +20,20 @@ Public Class vwAttachmentTypeDataSet
     End Sub
 
     Public Class xAttachmentTypeDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAttachmentTypeRow)
 
         Public Sub New()
-            MyBase.New("xAttachmentType")
+            MyBase.New("xAttachmentType", Function(builder) New xAttachmentTypeRow(builder))
             Me.Columns.Add("AttachmentTypeID", GetType(Int64))
             Me.Columns.Add("AttachmentTypeDescription", GetType(String))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAttachmentTypeRow
-            Get
-                Return CType(Me.Rows(index), xAttachmentTypeRow)
-            End Get
-        End Property
 
         Public Sub AddxAttachmentTypeRow(row As xAttachmentTypeRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAttachmentTypeRow() As xAttachmentTypeRow
             Return CType(Me.NewRow, xAttachmentTypeRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAttachmentTypeRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAttachmentTypeRow)
         End Function
     End Class
 

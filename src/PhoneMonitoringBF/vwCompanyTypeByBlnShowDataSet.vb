@@ -20,46 +20,21 @@ Public Class vwCompanyTypeByBlnShowDataSet
     End Sub
 
     Public Class xCompanyTypesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xCompanyTypesRow)
 
         Public Sub New()
-            MyBase.New("xCompanyTypes")
+            MyBase.New("xCompanyTypes", Function(builder) New xCompanyTypesRow(builder))
             Me.Columns.Add("CompanyTypeID", GetType(Int64))
             Me.Columns.Add("CompanyTypeName", GetType(String))
             Me.Columns.Add("CompanyTypeShow", GetType(Boolean))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xCompanyTypesRow
-            Get
-                Return CType(Me.Rows(index), xCompanyTypesRow)
-            End Get
-        End Property
-
         Public Sub AddxCompanyTypesRow(row As xCompanyTypesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxCompanyTypesRow() As xCompanyTypesRow
             Return CType(Me.NewRow, xCompanyTypesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xCompanyTypesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xCompanyTypesRow)
         End Function
     End Class
 

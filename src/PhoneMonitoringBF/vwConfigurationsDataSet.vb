@@ -20,46 +20,21 @@ Public Class vwConfigurationsDataSet
     End Sub
 
     Public Class xConfigurationsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xConfigurationsRow)
 
         Public Sub New()
-            MyBase.New("xConfigurations")
+            MyBase.New("xConfigurations", Function(builder) New xConfigurationsRow(builder))
             Me.Columns.Add("ConfigurationKey", GetType(String))
             Me.Columns.Add("ConfigurationValue", GetType(String))
             Me.Columns.Add("ConfigurationPC", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xConfigurationsRow
-            Get
-                Return CType(Me.Rows(index), xConfigurationsRow)
-            End Get
-        End Property
-
         Public Sub AddxConfigurationsRow(row As xConfigurationsRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxConfigurationsRow() As xConfigurationsRow
             Return CType(Me.NewRow, xConfigurationsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xConfigurationsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xConfigurationsRow)
         End Function
     End Class
 

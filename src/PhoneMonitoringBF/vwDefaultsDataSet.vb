@@ -20,46 +20,21 @@ Public Class vwDefaultsDataSet
     End Sub
 
     Public Class xDefaultsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xDefaultsRow)
 
         Public Sub New()
-            MyBase.New("xDefaults")
+            MyBase.New("xDefaults", Function(builder) New xDefaultsRow(builder))
             Me.Columns.Add("DefaultID", GetType(Int64))
             Me.Columns.Add("DefaultKey", GetType(String))
             Me.Columns.Add("DefaultValue", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xDefaultsRow
-            Get
-                Return CType(Me.Rows(index), xDefaultsRow)
-            End Get
-        End Property
-
         Public Sub AddxDefaultsRow(row As xDefaultsRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxDefaultsRow() As xDefaultsRow
             Return CType(Me.NewRow, xDefaultsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xDefaultsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xDefaultsRow)
         End Function
     End Class
 

@@ -20,47 +20,22 @@ Public Class vwDepartmentDataSet
     End Sub
 
     Public Class xDepartmentDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xDepartmentRow)
 
         Public Sub New()
-            MyBase.New("xDepartment")
+            MyBase.New("xDepartment", Function(builder) New xDepartmentRow(builder))
             Me.Columns.Add("DepartmentID", GetType(Int64))
             Me.Columns.Add("DepartmentCode", GetType(String))
             Me.Columns.Add("DepartmentName", GetType(String))
             Me.Columns.Add("DepartmentIsActive", GetType(Boolean))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xDepartmentRow
-            Get
-                Return CType(Me.Rows(index), xDepartmentRow)
-            End Get
-        End Property
-
         Public Sub AddxDepartmentRow(row As xDepartmentRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxDepartmentRow() As xDepartmentRow
             Return CType(Me.NewRow, xDepartmentRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xDepartmentRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xDepartmentRow)
         End Function
     End Class
 

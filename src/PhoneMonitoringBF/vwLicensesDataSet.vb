@@ -20,45 +20,20 @@ Public Class vwLicensesDataSet
     End Sub
 
     Public Class xLicensesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xLicensesRow)
 
         Public Sub New()
-            MyBase.New("xLicenses")
+            MyBase.New("xLicenses", Function(builder) New xLicensesRow(builder))
             Me.Columns.Add("LicenseKey", GetType(String))
             Me.Columns.Add("LicenseValue", GetType(String))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xLicensesRow
-            Get
-                Return CType(Me.Rows(index), xLicensesRow)
-            End Get
-        End Property
 
         Public Sub AddxLicensesRow(row As xLicensesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxLicensesRow() As xLicensesRow
             Return CType(Me.NewRow, xLicensesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xLicensesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xLicensesRow)
         End Function
     End Class
 

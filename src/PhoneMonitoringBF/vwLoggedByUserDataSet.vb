@@ -20,46 +20,21 @@ Public Class vwLoggedByUserDataSet
     End Sub
 
     Public Class CallDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of CallRow)
 
         Public Sub New()
-            MyBase.New("Call")
+            MyBase.New("Call", Function(builder) New CallRow(builder))
             Me.Columns.Add("callID", GetType(Int64))
             Me.Columns.Add("UserName", GetType(String))
             Me.Columns.Add("xUserLoggedByUserID", GetType(Int64))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As CallRow
-            Get
-                Return CType(Me.Rows(index), CallRow)
-            End Get
-        End Property
-
         Public Sub AddCallRow(row As CallRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewCallRow() As CallRow
             Return CType(Me.NewRow, CallRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New CallRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(CallRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class vwMessageDataSet
     End Sub
 
     Public Class vwMessageDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of vwMessageRow)
 
         Public Sub New()
-            MyBase.New("vwMessage")
+            MyBase.New("vwMessage", Function(builder) New vwMessageRow(builder))
             Me.Columns.Add("MessageID", GetType(Int64))
             Me.Columns.Add("MessageDate", GetType(DateTime))
             Me.Columns.Add("Title", GetType(String))
@@ -37,36 +36,12 @@ Public Class vwMessageDataSet
             Me.Columns.Add("ToUser", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As vwMessageRow
-            Get
-                Return CType(Me.Rows(index), vwMessageRow)
-            End Get
-        End Property
-
         Public Sub AddvwMessageRow(row As vwMessageRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewvwMessageRow() As vwMessageRow
             Return CType(Me.NewRow, vwMessageRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New vwMessageRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(vwMessageRow)
         End Function
     End Class
 

@@ -20,45 +20,20 @@ Public Class vwPostcodesDataSet
     End Sub
 
     Public Class xPostcodesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xPostcodesRow)
 
         Public Sub New()
-            MyBase.New("xPostcodes")
+            MyBase.New("xPostcodes", Function(builder) New xPostcodesRow(builder))
             Me.Columns.Add("PostcodeID", GetType(Int64))
             Me.Columns.Add("PostcodeNumber", GetType(String))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xPostcodesRow
-            Get
-                Return CType(Me.Rows(index), xPostcodesRow)
-            End Get
-        End Property
 
         Public Sub AddxPostcodesRow(row As xPostcodesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxPostcodesRow() As xPostcodesRow
             Return CType(Me.NewRow, xPostcodesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xPostcodesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xPostcodesRow)
         End Function
     End Class
 

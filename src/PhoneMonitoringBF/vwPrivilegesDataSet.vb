@@ -20,46 +20,21 @@ Public Class vwPrivilegesDataSet
     End Sub
 
     Public Class xPrivilegesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xPrivilegesRow)
 
         Public Sub New()
-            MyBase.New("xPrivileges")
+            MyBase.New("xPrivileges", Function(builder) New xPrivilegesRow(builder))
             Me.Columns.Add("PrivilegeID", GetType(Int64))
             Me.Columns.Add("PrivilegeLevel", GetType(Int32))
             Me.Columns.Add("PrivilegeDescription", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xPrivilegesRow
-            Get
-                Return CType(Me.Rows(index), xPrivilegesRow)
-            End Get
-        End Property
-
         Public Sub AddxPrivilegesRow(row As xPrivilegesRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxPrivilegesRow() As xPrivilegesRow
             Return CType(Me.NewRow, xPrivilegesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xPrivilegesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xPrivilegesRow)
         End Function
     End Class
 

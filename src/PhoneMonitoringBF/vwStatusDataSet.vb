@@ -20,45 +20,20 @@ Public Class vwStatusDataSet
     End Sub
 
     Public Class xStatusDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xStatusRow)
 
         Public Sub New()
-            MyBase.New("xStatus")
+            MyBase.New("xStatus", Function(builder) New xStatusRow(builder))
             Me.Columns.Add("StatusID", GetType(Int64))
             Me.Columns.Add("StatusName", GetType(String))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xStatusRow
-            Get
-                Return CType(Me.Rows(index), xStatusRow)
-            End Get
-        End Property
 
         Public Sub AddxStatusRow(row As xStatusRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxStatusRow() As xStatusRow
             Return CType(Me.NewRow, xStatusRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xStatusRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xStatusRow)
         End Function
     End Class
 

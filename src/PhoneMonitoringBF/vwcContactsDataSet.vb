@@ -20,46 +20,21 @@ Public Class vwcContactsDataSet
     End Sub
 
     Public Class xContactsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xContactsRow)
 
         Public Sub New()
-            MyBase.New("xContacts")
+            MyBase.New("xContacts", Function(builder) New xContactsRow(builder))
             Me.Columns.Add("ContactID", GetType(Int64))
             Me.Columns.Add("ContactFirstName", GetType(String))
             Me.Columns.Add("ContactLastName", GetType(String))
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xContactsRow
-            Get
-                Return CType(Me.Rows(index), xContactsRow)
-            End Get
-        End Property
-
         Public Sub AddxContactsRow(row As xContactsRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxContactsRow() As xContactsRow
             Return CType(Me.NewRow, xContactsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xContactsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xContactsRow)
         End Function
     End Class
 

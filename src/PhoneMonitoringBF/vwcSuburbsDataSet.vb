@@ -20,44 +20,19 @@ Public Class vwcSuburbsDataSet
     End Sub
 
     Public Class xSuburbsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xSuburbsRow)
 
         Public Sub New()
-            MyBase.New("xSuburbs")
+            MyBase.New("xSuburbs", Function(builder) New xSuburbsRow(builder))
             Me.Columns.Add("SuburbID", GetType(Int64))
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xSuburbsRow
-            Get
-                Return CType(Me.Rows(index), xSuburbsRow)
-            End Get
-        End Property
 
         Public Sub AddxSuburbsRow(row As xSuburbsRow)
             Me.Rows.Add(row)
         End Sub
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxSuburbsRow() As xSuburbsRow
             Return CType(Me.NewRow, xSuburbsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xSuburbsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xSuburbsRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xAddressesDataSet
     End Sub
 
     Public Class xAddressesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAddressesRow)
 
         Public Sub New()
-            MyBase.New("xAddresses")
+            MyBase.New("xAddresses", Function(builder) New xAddressesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnAddressID As DataColumn = Me.Columns.Add("AddressID", GetType(Int64))
             columnAddressID.AllowDBNull = False
@@ -43,18 +42,6 @@ Public Class xAddressesDataSet
             Me.PrimaryKey = New DataColumn() {columnAddressID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAddressesRow
-            Get
-                Return CType(Me.Rows(index), xAddressesRow)
-            End Get
-        End Property
-
         Public Sub AddxAddressesRow(row As xAddressesRow)
             Me.Rows.Add(row)
         End Sub
@@ -63,20 +50,8 @@ Public Class xAddressesDataSet
             Return CType(Me.Rows.Find(New Object() {addressID}), xAddressesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAddressesRow() As xAddressesRow
             Return CType(Me.NewRow, xAddressesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAddressesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAddressesRow)
         End Function
     End Class
 

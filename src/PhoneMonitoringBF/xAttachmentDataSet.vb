@@ -20,11 +20,10 @@ Public Class xAttachmentDataSet
     End Sub
 
     Public Class xAttachmentDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAttachmentRow)
 
         Public Sub New()
-            MyBase.New("xAttachment")
+            MyBase.New("xAttachment", Function(builder) New xAttachmentRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnAttachmentID As DataColumn = Me.Columns.Add("AttachmentID", GetType(Int64))
             columnAttachmentID.AllowDBNull = False
@@ -38,18 +37,6 @@ Public Class xAttachmentDataSet
             Me.PrimaryKey = New DataColumn() {columnAttachmentID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAttachmentRow
-            Get
-                Return CType(Me.Rows(index), xAttachmentRow)
-            End Get
-        End Property
-
         Public Sub AddxAttachmentRow(row As xAttachmentRow)
             Me.Rows.Add(row)
         End Sub
@@ -58,20 +45,8 @@ Public Class xAttachmentDataSet
             Return CType(Me.Rows.Find(New Object() {attachmentID}), xAttachmentRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAttachmentRow() As xAttachmentRow
             Return CType(Me.NewRow, xAttachmentRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAttachmentRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAttachmentRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xAttachmentTypeDataSet
     End Sub
 
     Public Class xAttachmentTypeDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xAttachmentTypeRow)
 
         Public Sub New()
-            MyBase.New("xAttachmentType")
+            MyBase.New("xAttachmentType", Function(builder) New xAttachmentTypeRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnAttachmentTypeID As DataColumn = Me.Columns.Add("AttachmentTypeID", GetType(Int64))
             columnAttachmentTypeID.AllowDBNull = False
@@ -37,18 +36,6 @@ Public Class xAttachmentTypeDataSet
             Me.PrimaryKey = New DataColumn() {columnAttachmentTypeID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xAttachmentTypeRow
-            Get
-                Return CType(Me.Rows(index), xAttachmentTypeRow)
-            End Get
-        End Property
-
         Public Sub AddxAttachmentTypeRow(row As xAttachmentTypeRow)
             Me.Rows.Add(row)
         End Sub
@@ -57,20 +44,8 @@ Public Class xAttachmentTypeDataSet
             Return CType(Me.Rows.Find(New Object() {attachmentTypeID}), xAttachmentTypeRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxAttachmentTypeRow() As xAttachmentTypeRow
             Return CType(Me.NewRow, xAttachmentTypeRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xAttachmentTypeRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xAttachmentTypeRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xCompaniesDataSet
     End Sub
 
     Public Class xCompaniesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xCompaniesRow)
 
         Public Sub New()
-            MyBase.New("xCompanies")
+            MyBase.New("xCompanies", Function(builder) New xCompaniesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCompanyID As DataColumn = Me.Columns.Add("CompanyID", GetType(Int64))
             columnCompanyID.AllowDBNull = False
@@ -43,18 +42,6 @@ Public Class xCompaniesDataSet
             Me.PrimaryKey = New DataColumn() {columnCompanyID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xCompaniesRow
-            Get
-                Return CType(Me.Rows(index), xCompaniesRow)
-            End Get
-        End Property
-
         Public Sub AddxCompaniesRow(row As xCompaniesRow)
             Me.Rows.Add(row)
         End Sub
@@ -63,20 +50,8 @@ Public Class xCompaniesDataSet
             Return CType(Me.Rows.Find(New Object() {companyID}), xCompaniesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxCompaniesRow() As xCompaniesRow
             Return CType(Me.NewRow, xCompaniesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xCompaniesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xCompaniesRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xCompanyTypesDataSet
     End Sub
 
     Public Class xCompanyTypesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xCompanyTypesRow)
 
         Public Sub New()
-            MyBase.New("xCompanyTypes")
+            MyBase.New("xCompanyTypes", Function(builder) New xCompanyTypesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCompanyTypeID As DataColumn = Me.Columns.Add("CompanyTypeID", GetType(Int64))
             columnCompanyTypeID.AllowDBNull = False
@@ -37,18 +36,6 @@ Public Class xCompanyTypesDataSet
             Me.PrimaryKey = New DataColumn() {columnCompanyTypeID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xCompanyTypesRow
-            Get
-                Return CType(Me.Rows(index), xCompanyTypesRow)
-            End Get
-        End Property
-
         Public Sub AddxCompanyTypesRow(row As xCompanyTypesRow)
             Me.Rows.Add(row)
         End Sub
@@ -57,20 +44,8 @@ Public Class xCompanyTypesDataSet
             Return CType(Me.Rows.Find(New Object() {companyTypeID}), xCompanyTypesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxCompanyTypesRow() As xCompanyTypesRow
             Return CType(Me.NewRow, xCompanyTypesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xCompanyTypesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xCompanyTypesRow)
         End Function
     End Class
 

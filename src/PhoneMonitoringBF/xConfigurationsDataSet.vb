@@ -20,11 +20,10 @@ Public Class xConfigurationsDataSet
     End Sub
 
     Public Class xConfigurationsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xConfigurationsRow)
 
         Public Sub New()
-            MyBase.New("xConfigurations")
+            MyBase.New("xConfigurations", Function(builder) New xConfigurationsRow(builder))
             ' The caller sets the key; the store does not assign it.
             Dim columnConfigurationKey As DataColumn = Me.Columns.Add("ConfigurationKey", GetType(String))
             columnConfigurationKey.AllowDBNull = False
@@ -34,18 +33,6 @@ Public Class xConfigurationsDataSet
             Me.PrimaryKey = New DataColumn() {columnConfigurationKey}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xConfigurationsRow
-            Get
-                Return CType(Me.Rows(index), xConfigurationsRow)
-            End Get
-        End Property
-
         Public Sub AddxConfigurationsRow(row As xConfigurationsRow)
             Me.Rows.Add(row)
         End Sub
@@ -54,20 +41,8 @@ Public Class xConfigurationsDataSet
             Return CType(Me.Rows.Find(New Object() {configurationKey}), xConfigurationsRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxConfigurationsRow() As xConfigurationsRow
             Return CType(Me.NewRow, xConfigurationsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xConfigurationsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xConfigurationsRow)
         End Function
     End Class
 

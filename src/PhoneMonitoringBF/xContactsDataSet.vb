@@ -20,11 +20,10 @@ Public Class xContactsDataSet
     End Sub
 
     Public Class xContactsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xContactsRow)
 
         Public Sub New()
-            MyBase.New("xContacts")
+            MyBase.New("xContacts", Function(builder) New xContactsRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnContactID As DataColumn = Me.Columns.Add("ContactID", GetType(Int64))
             columnContactID.AllowDBNull = False
@@ -51,18 +50,6 @@ Public Class xContactsDataSet
             Me.PrimaryKey = New DataColumn() {columnContactID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xContactsRow
-            Get
-                Return CType(Me.Rows(index), xContactsRow)
-            End Get
-        End Property
-
         Public Sub AddxContactsRow(row As xContactsRow)
             Me.Rows.Add(row)
         End Sub
@@ -71,20 +58,8 @@ Public Class xContactsDataSet
             Return CType(Me.Rows.Find(New Object() {contactID}), xContactsRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxContactsRow() As xContactsRow
             Return CType(Me.NewRow, xContactsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xContactsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xContactsRow)
         End Function
     End Class
 

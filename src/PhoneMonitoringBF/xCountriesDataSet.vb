@@ -20,11 +20,10 @@ Public Class xCountriesDataSet
     End Sub
 
     Public Class xCountriesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xCountriesRow)
 
         Public Sub New()
-            MyBase.New("xCountries")
+            MyBase.New("xCountries", Function(builder) New xCountriesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnCountryID As DataColumn = Me.Columns.Add("CountryID", GetType(Int64))
             columnCountryID.AllowDBNull = False
@@ -37,18 +36,6 @@ Public Class xCountriesDataSet
             Me.PrimaryKey = New DataColumn() {columnCountryID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xCountriesRow
-            Get
-                Return CType(Me.Rows(index), xCountriesRow)
-            End Get
-        End Property
-
         Public Sub AddxCountriesRow(row As xCountriesRow)
             Me.Rows.Add(row)
         End Sub
@@ -57,20 +44,8 @@ Public Class xCountriesDataSet
             Return CType(Me.Rows.Find(New Object() {countryID}), xCountriesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxCountriesRow() As xCountriesRow
             Return CType(Me.NewRow, xCountriesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xCountriesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xCountriesRow)
         End Function
     End Class
 

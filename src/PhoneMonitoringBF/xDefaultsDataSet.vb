@@ -20,11 +20,10 @@ Public Class xDefaultsDataSet
     End Sub
 
     Public Class xDefaultsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xDefaultsRow)
 
         Public Sub New()
-            MyBase.New("xDefaults")
+            MyBase.New("xDefaults", Function(builder) New xDefaultsRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnDefaultID As DataColumn = Me.Columns.Add("DefaultID", GetType(Int64))
             columnDefaultID.AllowDBNull = False
@@ -37,18 +36,6 @@ Public Class xDefaultsDataSet
             Me.PrimaryKey = New DataColumn() {columnDefaultID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xDefaultsRow
-            Get
-                Return CType(Me.Rows(index), xDefaultsRow)
-            End Get
-        End Property
-
         Public Sub AddxDefaultsRow(row As xDefaultsRow)
             Me.Rows.Add(row)
         End Sub
@@ -57,20 +44,8 @@ Public Class xDefaultsDataSet
             Return CType(Me.Rows.Find(New Object() {defaultID}), xDefaultsRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxDefaultsRow() As xDefaultsRow
             Return CType(Me.NewRow, xDefaultsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xDefaultsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xDefaultsRow)
         End Function
     End Class
 

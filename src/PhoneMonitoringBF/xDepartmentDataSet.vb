@@ -20,11 +20,10 @@ Public Class xDepartmentDataSet
     End Sub
 
     Public Class xDepartmentDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xDepartmentRow)
 
         Public Sub New()
-            MyBase.New("xDepartment")
+            MyBase.New("xDepartment", Function(builder) New xDepartmentRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnDepartmentID As DataColumn = Me.Columns.Add("DepartmentID", GetType(Int64))
             columnDepartmentID.AllowDBNull = False
@@ -38,18 +37,6 @@ Public Class xDepartmentDataSet
             Me.PrimaryKey = New DataColumn() {columnDepartmentID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xDepartmentRow
-            Get
-                Return CType(Me.Rows(index), xDepartmentRow)
-            End Get
-        End Property
-
         Public Sub AddxDepartmentRow(row As xDepartmentRow)
             Me.Rows.Add(row)
         End Sub
@@ -58,20 +45,8 @@ Public Class xDepartmentDataSet
             Return CType(Me.Rows.Find(New Object() {departmentID}), xDepartmentRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxDepartmentRow() As xDepartmentRow
             Return CType(Me.NewRow, xDepartmentRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xDepartmentRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xDepartmentRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xErrorLoggingDataSet
     End Sub
 
     Public Class xErrorLoggingDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xErrorLoggingRow)
 
         Public Sub New()
-            MyBase.New("xErrorLogging")
+            MyBase.New("xErrorLogging", Function(builder) New xErrorLoggingRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnLogId As DataColumn = Me.Columns.Add("LogId", GetType(Int64))
             columnLogId.AllowDBNull = False
@@ -39,18 +38,6 @@ Public Class xErrorLoggingDataSet
             Me.PrimaryKey = New DataColumn() {columnLogId}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xErrorLoggingRow
-            Get
-                Return CType(Me.Rows(index), xErrorLoggingRow)
-            End Get
-        End Property
-
         Public Sub AddxErrorLoggingRow(row As xErrorLoggingRow)
             Me.Rows.Add(row)
         End Sub
@@ -59,20 +46,8 @@ Public Class xErrorLoggingDataSet
             Return CType(Me.Rows.Find(New Object() {logId}), xErrorLoggingRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxErrorLoggingRow() As xErrorLoggingRow
             Return CType(Me.NewRow, xErrorLoggingRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xErrorLoggingRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xErrorLoggingRow)
         End Function
     End Class
 

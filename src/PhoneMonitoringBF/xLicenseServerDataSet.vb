@@ -20,11 +20,10 @@ Public Class xLicenseServerDataSet
     End Sub
 
     Public Class xLicenseServerDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xLicenseServerRow)
 
         Public Sub New()
-            MyBase.New("xLicenseServer")
+            MyBase.New("xLicenseServer", Function(builder) New xLicenseServerRow(builder))
             ' The caller sets the key; the store does not assign it.
             Dim columnLicenseServerKey As DataColumn = Me.Columns.Add("LicenseServerKey", GetType(String))
             columnLicenseServerKey.AllowDBNull = False
@@ -34,18 +33,6 @@ Public Class xLicenseServerDataSet
             Me.PrimaryKey = New DataColumn() {columnLicenseServerKey}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xLicenseServerRow
-            Get
-                Return CType(Me.Rows(index), xLicenseServerRow)
-            End Get
-        End Property
-
         Public Sub AddxLicenseServerRow(row As xLicenseServerRow)
             Me.Rows.Add(row)
         End Sub
@@ -54,20 +41,8 @@ Public Class xLicenseServerDataSet
             Return CType(Me.Rows.Find(New Object() {licenseServerKey}), xLicenseServerRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxLicenseServerRow() As xLicenseServerRow
             Return CType(Me.NewRow, xLicenseServerRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xLicenseServerRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xLicenseServerRow)
         End Function
     End Class
 

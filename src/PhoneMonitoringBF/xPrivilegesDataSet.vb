@@ -20,11 +20,10 @@ Public Class xPrivilegesDataSet
     End Sub
 
     Public Class xPrivilegesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xPrivilegesRow)
 
         Public Sub New()
-            MyBase.New("xPrivileges")
+            MyBase.New("xPrivileges", Function(builder) New xPrivilegesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnPrivilegeID As DataColumn = Me.Columns.Add("PrivilegeID", GetType(Int64))
             columnPrivilegeID.AllowDBNull = False
@@ -37,18 +36,6 @@ Public Class xPrivilegesDataSet
             Me.PrimaryKey = New DataColumn() {columnPrivilegeID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xPrivilegesRow
-            Get
-                Return CType(Me.Rows(index), xPrivilegesRow)
-            End Get
-        End Property
-
         Public Sub AddxPrivilegesRow(row As xPrivilegesRow)
             Me.Rows.Add(row)
         End Sub
@@ -57,20 +44,8 @@ Public Class xPrivilegesDataSet
             Return CType(Me.Rows.Find(New Object() {privilegeID}), xPrivilegesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxPrivilegesRow() As xPrivilegesRow
             Return CType(Me.NewRow, xPrivilegesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xPrivilegesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xPrivilegesRow)
         End Function
     End Class
 

@@ -20,11 +20,10 @@ Public Class xSalutationDataSet
     End Sub
 
     Public Class xSalutationDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xSalutationRow)
 
         Public Sub New()
-            MyBase.New("xSalutation")
+            MyBase.New("xSalutation", Function(builder) New xSalutationRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnSalutationID As DataColumn = Me.Columns.Add("SalutationID", GetType(Int64))
             columnSalutationID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class xSalutationDataSet
             Me.PrimaryKey = New DataColumn() {columnSalutationID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xSalutationRow
-            Get
-                Return CType(Me.Rows(index), xSalutationRow)
-            End Get
-        End Property
-
         Public Sub AddxSalutationRow(row As xSalutationRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class xSalutationDataSet
             Return CType(Me.Rows.Find(New Object() {salutationID}), xSalutationRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxSalutationRow() As xSalutationRow
             Return CType(Me.NewRow, xSalutationRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xSalutationRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xSalutationRow)
         End Function
     End Class
 

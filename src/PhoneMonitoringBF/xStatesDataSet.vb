@@ -20,11 +20,10 @@ Public Class xStatesDataSet
     End Sub
 
     Public Class xStatesDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xStatesRow)
 
         Public Sub New()
-            MyBase.New("xStates")
+            MyBase.New("xStates", Function(builder) New xStatesRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnStateID As DataColumn = Me.Columns.Add("StateID", GetType(Int64))
             columnStateID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class xStatesDataSet
             Me.PrimaryKey = New DataColumn() {columnStateID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xStatesRow
-            Get
-                Return CType(Me.Rows(index), xStatesRow)
-            End Get
-        End Property
-
         Public Sub AddxStatesRow(row As xStatesRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class xStatesDataSet
             Return CType(Me.Rows.Find(New Object() {stateID}), xStatesRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxStatesRow() As xStatesRow
             Return CType(Me.NewRow, xStatesRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xStatesRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xStatesRow)
         End Function
     End Class
 

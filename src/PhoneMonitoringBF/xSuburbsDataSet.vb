@@ -20,11 +20,10 @@ Public Class xSuburbsDataSet
     End Sub
 
     Public Class xSuburbsDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xSuburbsRow)
 
         Public Sub New()
-            MyBase.New("xSuburbs")
+            MyBase.New("xSuburbs", Function(builder) New xSuburbsRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnSuburbID As DataColumn = Me.Columns.Add("SuburbID", GetType(Int64))
             columnSuburbID.AllowDBNull = False
@@ -36,18 +35,6 @@ Public Class xSuburbsDataSet
             Me.PrimaryKey = New DataColumn() {columnSuburbID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xSuburbsRow
-            Get
-                Return CType(Me.Rows(index), xSuburbsRow)
-            End Get
-        End Property
-
         Public Sub AddxSuburbsRow(row As xSuburbsRow)
             Me.Rows.Add(row)
         End Sub
@@ -56,20 +43,8 @@ Public Class xSuburbsDataSet
             Return CType(Me.Rows.Find(New Object() {suburbID}), xSuburbsRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxSuburbsRow() As xSuburbsRow
             Return CType(Me.NewRow, xSuburbsRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xSuburbsRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xSuburbsRow)
         End Function
     End Class
 

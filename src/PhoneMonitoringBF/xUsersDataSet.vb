@@ -20,11 +20,10 @@ Public Class xUsersDataSet
     End Sub
 
     Public Class xUsersDataTable
-        Inherits DataTable
-        Implements System.Collections.IEnumerable
+        Inherits TypedDataTable(Of xUsersRow)
 
         Public Sub New()
-            MyBase.New("xUsers")
+            MyBase.New("xUsers", Function(builder) New xUsersRow(builder))
             ' New rows get keys -1, -2 and so on until the store assigns the real one.
             Dim columnUserID As DataColumn = Me.Columns.Add("UserID", GetType(Int64))
             columnUserID.AllowDBNull = False
@@ -39,18 +38,6 @@ Public Class xUsersDataSet
             Me.PrimaryKey = New DataColumn() {columnUserID}
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(index As Integer) As xUsersRow
-            Get
-                Return CType(Me.Rows(index), xUsersRow)
-            End Get
-        End Property
-
         Public Sub AddxUsersRow(row As xUsersRow)
             Me.Rows.Add(row)
         End Sub
@@ -59,20 +46,8 @@ Public Class xUsersDataSet
             Return CType(Me.Rows.Find(New Object() {userID}), xUsersRow)
         End Function
 
-        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return Me.Rows.GetEnumerator
-        End Function
-
         Public Function NewxUsersRow() As xUsersRow
             Return CType(Me.NewRow, xUsersRow)
-        End Function
-
-        Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
-            Return New xUsersRow(builder)
-        End Function
-
-        Protected Overrides Function GetRowType() As System.Type
-            Return GetType(xUsersRow)
         End Function
     End Class
 
