@@ -63,52 +63,27 @@ Public MustInherit Class SearchDataAdapter
     ''' </summary>
     Protected Function FillRows(ByVal dataSet As DataSet, ByVal search As SearchCondition, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
         lastSearch = search
-        Dim whereString As String = Deklarit.Data.QueryHelper.AddFilterString(filterCondition) & search.WhereString
-        whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
-        Dim scmdbuf As String
-        If maxRows >= 0 AndAlso startRow > 0 Then
-            scmdbuf = "SELECT * FROM ( SELECT " & m_SelectList & ", ROW_NUMBER() OVER ( ORDER BY " & m_OrderString & " ) AS DK_PAGENUM FROM " & m_FromString &
-                whereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString() & " AND " & (startRow + maxRows).ToString()
-        ElseIf maxRows >= 0 Then
-            scmdbuf = "SELECT TOP " & maxRows.ToString() & " " & m_SelectList & " FROM " & m_FromString & whereString & " ORDER BY " & m_OrderString
-        Else
-            scmdbuf = "SELECT " & m_SelectList & " FROM " & m_FromString & whereString & " ORDER BY " & m_OrderString
-        End If
-        Dim table As DataTable = dataSet.Tables(m_TableName)
-        Dim rowCount As Integer = 0
+        Dim scmdbuf As String = PagedSelect(m_SelectList, m_FromString, WhereClause(Deklarit.Data.QueryHelper.AddFilterString(filterCondition) & search.WhereString),
+                                            m_OrderString, startRow, maxRows)
         Dim dsDefault As DataStore = NewDataStore()
         Try
             Dim cm As ReadWriteCommand = Command(dsDefault, scmdbuf, search)
             cm.ErrorMask = cm.ErrorMask Or ErrorMask.NoRecord
-            Dim reader As IDataReader = cm.FetchData()
-            table.BeginLoadData()
-            While cm.HasMoreRows
-                Dim row As DataRow = table.NewRow()
-                For i As Integer = 0 To m_Columns.Length - 1
-                    row(m_Columns(i)) = reader.GetValue(i)
-                Next
-                table.Rows.Add(row)
-                rowCount += 1
-                cm.HasMoreRows = reader.Read()
-            End While
-            reader.Close()
-            table.EndLoadData()
-            table.AcceptChanges()
+            Dim rowCount As Integer = LoadRows(cm, dataSet.Tables(m_TableName), m_Columns)
+            dataSet.Tables(m_TableName).AcceptChanges()
+            Return rowCount
         Finally
             dsDefault.Dispose()
         End Try
-        Return rowCount
     End Function
 
     ''' <summary>
     ''' Counts the rows that match.
     ''' </summary>
     Protected Function CountRows(ByVal search As SearchCondition) As Integer
-        Dim whereString As String = search.WhereString
-        whereString = If(whereString = "", "", " WHERE " & whereString.Substring(0, whereString.Length - 5))
         Dim dsDefault As DataStore = NewDataStore()
         Try
-            Dim cm As ReadWriteCommand = Command(dsDefault, "SELECT COUNT(*) FROM " & m_FromString & whereString, search)
+            Dim cm As ReadWriteCommand = Command(dsDefault, "SELECT COUNT(*) FROM " & m_FromString & WhereClause(search.WhereString), search)
             Dim reader As IDataReader = cm.FetchData()
             Dim recordCount As Integer = If(reader.IsDBNull(0), 0, reader.GetInt32(0))
             reader.Close()
@@ -116,6 +91,13 @@ Public MustInherit Class SearchDataAdapter
         Finally
             dsDefault.Dispose()
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Each condition ends in " AND ", which the last one drops.
+    ''' </summary>
+    Private Shared Function WhereClause(ByVal conditions As String) As String
+        Return If(conditions = "", "", " WHERE " & conditions.Substring(0, conditions.Length - 5))
     End Function
 
     Private Function Command(ByVal dsDefault As DataStore, ByVal scmdbuf As String, ByVal search As SearchCondition) As ReadWriteCommand

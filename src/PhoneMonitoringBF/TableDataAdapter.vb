@@ -73,20 +73,9 @@ Public MustInherit Class TableDataAdapter
     ''' </summary>
     Protected Function FillRows(ByVal dataSet As DataSet, ByVal column As String, ByVal value As Object,
                                 ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
-        Dim table As DataTable = dataSet.Tables(m_TableName)
-        Dim selectList As String = "TM1.[" & String.Join("], TM1.[", m_Columns) & "]"
         Dim whereString As String = If(column Is Nothing, "", " WHERE TM1.[" & column & "] = @value")
-        Dim orderString As String = " ORDER BY TM1.[" & m_Columns(0) & "]"
-        Dim scmdbuf As String
-        If maxRows >= 0 AndAlso startRow > 0 Then
-            scmdbuf = "SELECT * FROM ( SELECT " & selectList & ", ROW_NUMBER() OVER (" & orderString & ") AS DK_PAGENUM FROM [" & m_TableName &
-                "] TM1 WITH (NOLOCK)" & whereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString() & " AND " & (startRow + maxRows).ToString()
-        ElseIf maxRows >= 0 Then
-            scmdbuf = "SELECT TOP " & maxRows.ToString() & " " & selectList & " FROM [" & m_TableName & "] TM1 WITH (NOLOCK)" & whereString & orderString
-        Else
-            scmdbuf = "SELECT " & selectList & " FROM [" & m_TableName & "] TM1 WITH (NOLOCK)" & whereString & orderString
-        End If
-        Dim rowCount As Integer = 0
+        Dim scmdbuf As String = PagedSelect("TM1.[" & String.Join("], TM1.[", m_Columns) & "]", "[" & m_TableName & "] TM1 WITH (NOLOCK)", whereString,
+                                            "TM1.[" & m_Columns(0) & "]", startRow, maxRows)
         Initialize()
         Try
             Dim cm As ReadWriteCommand = connDefault.GetCommand(scmdbuf, False)
@@ -94,24 +83,12 @@ Public MustInherit Class TableDataAdapter
                 cm.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@value", m_Types(Array.IndexOf(m_Columns, column))))
                 cm.SetParameter(0, value)
             End If
-            Dim reader As IDataReader = cm.FetchData()
-            table.BeginLoadData()
-            While cm.HasMoreRows
-                Dim row As DataRow = table.NewRow()
-                For i As Integer = 0 To m_Columns.Length - 1
-                    row(m_Columns(i)) = reader.GetValue(i)
-                Next
-                table.Rows.Add(row)
-                rowCount += 1
-                cm.HasMoreRows = reader.Read()
-            End While
-            reader.Close()
-            table.EndLoadData()
+            Dim rowCount As Integer = LoadRows(cm, dataSet.Tables(m_TableName), m_Columns)
             dataSet.AcceptChanges()
+            Return rowCount
         Finally
             Cleanup()
         End Try
-        Return rowCount
     End Function
 
     ''' <summary>
