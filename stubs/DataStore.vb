@@ -113,7 +113,6 @@ Namespace Deklarit.Data
         ''' that holds no tables yet is first built from the Schema.sql beside the program.
         ''' </summary>
         Public Shared Function OpenConnection(connectionString As String) As IDbConnection
-            RegisterProvider()
             Dim connection As New SqliteConnection(connectionString)
             connection.Open()
             connection.CreateFunction("SCOPE_IDENTITY", Function() SQLitePCL.raw.sqlite3_last_insert_rowid(connection.Handle))
