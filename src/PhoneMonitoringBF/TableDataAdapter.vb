@@ -176,16 +176,20 @@ Public MustInherit Class TableDataAdapter
         End If
     End Sub
 
+    ''' <summary>
+    ''' A key that is not an identity is set too; the row is found by the key it was read with.
+    ''' </summary>
     Private Sub UpdateRow(ByVal row As DataRow)
+        Dim first As Integer = If(m_IsIdentity, 1, 0)
         Dim assignments As New List(Of String)
-        For i As Integer = 1 To m_Columns.Length - 1
+        For i As Integer = first To m_Columns.Length - 1
             assignments.Add("[" & m_Columns(i) & "]=@" & m_Columns(i))
         Next
         Dim cm As ReadWriteCommand = connDefault.GetCommand("UPDATE [" & m_TableName & "] SET " & String.Join(", ", assignments) &
-            " WHERE [" & m_Columns(0) & "] = @" & m_Columns(0), False)
-        AddParameters(cm, row, 1, DataRowVersion.Current)
-        cm.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@" & m_Columns(0), m_Types(0)))
-        cm.SetParameter(m_Columns.Length - 1, row(m_Columns(0), DataRowVersion.Original))
+            " WHERE [" & m_Columns(0) & "] = @Original" & m_Columns(0), False)
+        AddParameters(cm, row, first, DataRowVersion.Current)
+        cm.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@Original" & m_Columns(0), m_Types(0)))
+        cm.SetParameter(m_Columns.Length - first, row(m_Columns(0), DataRowVersion.Original))
         cm.ErrorMask = cm.ErrorMask Or ErrorMask.ForeignKey
         cm.ExecuteStmt()
         If cm.ForeignKeyError Then

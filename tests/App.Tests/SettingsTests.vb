@@ -62,6 +62,12 @@ Public Class SettingsTests
         Assert.Equal("DESK1", one.ConfigurationPC)
         one.ConfigurationValue = "D:\Reports"
         one.Update()
+        one.ConfigurationKey = "ReportFolder"
+        one.Update()
+        Dim moved As New xConfigurations()
+        moved.Fill("ReportFolder")
+        Assert.Equal("D:\Reports", moved.ConfigurationValue)
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() moved.Fill("ReportPath"))
 
         Dim found As New vwConfigurationsCollection()
         Assert.Equal(2, found.GetRecordCount("report", "", ""))
@@ -75,7 +81,7 @@ Public Class SettingsTests
         Assert.Equal(3, all.Fill())
         one.Delete()
         Assert.Equal(2, all.GetRecordCount())
-        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() one.Fill("ReportPath"))
+        Assert.Throws(Of Deklarit.DataNotFoundException)(Sub() one.Fill("ReportFolder"))
     End Sub
 
     <Fact>
