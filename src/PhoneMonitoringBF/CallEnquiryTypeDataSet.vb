@@ -31,7 +31,8 @@ Public Class CallEnquiryTypeDataSet
             columnCallEnquiryTypeID.AutoIncrement = True
             columnCallEnquiryTypeID.AutoIncrementSeed = -1
             columnCallEnquiryTypeID.AutoIncrementStep = -1
-            Me.Columns.Add("CallEnquiryType", GetType(String))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("CallEnquiryType", GetType(String)).DefaultValue = ""
             Me.PrimaryKey = New DataColumn() {columnCallEnquiryTypeID}
         End Sub
 

@@ -31,12 +31,13 @@ Public Class CallMessageDataSet
             columnCallMessageID.AutoIncrement = True
             columnCallMessageID.AutoIncrementSeed = -1
             columnCallMessageID.AutoIncrementStep = -1
-            Me.Columns.Add("CallMessageDate", GetType(DateTime))
-            Me.Columns.Add("CallMessage", GetType(String))
-            Me.Columns.Add("CallMessageTitle", GetType(String))
-            Me.Columns.Add("CallStatusID", GetType(Int64))
-            Me.Columns.Add("xUsersFromUserID", GetType(Int64))
-            Me.Columns.Add("xUsersToUserID", GetType(Int64))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("CallMessageDate", GetType(DateTime)).DefaultValue = Date.MinValue
+            Me.Columns.Add("CallMessage", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallMessageTitle", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallStatusID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("xUsersFromUserID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("xUsersToUserID", GetType(Int64)).DefaultValue = 0L
             Me.PrimaryKey = New DataColumn() {columnCallMessageID}
         End Sub
 

@@ -31,7 +31,8 @@ Public Class CallReferralDataSet
             columnCallReferralID.AutoIncrement = True
             columnCallReferralID.AutoIncrementSeed = -1
             columnCallReferralID.AutoIncrementStep = -1
-            Me.Columns.Add("CallReferralSource", GetType(String))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("CallReferralSource", GetType(String)).DefaultValue = ""
             Me.PrimaryKey = New DataColumn() {columnCallReferralID}
         End Sub
 

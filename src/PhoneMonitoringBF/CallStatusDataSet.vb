@@ -31,7 +31,8 @@ Public Class CallStatusDataSet
             columnCallStatusID.AutoIncrement = True
             columnCallStatusID.AutoIncrementSeed = -1
             columnCallStatusID.AutoIncrementStep = -1
-            Me.Columns.Add("CallStatus", GetType(String))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("CallStatus", GetType(String)).DefaultValue = ""
             Me.PrimaryKey = New DataColumn() {columnCallStatusID}
         End Sub
 

@@ -31,26 +31,27 @@ Public Class CallsDataSet
             columncallID.AutoIncrement = True
             columncallID.AutoIncrementSeed = -1
             columncallID.AutoIncrementStep = -1
-            Me.Columns.Add("CallDate", GetType(DateTime))
-            Me.Columns.Add("CallEnquiry", GetType(String))
-            Me.Columns.Add("CallNotes", GetType(String))
-            Me.Columns.Add("CustomerID", GetType(Int64))
-            Me.Columns.Add("CallCompletedDate", GetType(DateTime))
-            Me.Columns.Add("CallPendingDate", GetType(DateTime))
-            Me.Columns.Add("CallFollowupDate", GetType(DateTime))
-            Me.Columns.Add("CallContactPhone", GetType(String))
-            Me.Columns.Add("CallContactFax", GetType(String))
-            Me.Columns.Add("CallContactMobile", GetType(String))
-            Me.Columns.Add("CallContactEmail", GetType(String))
-            Me.Columns.Add("xUserLoggedByUserName", GetType(String))
-            Me.Columns.Add("CallReferralID", GetType(Int64))
-            Me.Columns.Add("CallPriorityID", GetType(Int64))
-            Me.Columns.Add("CallStatusID", GetType(Int64))
-            Me.Columns.Add("UserID", GetType(Int64))
-            Me.Columns.Add("xUserLoggedByUserID", GetType(Int64))
-            Me.Columns.Add("ContactID", GetType(Int64))
-            Me.Columns.Add("CompanyTradeAsID", GetType(Int64))
-            Me.Columns.Add("CallEnquiryTypeID", GetType(Int64))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("CallDate", GetType(DateTime)).DefaultValue = Date.MinValue
+            Me.Columns.Add("CallEnquiry", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallNotes", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CustomerID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("CallCompletedDate", GetType(DateTime)).DefaultValue = Date.MinValue
+            Me.Columns.Add("CallPendingDate", GetType(DateTime)).DefaultValue = Date.MinValue
+            Me.Columns.Add("CallFollowupDate", GetType(DateTime)).DefaultValue = Date.MinValue
+            Me.Columns.Add("CallContactPhone", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallContactFax", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallContactMobile", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallContactEmail", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("xUserLoggedByUserName", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("CallReferralID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("CallPriorityID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("CallStatusID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("UserID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("xUserLoggedByUserID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("ContactID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("CompanyTradeAsID", GetType(Int64)).DefaultValue = 0L
+            Me.Columns.Add("CallEnquiryTypeID", GetType(Int64)).DefaultValue = 0L
             Me.PrimaryKey = New DataColumn() {columncallID}
         End Sub
 

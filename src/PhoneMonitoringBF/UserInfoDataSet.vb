@@ -31,12 +31,13 @@ Public Class UserInfoDataSet
             columnUserInfoID.AutoIncrement = True
             columnUserInfoID.AutoIncrementSeed = -1
             columnUserInfoID.AutoIncrementStep = -1
-            Me.Columns.Add("UserInfoEmail", GetType(String))
-            Me.Columns.Add("UserInfoIsSendNotification", GetType(Boolean))
-            Me.Columns.Add("UserInfoFirstName", GetType(String))
-            Me.Columns.Add("UserInfoLastName", GetType(String))
-            Me.Columns.Add("UserInfoEnableDesktopAlert", GetType(Boolean))
-            Me.Columns.Add("UserID", GetType(Int64))
+            ' An unset column holds the value the store reads a null as, so that it round-trips.
+            Me.Columns.Add("UserInfoEmail", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("UserInfoIsSendNotification", GetType(Boolean)).DefaultValue = False
+            Me.Columns.Add("UserInfoFirstName", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("UserInfoLastName", GetType(String)).DefaultValue = ""
+            Me.Columns.Add("UserInfoEnableDesktopAlert", GetType(Boolean)).DefaultValue = False
+            Me.Columns.Add("UserID", GetType(Int64)).DefaultValue = 0L
             Me.PrimaryKey = New DataColumn() {columnUserInfoID}
         End Sub
 

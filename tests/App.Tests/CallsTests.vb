@@ -96,6 +96,19 @@ Public Class CallsTests
         reread.Delete()
         Assert.Equal(1, calls.GetRecordCount())
         Assert.Throws(Of CallsDataAdapter.CallNotFoundException)(Sub() reread.Fill(first.callID))
+
+        ' A call that names no status is refused; with one, its unset text and dates save again.
+        Dim bare As New Calls() With {
+            .CallReferralID = second.CallReferralID, .CallPriorityID = second.CallPriorityID, .UserID = second.UserID,
+            .xUserLoggedByUserID = second.xUserLoggedByUserID, .ContactID = second.ContactID,
+            .CompanyTradeAsID = second.CompanyTradeAsID, .CallEnquiryTypeID = second.CallEnquiryTypeID}
+        Assert.Throws(Of CallsDataAdapter.CallStatusForeignKeyNotFoundException)(Sub() bare.Update())
+        bare.CallStatusID = second.CallStatusID
+        bare.Update()
+        bare.CallNotes = "Rang back"
+        bare.Update()
+        reread.Fill(bare.callID)
+        Assert.Equal(("Rang back", ""), (reread.CallNotes, reread.CallEnquiry))
     End Sub
 
     <Fact>
