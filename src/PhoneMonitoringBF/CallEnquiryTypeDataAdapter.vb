@@ -269,8 +269,8 @@ Namespace PhoneMonitoringBF
         Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements Data.IDataAdapter.FillSchema
 
             ' Create the array to return
-            Dim tables(dataSet.Tables.Count) As DataTable
-            dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+            Dim tables(dataSet.Tables.Count - 1) As DataTable
+            dataSet.Tables.CopyTo(tables, 0)
             Return tables
 
         End Function
@@ -541,11 +541,13 @@ Namespace PhoneMonitoringBF
         ''' <param name="dataSet">The DataSet to use to update the data model.</param>
         Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements Data.IDataAdapter.Update, ICallEnquiryTypeDataAdapter.Update
 
+            ' Adapter type
+            Dim typedSet As CallEnquiryTypeDataSet = CType(dataSet, CallEnquiryTypeDataSet)
+
             ' Sets up default DataStore and ReadWriteConnection instances.
             InitializeMembers()
 
-            ' Adapter type
-            CallEnquiryTypeSet = CType(dataSet, CallEnquiryTypeDataSet)
+            CallEnquiryTypeSet = typedSet
 
             ' Select the appropiate connection for the primary table
             connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -595,6 +597,7 @@ Namespace PhoneMonitoringBF
 
                 ' Only Nothing reaches this branch. A DataSet of another type fails the CType cast
                 ' above with an InvalidCastException.
+                Cleanup()
                 Throw New ArgumentException(resourceManager.GetString("nulldset"))
 
             End If
