@@ -45,6 +45,7 @@ Public Class CallEnquiryTypeDataReader
     ''' reader, to release the connection.
     ''' </summary>
     Public Function Open() As System.Data.IDataReader
+        If Not dsDefault Is Nothing Then Dispose()
         init_reader()
         m_Closed = False
 
@@ -65,6 +66,7 @@ Public Class CallEnquiryTypeDataReader
 
     Public Function OpenByCallEnquiryTypeID(ByVal callEnquiryTypeID As Int64) As System.Data.IDataReader 
 
+        If Not dsDefault Is Nothing Then Dispose()
         init_reader()
         m_Closed = False
 
@@ -103,7 +105,7 @@ Public Class CallEnquiryTypeDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -116,7 +118,7 @@ Public Class CallEnquiryTypeDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
