@@ -110,8 +110,8 @@ Public Class CallMessageDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
 
     End Function
