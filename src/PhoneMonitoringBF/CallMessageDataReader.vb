@@ -18,6 +18,7 @@ Public Class CallMessageDataReader
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     Private dsDefault As DataStore
 
@@ -32,6 +33,7 @@ Public Class CallMessageDataReader
     ''' Because m_Disposed is reset here, an instance can be opened again after Dispose.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         dsDefault = New Deklarit.Data.DataStore( _
           New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -52,6 +54,7 @@ Public Class CallMessageDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -169,7 +172,7 @@ Public Class CallMessageDataReader
                 End If
             Finally
                 Try
-                    Me.connDefault.Close()
+                    If Me.connDefault IsNot Nothing Then Me.connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -185,7 +188,7 @@ Public Class CallMessageDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -193,8 +196,9 @@ Public Class CallMessageDataReader
         m_Closed = False
         scmdbuf = ""
         ' An explicitly assigned transaction takes precedence over the thread slot.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
     End Sub
 
