@@ -134,8 +134,8 @@ Public Class CallPriorityDataAdapter
     Public Overridable Function FillSchema( _
                 ByVal dataSet As DataSet,  _
                 ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim dt(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+        Dim dt(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dt, 0)
         
         Return dt
     End Function
@@ -204,7 +204,7 @@ Public Class CallPriorityDataAdapter
     End Function
     
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, ICallPriorityDataAdapter.Fill
-        CallPrioritySet = CType(dataSet,CallPriorityDataSet)
+        CallPrioritySet = TryCast(dataSet,CallPriorityDataSet)
         If (Not (CallPrioritySet) Is Nothing) Then
             Return ( Fill(CallPrioritySet) )
         End If
@@ -268,7 +268,7 @@ Public Class CallPriorityDataAdapter
     
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, ICallPriorityDataAdapter.Update
         InitializeMembers
-        CallPrioritySet = CType(dataSet,CallPriorityDataSet)
+        CallPrioritySet = TryCast(dataSet,CallPriorityDataSet)
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If (Not (CallPrioritySet) Is Nothing) Then
             Try
@@ -303,6 +303,7 @@ Public Class CallPriorityDataAdapter
                 Cleanup
             End Try
         Else
+            Cleanup
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
