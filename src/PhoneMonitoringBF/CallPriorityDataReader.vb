@@ -71,7 +71,7 @@ Public Class CallPriorityDataReader
 				' The connection is closed even if closing the reader throws, and the data store
 				' is disposed even if that close throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -84,7 +84,7 @@ Public Class CallPriorityDataReader
 	End Sub
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()
