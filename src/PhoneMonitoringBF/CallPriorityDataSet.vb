@@ -524,7 +524,7 @@ Public Class CallPriorityDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As System.Xml.Schema.XmlSchemaAttribute = New System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "CallPriorityDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type
