@@ -280,6 +280,7 @@ Public Class CallReferralDataAdapter
             End Try
         Else
             ' Update accepts only a CallReferralDataSet.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         return 0
