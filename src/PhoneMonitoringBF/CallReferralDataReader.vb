@@ -84,7 +84,7 @@ Namespace PhoneMonitoringBF
                     ' Nested Finally blocks close the connection and dispose the data store even
                     ' when closing the reader throws.
                     Try
-                        Me.connDefault.Close()
+                        If Not Me.connDefault Is Nothing Then Me.connDefault.Close()
                     Finally
                         Cleanup()
                     End Try
@@ -97,7 +97,7 @@ Namespace PhoneMonitoringBF
         End Sub
 
         Protected Sub Cleanup()
-            Me.dsDefault.Dispose()
+            If Not Me.dsDefault Is Nothing Then Me.dsDefault.Dispose()
         End Sub
 
         Private Sub Initialize()
