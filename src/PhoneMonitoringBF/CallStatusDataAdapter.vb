@@ -189,8 +189,8 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
         End Get
     End Property
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As System.Data.SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim dataTables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dataTables, 0)
         Return dataTables
     End Function
 
