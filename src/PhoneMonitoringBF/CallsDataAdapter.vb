@@ -915,8 +915,9 @@ Partial Public Class CallsDataAdapter
     ''' ArgumentException.
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, ICallsDataAdapter.Update
+        Dim callsData As CallsDataSet = CType(dataSet, CallsDataSet)
         InitializeMembers()
-        CallsSet = CType(dataSet, CallsDataSet)
+        CallsSet = callsData
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not CallsSet Is Nothing Then
@@ -955,6 +956,7 @@ Partial Public Class CallsDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -1339,6 +1341,10 @@ Partial Public Class CallsDataAdapter
             CheckIntegrityErrorsCall()
         End If
 
+        If cmCallSelect11.DupKey Then
+            Throw New ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "A row with the same key already exists in {0}.", resourceManagerTables.GetString("Call")))
+        End If
+
         ' CallUpdated is raised after the write, inside the still-open transaction.
         OnCallUpdated(New CallEventArgs(rowCall, StatementType.Insert))
 
@@ -1432,6 +1438,10 @@ Partial Public Class CallsDataAdapter
         cmDeleteCall.ErrorMask = cmDeleteCall.ErrorMask Or ErrorMask.ForeignKeyError
         cmDeleteCall.SetParameter(0, rowCall("callID"))
         cmDeleteCall.ExecuteStmt()
+
+        If cmDeleteCall.ForeignKeyError Then
+            Throw New ForeignKeyNotFoundException(resourceManager.GetString("refinterror"))
+        End If
 
         OnCallUpdated(New CallEventArgs(rowCall, StatementType.Delete))
 
