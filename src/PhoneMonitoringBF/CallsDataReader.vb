@@ -42,6 +42,10 @@ Public Class CallsDataReader
     ''' method clears it.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then
+            Dispose()
+            connDefault = Nothing
+        End If
         Initialize()
         dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 
@@ -442,7 +446,7 @@ Public Class CallsDataReader
                     ' This sits in a Finally so the connection is closed even when closing the
                     ' reader throws. The inner Finally then disposes the DataStore even if this
                     ' Close throws.
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     ' cleanup - dispose the DataStore
                     Cleanup()
@@ -463,7 +467,7 @@ Public Class CallsDataReader
     ''' The DataStore is disposed last, after the reader and the connection have been closed.
     ''' </summary>
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 #End Region
 #Region " Initialization Methods "
