@@ -97,7 +97,7 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
         ' This is a dataset that uses denormalized tables so the defined schema for each table is 
         ' enough, relations must not be considered.
         Dim dataTables(dataSet.Tables.Count) As DataTable ' Leave space for new CompanyTradeAsTable table.
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTables, 0)
         Return dataTables
     End Function
 
@@ -330,6 +330,7 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
                 Me.Cleanup()
             End Try                        
         Else
+            Me.Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
 		Return 0
@@ -475,6 +476,10 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
             rowCompanyTradeAs.CompanyTradeAsID = Convert.ToInt64(dr.GetDecimal(0))
             dr.Close()
         End If		
+        If cm.DupKey Then
+            dr.Close()
+            Throw New ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "A row with the same key already exists in {0}.", resourceManagerTables.GetString("CompanyTradeAs")))
+        End If
         If cm.ForeignKeyError Then
             CheckIntegrityErrorsCompanytradeas()          
         End If
