@@ -114,7 +114,7 @@ Public Class CompanyTradeAsDataReader
         End If
       Finally
         Try
-          connDefault.Close()
+          If Not connDefault Is Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -127,7 +127,7 @@ Public Class CompanyTradeAsDataReader
   End Sub
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If Not dsDefault Is Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()
