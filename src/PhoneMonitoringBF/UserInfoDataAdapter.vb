@@ -165,8 +165,8 @@ Namespace PhoneMonitoringBF
 	
 		Public Overridable Function FillSchema(ByVal dataSet  As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
 			Dim oldLength As Integer = dataSet.Tables.Count
-			Dim tables(oldLength) As DataTable
-			dataSet.Tables.CopyTo(tables, oldLength)
+			Dim tables(oldLength - 1) As DataTable
+			dataSet.Tables.CopyTo(tables, 0)
 			FillSchema = tables
 		End Function
 		
@@ -307,7 +307,10 @@ Namespace PhoneMonitoringBF
 		
 
 		Public Overloads Overridable Function Fill(dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IUserInfoDataAdapter.Fill
-			UserInfoSet = dataSet
+			If dataSet Is Nothing Then
+				Throw New System.ArgumentNullException("dataSet")
+			End If
+			UserInfoSet = TryCast(dataSet, UserInfoDataSet)
 			If Not UserInfoSet is Nothing Then
 				Fill = Fill(UserInfoSet)
 			Else	
@@ -413,6 +416,7 @@ Namespace PhoneMonitoringBF
 			Else
 				' A null dataset is rejected before any row is touched. The connection has already
 				' been obtained, but no transaction has been started.
+				Cleanup()
 				Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
 			End If
 			Update = 0
@@ -600,7 +604,11 @@ Namespace PhoneMonitoringBF
 			' GetDecimal followed by the conversion to Int64.
 			If Not (cmt.ForeignKeyError OrElse cmt.DupKey) Then
 				rowUserInfo.UserInfoID = System.Convert.ToInt64(userInfoInsert.GetDecimal(0))
-				userInfoInsert.Close()
+			End If
+			userInfoInsert.Close()
+			
+			If cmt.DupKey Then
+				Throw New System.Data.ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "A row with the same key already exists in {0}.", resourceManagerTables.GetString("UserInfo")))
 			End If
 			
 			If cmt.ForeignKeyError Then
