@@ -46,6 +46,12 @@ Namespace PhoneMonitoringBF
         ''' </summary>
         Private Sub init_reader()
 
+            If Not m_Disposed AndAlso dsDefault IsNot Nothing Then
+                Dispose()
+                CallSelect3 = Nothing
+                connDefault = Nothing
+            End If
+
             Initialize()
 
             orderString = GetOrderString(Order, True)
@@ -196,10 +202,10 @@ Namespace PhoneMonitoringBF
                 m_Disposed = True
 
                 Try
-                    CallSelect3.Close()
+                    If CallSelect3 IsNot Nothing Then CallSelect3.Close()
                 Finally
                     Try
-                        connDefault.Close()
+                        If connDefault IsNot Nothing Then connDefault.Close()
                     Finally
                         Cleanup()
                     End Try
@@ -290,7 +296,7 @@ Namespace PhoneMonitoringBF
         End Function
 
         Protected Sub Cleanup()
-            dsDefault.Dispose()
+            If dsDefault IsNot Nothing Then dsDefault.Dispose()
         End Sub
 
         Private Sub Initialize()
