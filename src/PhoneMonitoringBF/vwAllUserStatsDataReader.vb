@@ -49,6 +49,11 @@ Namespace PhoneMonitoringBF
     End Property
 
     Public Function Open() As System.Data.IDataReader
+      If dsDefault IsNot Nothing Then
+        Dispose()
+        vwAllUserStatsSelect3 = Nothing
+        connDefault = Nothing
+      End If
       init_reader()
       m_Closed = False
 
@@ -70,10 +75,14 @@ Namespace PhoneMonitoringBF
         ' The nested Finally blocks close the connection and clean up the store even if closing
         ' the reader throws.
         Try
-          Me.vwAllUserStatsSelect3.Close()
+          If Me.vwAllUserStatsSelect3 IsNot Nothing Then
+            Me.vwAllUserStatsSelect3.Close()
+          End If
         Finally
           Try
-            Me.connDefault.Close()
+            If Me.connDefault IsNot Nothing Then
+              Me.connDefault.Close()
+            End If
           Finally
             Me.Cleanup()
           End Try
@@ -86,7 +95,9 @@ Namespace PhoneMonitoringBF
     End Sub
 
     Protected Sub Cleanup()
-      dsDefault.Dispose()
+      If dsDefault IsNot Nothing Then
+        dsDefault.Dispose()
+      End If
     End Sub
 
     Private Sub Initialize()
