@@ -80,6 +80,7 @@ Public Class vwCallDataReader
 		ByVal lngEnquiryTypeID As Long _
 	) As System.Data.IDataReader
 
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
 		m_Closed = False
 
@@ -126,10 +127,10 @@ Public Class vwCallDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                vwCallSelect3.Close()
+                If vwCallSelect3 IsNot Nothing Then vwCallSelect3.Close()
             Finally
                 Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -144,7 +145,7 @@ Public Class vwCallDataReader
 #End Region
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     ''' <summary>
