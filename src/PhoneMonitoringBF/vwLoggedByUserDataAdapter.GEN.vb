@@ -107,8 +107,8 @@ Public Class vwLoggedByUserDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
         Dim tables As System.Data.DataTable()
-        tables = New System.Data.DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        tables = New System.Data.DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
     End Function
 
@@ -142,14 +142,14 @@ Public Class vwLoggedByUserDataAdapter
     End Function
 
     ''' <summary>
-    ''' The ID is stored only when the array is first created. The parameterless Fill and FillPage
-    ''' later read this stored value.
+    ''' The ID is stored on every call, creating the array first if needed. The parameterless Fill
+    ''' and FillPage later read this stored value.
     ''' </summary>
     Private Sub SetFillParameters(ByVal intCallID As Long)
         If (fillDataParameters Is Nothing) Then
             GetFillParameters()
-            fillDataParameters(0).Value = intCallID
         End If
+        fillDataParameters(0).Value = intCallID
     End Sub
 
     ''' <summary>
@@ -239,7 +239,10 @@ Public Class vwLoggedByUserDataAdapter
     ''' Delegates to the typed overload, which reuses the call ID stored by an earlier fill.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwLoggedByUserDataAdapter.Fill
-        vwLoggedByUserSet = dataSet
+        If dataSet Is Nothing Then
+            Throw New System.ArgumentNullException("dataSet")
+        End If
+        vwLoggedByUserSet = TryCast(dataSet, vwLoggedByUserDataSet)
         If Not vwLoggedByUserSet Is Nothing Then
             Return Fill(vwLoggedByUserSet)
         Else
@@ -251,7 +254,10 @@ Public Class vwLoggedByUserDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwLoggedByUserDataAdapter.FillPage
-        vwLoggedByUserSet = dataSet
+        If dataSet Is Nothing Then
+            Throw New System.ArgumentNullException("dataSet")
+        End If
+        vwLoggedByUserSet = TryCast(dataSet, vwLoggedByUserDataSet)
         If Not vwLoggedByUserSet Is Nothing Then
             Return FillPage(vwLoggedByUserSet, startRow, maxRows)
         Else
@@ -266,7 +272,7 @@ Public Class vwLoggedByUserDataAdapter
     ''' Throws ArgumentException when no call ID has been stored yet.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwLoggedByUserDataSet) As Integer Implements IvwLoggedByUserDataAdapter.Fill
-        If Not (fillDataParameters Is Nothing) Then
+        If Not (fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing) Then
             Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New System.ArgumentException
@@ -275,7 +281,7 @@ Public Class vwLoggedByUserDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwLoggedByUserDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwLoggedByUserDataAdapter.FillPage
-        If Not (fillDataParameters Is Nothing) Then
+        If Not (fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing) Then
             FillPage(dataSet, Long.Parse(fillDataParameters(0).Value.ToString), startRow, maxRows)
         Else
             Throw New System.ArgumentException
