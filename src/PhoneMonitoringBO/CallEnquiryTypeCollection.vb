@@ -140,7 +140,7 @@
 			End Sub
 			
 			Public Sub Insert (ByVal index As Integer, ByVal value As CallEnquiryType)
-				Add(value)
+				Me.m_DataTable.Rows.InsertAt(value.CallEnquiryTypeRow, index)
 			End Sub
 			
 			Public Sub Remove (ByVal value As CallEnquiryType)
@@ -152,8 +152,9 @@
 			End Function
 			
 			Public Sub Clear() Implements System.Collections.IList.Clear
-				For Each entry As System.Data.DataRow In Me.m_DataTable
-					entry.Delete()
+				Dim index As Integer
+				For index = Me.m_DataTable.Rows.Count - 1 To 0 Step -1
+					Me.m_DataTable.Rows(index).Delete()
 				Next
 			End Sub
 			
@@ -173,7 +174,7 @@
 
 			Public Function Add (ByVal value As CallEnquiryType) As Integer
 				Me.m_DataTable.AddCallEnquiryTypeRow(value.CallEnquiryTypeRow)
-				Return Count
+				Return Count - 1
 			End Function
 			
 			ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
