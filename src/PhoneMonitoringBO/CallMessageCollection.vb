@@ -200,7 +200,7 @@
 			End Sub
 			
 			Public Sub Insert (ByVal index As Integer, ByVal value As CallMessage)
-				Add(value)
+				Me.m_DataTable.Rows.InsertAt(value.CallMessageRow, index)
 			End Sub
 			
 			Public Sub Remove (ByVal value As CallMessage)
@@ -212,8 +212,8 @@
 			End Function
 			
 			Public Sub Clear() Implements System.Collections.IList.Clear
-				For Each entry As System.Data.DataRow In Me.m_DataTable
-					entry.Delete()
+				For entryIndex As Integer = Me.m_DataTable.Rows.Count - 1 To 0 Step -1
+					Me.m_DataTable.Rows(entryIndex).Delete()
 				Next
 			End Sub
 			
@@ -233,7 +233,7 @@
 
 			Public Function Add (ByVal value As CallMessage) As Integer
 				Me.m_DataTable.AddCallMessageRow(value.CallMessageRow)
-				Return Count
+				Return Count - 1
 			End Function
 			
 			ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
