@@ -56,8 +56,8 @@
 				Dim dataAdapter As PhoneMonitoringBF.ICallPriorityDataAdapter = DataAdapterFactoryProxy.Instance.GetCallPriorityDataAdapter()
 				dataAdapter.Update(Me.m_DataSet)
 				
-				' After updating the dataset, the DataRowState is Changed, and the m_DataRow is no longer attached to any collection
-				If Me.m_DataSet.CallPriority.Rows.Count > 0 Then
+				' After updating the dataset, the DataRowState is Changed, and the m_DataRow may no longer be attached to any collection
+				If Me.m_DataRow.RowState = System.Data.DataRowState.Detached AndAlso Me.m_DataSet.CallPriority.Rows.Count > 0 Then
 					Me.m_DataRow = Me.m_DataSet.CallPriority(0)
 				End If
 			End Sub
