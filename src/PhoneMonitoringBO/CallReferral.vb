@@ -36,10 +36,11 @@ Public Class CallReferral
     Sub Update()
         ' A detached row is invisible to the adapter, so it is added to its table before saving.
         If m_DataRow.RowState = DataRowState.Detached Then m_DataSet.CallReferral.AddCallReferralRow(m_DataRow)
+        Dim deleting As Boolean = m_DataRow.RowState = DataRowState.Deleted
         DataAdapterFactoryProxy.Instance.GetCallReferralDataAdapter.Update(m_DataSet)
-        ' Assumes the DataSet holds only this row. When the save leaves the table empty, as after
-        ' a delete, the old row is kept.
-        If m_DataSet.CallReferral.Rows.Count > 0 Then m_DataRow = m_DataSet.CallReferral(0)
+        ' The row is rebound only when the save took it out of the table other than by a delete.
+        ' When the save leaves the table empty, or after a delete, the old row is kept.
+        If Not deleting AndAlso m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.CallReferral.Rows.Count > 0 Then m_DataRow = m_DataSet.CallReferral(0)
     End Sub
     Sub Delete()
         ' A detached row was never saved, so there is nothing to delete.
