@@ -90,7 +90,7 @@ Public Class CallReferralCollection
         Return Me.IndexOf(CType(value, CallReferral))
     End Function
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
-        Return Me.Add(CType(value, CallReferral))
+        Return Me.Add(CType(value, CallReferral)) - 1
     End Function
     ReadOnly Property IsReadOnly() As Boolean Implements IList.IsReadOnly
         Get
@@ -133,7 +133,8 @@ Public Class CallReferralCollection
     ''' </summary>
     Public Sub Clear() Implements IList.Clear
         Dim dataRow As DataRow
-        For Each dataRow In m_DataTable
+        For i As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+            dataRow = m_DataTable.Rows(i)
             dataRow.Delete()
         Next
     End Sub
