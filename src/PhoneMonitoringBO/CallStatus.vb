@@ -56,14 +56,14 @@ End Sub
 
 		''' <summary>
 		''' A row from New() is detached and must join the table before the adapter can see it.
-		''' Afterwards m_DataRow points at the table's first row, when one exists.
+		''' Afterwards, if m_DataRow has left the table, it points at the table's first row, when one exists.
 		''' </summary>
 		Public Sub Update()
 			If m_DataRow.RowState = DataRowState.Detached Then
 				m_DataSet.CallStatus.AddCallStatusRow(m_DataRow)
 			End If
 			DataAdapterFactoryProxy.Instance.GetCallStatusDataAdapter().Update(m_DataSet)
-			If m_DataSet.CallStatus.Rows.Count > 0 Then
+			If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.CallStatus.Rows.Count > 0 Then
 				m_DataRow = m_DataSet.CallStatus(0)
 			End If
 		End Sub
@@ -73,7 +73,11 @@ Public Sub Delete()
 	' A detached row was never stored, so there is nothing to delete.
 	If Not m_DataRow.RowState = DataRowState.Detached Then
 		m_DataRow.Delete()
-		Update()
+		If m_DataRow.RowState = DataRowState.Detached Then
+			DataAdapterFactoryProxy.Instance.GetCallStatusDataAdapter().Update(m_DataSet)
+		Else
+			Update()
+		End If
 	End If
 
 End Sub
