@@ -149,7 +149,7 @@ Public Sub RemoveAt(ByVal index As Integer) Implements IList.RemoveAt
 End Sub
 
 Public Sub Insert(ByVal index As Integer, ByVal value As CallStatus)
-  Add(value)
+  m_DataTable.Rows.InsertAt(value.CallStatusRow, index)
 End Sub
 
 Public Sub Remove(ByVal value As CallStatus)
@@ -164,7 +164,8 @@ End Function
 Public Sub Clear() Implements IList.Clear
   Dim dr As DataRow
 
-  For Each dr In m_DataTable
+  For i As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+    dr = m_DataTable.Rows(i)
     dr.Delete
   Next
 
@@ -188,7 +189,7 @@ End Function
 Public Function Add(ByVal value As CallStatus) As Integer
 
   m_DataTable.AddCallStatusRow(value.CallStatusRow)
-  Return Count
+  Return Count - 1
 
 End Function
 
