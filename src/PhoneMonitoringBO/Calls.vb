@@ -47,7 +47,8 @@ Public Class Calls
         ' A detached row was never saved, so there is nothing to delete.
         If m_DataRow.RowState <> DataRowState.Detached Then
             m_DataRow.Delete()
-            Update()
+            ' Deleting a row that was added but never saved detaches it, so there is nothing to save.
+            If m_DataRow.RowState <> DataRowState.Detached Then Update()
         End If
     End Sub
     ''' <summary>
