@@ -334,7 +334,7 @@ Public Sub RemoveAt(ByVal index As Integer) Implements IList.RemoveAt
 End Sub
 
 Public Sub Insert(ByVal index As Integer, ByVal value As Calls)
-  Add(value)
+  m_DataTable.Rows.InsertAt(value.CallRow, index)
 End Sub
 
 Public Sub Remove(ByVal value As Calls)
@@ -352,7 +352,8 @@ End Function
 Public Sub Clear() Implements IList.Clear
   Dim dr As DataRow
 
-  For Each dr In m_DataTable
+  For i As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+    dr = m_DataTable.Rows(i)
     dr.Delete
   Next
 
@@ -378,7 +379,7 @@ End Function
 Public Function Add(ByVal value As Calls) As Integer
 
   m_DataTable.AddCallRow(value.CallRow)
-  Return Count
+  Return Count - 1
 
 End Function
 
