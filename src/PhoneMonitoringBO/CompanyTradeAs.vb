@@ -57,14 +57,14 @@ End Sub
 
 ''' <summary>
 ''' A detached row from New() has to be added to the table first, or the adapter never sees it.
-''' Afterwards m_DataRow is rebound to the first row, when one exists.
+''' Afterwards m_DataRow is rebound to the first row, when its own row has left the table and one exists.
 ''' </summary>
 Public Sub Update()
     If m_DataRow.RowState = DataRowState.Detached Then
         m_DataSet.CompanyTradeAs.AddCompanyTradeAsRow(m_DataRow)
     End If
     DataAdapterFactoryProxy.Instance.GetCompanyTradeAsDataAdapter().Update(m_DataSet)
-    If m_DataSet.CompanyTradeAs.Rows.Count > 0 Then
+    If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.CompanyTradeAs.Rows.Count > 0 Then
         m_DataRow = m_DataSet.CompanyTradeAs(0)
     End If
 End Sub
