@@ -177,7 +177,7 @@ Namespace PhoneMonitoringBO
 
 
 		Public Sub Insert(ByVal index As Integer, ByVal value As CompanyTradeAs)
-			Me.Add(value)
+			Me.m_DataTable.Rows.InsertAt(value.CompanyTradeAsRow, index)
 		End Sub
 
 		''' <summary>
@@ -193,7 +193,7 @@ Namespace PhoneMonitoringBO
 
 		Public Sub Clear() Implements IList.Clear
 			Dim curr As DataRow
-			For Each curr In Me.m_DataTable
+			For Each curr In Me.m_DataTable.Select()
 				curr.Delete()
 			Next
 		End Sub
@@ -213,7 +213,7 @@ Namespace PhoneMonitoringBO
 		Public Function Add(ByVal value As CompanyTradeAs) As Integer
 			' The row must not belong to another table. Rows from NewCompanyTradeAs meet this.
 			Me.m_DataTable.AddCompanyTradeAsRow(value.CompanyTradeAsRow)
-			Return Me.Count
+			Return Me.Count - 1
 		End Function
 
 
