@@ -62,9 +62,9 @@ Public Class UserInfo
         ' the wrapper shares a collection's dataset.
         dataAdapter.Update(m_DataSet)
 
-        ' After saving, this object follows row 0 of the table. If the table is empty, the
-        ' previous row is kept.
-        If m_DataSet.UserInfo.Rows.Count > 0 Then m_DataRow = CType(m_DataSet.UserInfo(0), PhoneMonitoringBF.UserInfoDataSet.UserInfoRow)
+        ' After saving, this object follows row 0 of the table only if its own row has left the
+        ' table. If the table is empty, the previous row is kept.
+        If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.UserInfo.Rows.Count > 0 Then m_DataRow = CType(m_DataSet.UserInfo(0), PhoneMonitoringBF.UserInfoDataSet.UserInfoRow)
 
     End Sub
 
@@ -75,7 +75,8 @@ Public Class UserInfo
             ' The delete is sent straight away by Update. A row that was added but never saved is
             ' simply dropped.
             m_DataRow.Delete()
-            Update()
+            Dim dataAdapter As PhoneMonitoringBF.IUserInfoDataAdapter = DataAdapterFactoryProxy.Instance.GetUserInfoDataAdapter
+            dataAdapter.Update(m_DataSet)
         End If
 
     End Sub
