@@ -145,7 +145,7 @@ Public Class UserInfoCollection
     End Function
 
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
-        Return Add(CType(value, UserInfo))
+        Return Add(CType(value, UserInfo)) - 1
     End Function
 
     Public ReadOnly Property IList_IsReadOnly() As Boolean Implements IList.IsReadOnly
@@ -195,8 +195,9 @@ Public Class UserInfoCollection
     ''' Rows loaded from the store are only marked Deleted, so a later Update can send the deletes.
     ''' </summary>
     Public Sub Clear() Implements IList.Clear
-        For Each dataRow As Data.DataRow In m_DataTable
-            dataRow.Delete()
+        Dim rowIndex As Integer
+        For rowIndex = m_DataTable.Count - 1 To 0 Step -1
+            m_DataTable(rowIndex).Delete()
         Next
     End Sub
 
