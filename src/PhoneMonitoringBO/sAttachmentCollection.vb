@@ -147,7 +147,7 @@ Namespace PhoneMonitoringBO
 
 
         Public Sub Insert(ByVal index As Integer, ByVal value As sAttachment)
-            Me.Add(value)
+            Me.m_dataTable.Rows.InsertAt(value.xAttachmentRow, index)
         End Sub
 
         ''' <summary>
@@ -163,7 +163,7 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements IList.Clear
             Dim curr As DataRow
-            For Each curr In Me.m_dataTable
+            For Each curr In Me.m_dataTable.Select()
                 curr.Delete()
             Next
         End Sub
@@ -184,7 +184,7 @@ Namespace PhoneMonitoringBO
             ' A row owned by another table is rejected by ADO.NET. This includes a row from the
             ' parameterless sAttachment constructor, which has its own dataset.
             Me.m_dataTable.AddxAttachmentRow(value.xAttachmentRow)
-            Return Me.Count
+            Return Me.Count - 1
         End Function
 
 
@@ -207,7 +207,10 @@ Namespace PhoneMonitoringBO
 		End Property
 
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			Me.m_dataTable.Rows.CopyTo(array, index)
+			Dim i As Integer
+			For i = 0 To Me.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 
 		''' <summary>
