@@ -147,7 +147,7 @@ Namespace PhoneMonitoringBO
 
 
 		Public Sub Insert(ByVal index As Integer, ByVal value As sCalls)
-			Me.Add(value)
+			Me.m_dataTable.Rows.InsertAt(value.CallRow, index)
 		End Sub
 
 		Public Sub Remove(ByVal value As sCalls)
@@ -159,9 +159,9 @@ Namespace PhoneMonitoringBO
 		End Function
 
 		Public Sub Clear() Implements IList.Clear
-			Dim curr As DataRow
-			For Each curr In Me.m_dataTable
-				curr.Delete()
+			Dim i As Integer
+			For i = Me.m_dataTable.Rows.Count - 1 To 0 Step -1
+				Me.m_dataTable.Rows(i).Delete()
 			Next
 		End Sub
 
@@ -182,7 +182,7 @@ Namespace PhoneMonitoringBO
 			' The row must not already belong to another table, or ADO.NET rejects it. A row made
 			' by the parameterless sCalls constructor lives in that object's own dataset.
 			Me.m_dataTable.AddCallRow(value.CallRow)
-			Return Me.Count
+			Return Me.Count - 1
 		End Function
 
 
@@ -205,7 +205,10 @@ Namespace PhoneMonitoringBO
 		End Property
 
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			Me.m_dataTable.Rows.CopyTo(array, index)
+			Dim i As Integer
+			For i = 0 To Me.m_dataTable.Count - 1
+				array.SetValue(New sCalls(Me.m_dataTable.Item(i)), index + i)
+			Next
 		End Sub
 
 		''' <summary>
