@@ -144,7 +144,7 @@ Namespace PhoneMonitoringBO
 
 
         Public Sub Insert(ByVal index As Integer, ByVal value As sCompanies)
-			Me.Add(value)
+			Me.m_dataTable.Rows.InsertAt(value.xCompaniesRow, index)
 		End Sub
 
         ''' <summary>
@@ -160,7 +160,9 @@ Namespace PhoneMonitoringBO
 
 		Public Sub Clear() Implements IList.Clear
 			Dim curr As DataRow
-			For Each curr In Me.m_dataTable
+			Dim i As Integer
+			For i = Me.m_dataTable.Rows.Count - 1 To 0 Step -1
+				curr = Me.m_dataTable.Rows(i)
 				curr.Delete()
 			Next
 		End Sub
@@ -181,7 +183,7 @@ Namespace PhoneMonitoringBO
             ' ADO.NET refuses a row that belongs to a different table, such as one created by the
             ' parameterless sCompanies constructor.
             Me.m_dataTable.AddxCompaniesRow(value.xCompaniesRow)
-			Return Me.Count
+			Return Me.Count - 1
 		End Function
 
 
@@ -204,7 +206,10 @@ Namespace PhoneMonitoringBO
 		End Property
 
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			Me.m_dataTable.Rows.CopyTo(array, index)
+			Dim i As Integer
+			For i = 0 To Me.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 
 		''' <summary>
