@@ -36,12 +36,13 @@ Public Class sLogonCollection
         End Get
     End Property
     ''' <summary>
-    ''' Filter is not passed here. This count can therefore include rows that a filtered Fill or
-    ''' FillPage leaves out.
+    ''' Filter is copied onto the adapter here as in Fill and FillPage, so this count covers the
+    ''' same rows that a filtered Fill or FillPage returns.
     ''' </summary>
     Public Function GetRecordCount(ByVal strName As String, ByVal strPassword As String, ByVal blnIsActive As Boolean) As Integer
         Dim dataAdapter As IsLogonDataAdapter
         dataAdapter = DataAdapterFactoryProxy.Instance.GetsLogonDataAdapter
+        dataAdapter.Filter = Filter
         Return dataAdapter.GetRecordCount(strName, strPassword, blnIsActive)
     End Function
     Public Function FillPage(ByVal strName As String, ByVal strPassword As String, ByVal blnIsActive As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
@@ -79,7 +80,7 @@ Public Class sLogonCollection
         Return IndexOf(CType(value, sLogon))
     End Function
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
-        Return Add(CType(value, sLogon))
+        Return Add(CType(value, sLogon)) - 1
     End Function
     Public ReadOnly Property IList_IsReadOnly() As Boolean Implements IList.IsReadOnly
         Get
@@ -124,8 +125,8 @@ Public Class sLogonCollection
     ''' this.
     ''' </summary>
     Public Sub Clear() Implements IList.Clear
-        For Each dataRow As DataRow In m_DataTable
-            dataRow.Delete()
+        For rowIndex As Integer = m_DataTable.Count - 1 To 0 Step -1
+            m_DataTable(rowIndex).Delete()
         Next
     End Sub
     ''' <summary>
