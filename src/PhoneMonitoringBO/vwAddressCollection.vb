@@ -119,8 +119,8 @@ Public Class vwAddressCollection
     ''' this.
     ''' </summary>
     Public Sub Clear() Implements IList.Clear
-        For Each dataRow As DataRow In m_DataTable
-            dataRow.Delete()
+        For rowIndex As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+            m_DataTable.Rows(rowIndex).Delete()
         Next
     End Sub
     ''' <summary>
