@@ -153,7 +153,8 @@ Namespace PhoneMonitoringBO
         End Function
         Public Sub Clear() Implements IList.Clear
             Dim o As DataRow
-            For Each o In m_DataTable
+            For i As Integer = m_DataTable.Count - 1 To 0 Step -1
+                o = m_DataTable(i)
                 o.Delete()
             Next
         End Sub
@@ -173,12 +174,12 @@ Namespace PhoneMonitoringBO
             Return -1
         End Function
         ''' <summary>
-        ''' The row must not already belong to a table. Returns the count after adding: with 3 rows
-        ''' present, the new row sits at index 3 and 4 is returned.
+        ''' The row must not already belong to a table. Returns the index of the new row: with 3 rows
+        ''' present, the new row sits at index 3 and 3 is returned.
         ''' </summary>
         Overloads Function Add(ByVal value As vwAddressTypes) As Integer
             m_DataTable.AddxAddressTypesRow(value.xAddressTypesRow)
-            Return Me.Count
+            Return Me.Count - 1
         End Function
         Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
             Get
