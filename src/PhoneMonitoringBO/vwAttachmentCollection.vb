@@ -153,9 +153,9 @@ Namespace PhoneMonitoringBO
             Return (Not IndexOf(value) = -1)
         End Function
         Public Sub Clear() Implements IList.Clear
-            Dim o As DataRow
-            For Each o In m_DataTable
-                o.Delete()
+            Dim i As Integer
+            For i = m_DataTable.Count - 1 To 0 Step -1
+                m_DataTable(i).Delete()
             Next
         End Sub
 
@@ -174,12 +174,12 @@ Namespace PhoneMonitoringBO
             Return -1
         End Function
         ''' <summary>
-        ''' A row already in a table cannot be added. Returns the count after the add: with 2 rows
-        ''' present, the new row is at index 2 and 3 is returned.
+        ''' A row already in a table cannot be added. Returns the index of the new row: with 2 rows
+        ''' present, the new row is at index 2 and 2 is returned.
         ''' </summary>
         Overloads Function Add(ByVal value As vwAttachment) As Integer
             m_DataTable.AddxAttachmentRow(value.xAttachmentRow)
-            Return Me.Count
+            Return Me.Count - 1
         End Function
         Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
             Get
