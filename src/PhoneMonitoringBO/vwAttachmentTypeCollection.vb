@@ -114,7 +114,7 @@ Namespace PhoneMonitoringBO
         End Function
 
         Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
-            Return Add(CType(value, vwAttachmentType))
+            Return Add(CType(value, vwAttachmentType)) - 1
         End Function
 
         ''' <summary>
@@ -153,7 +153,8 @@ Namespace PhoneMonitoringBO
         End Function
         Public Sub Clear() Implements IList.Clear
             Dim o As DataRow
-            For Each o In m_DataTable
+            For i As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+                o = m_DataTable.Rows(i)
                 o.Delete()
             Next
         End Sub
