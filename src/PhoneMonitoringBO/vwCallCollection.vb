@@ -179,9 +179,11 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements IList.Clear
             Dim r As DataRow
+            Dim i As Integer
             ' Rows already accepted remain flagged Deleted, so Count stays the same until
             ' AcceptChanges.
-            For Each r In m_DataTable
+            For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+                r = m_DataTable.Rows(i)
                 r.Delete()
             Next
         End Sub
@@ -202,9 +204,9 @@ Namespace PhoneMonitoringBO
         Public Function Add(ByVal value As vwCall) As Integer
             ' The row must not already belong to a table, or this throws.
             m_DataTable.AddvwCallRow(value.vwCallRow)
-            ' Returns the count after adding, one more than the row's index: 5 rows before means
-            ' index 5 and a result of 6.
-            Return Count
+            ' Returns the row's index, one less than the count after adding: 5 rows before means
+            ' index 5 and a result of 5.
+            Return Count - 1
         End Function
 
 
