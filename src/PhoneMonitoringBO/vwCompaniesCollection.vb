@@ -171,9 +171,9 @@ Namespace PhoneMonitoringBO
         End Function
 
         Public Sub Clear() Implements IList.Clear
-            Dim r As DataRow
-            For Each r In m_DataTable
-                r.Delete()
+            Dim i As Integer
+            For i = m_DataTable.Count - 1 To 0 Step -1
+                m_DataTable(i).Delete()
             Next
         End Sub
 
@@ -195,9 +195,9 @@ Namespace PhoneMonitoringBO
         Public Function Add(ByVal value As vwCompanies) As Integer
             ' The row must be detached; adding a row that already belongs to a table throws.
             m_DataTable.AddxCompaniesRow(value.xCompaniesRow)
-            ' Returns the new count, not the index. With 3 rows before, the row lands at index 3
-            ' and 4 is returned.
-            Return Count
+            ' Returns the index of the new row. With 3 rows before, the row lands at index 3
+            ' and 3 is returned.
+            Return Count - 1
         End Function
 
 
