@@ -134,7 +134,7 @@ Public Class vwCompanyTypesCollection
         Insert(index, CType(value, vwCompanyTypes))
     End Sub
     Public Sub Insert(ByVal index As Integer, ByVal value As vwCompanyTypes)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xCompanyTypesRow, index)
     End Sub
     Public Sub IList_Remove(ByVal value As Object) Implements IList.Remove
         Remove(CType(value, vwCompanyTypes))
@@ -150,7 +150,9 @@ Public Class vwCompanyTypesCollection
     End Function
     Public Sub Clear() Implements IList.Clear
         Dim o As DataRow
-        For Each o In m_DataTable
+        Dim i As Integer
+        For i = m_DataTable.Count - 1 To 0 Step -1
+            o = m_DataTable(i)
             o.Delete()
         Next
     End Sub
@@ -174,7 +176,7 @@ Public Class vwCompanyTypesCollection
     Public Function Add(ByVal value As vwCompanyTypes) As Integer
         ' ADO.NET rejects a row that already belongs to this table or to another one.
         m_DataTable.AddxCompanyTypesRow(value.xCompanyTypesRow)
-        Return Count
+        Return Count - 1
     End Function
     Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
         Get
