@@ -72,9 +72,10 @@ Public Class vwConfigurationsCollection
                                         ByVal strValue As String, _
                                         ByVal strPC As String) As Integer
 
-        ' The adapter comes from the factory on every call. The count is requested without
-        ' assigning m_Filter, so it is not given the filter that Fill and FillPage pass.
+        ' The adapter comes from the factory on every call. m_Filter is assigned first, so the
+        ' count is given the same filter that Fill and FillPage pass.
         Dim da As PhoneMonitoringBF.IvwConfigurationsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwConfigurationsDataAdapter()
+        da.Filter = m_Filter
         Return da.GetRecordCount(strKey, strValue, strPC)
     End Function
 
@@ -137,7 +138,7 @@ Public Class vwConfigurationsCollection
         Insert(index, CType(value, vwConfigurations))
     End Sub
     Public Sub Insert(ByVal index As Integer, ByVal value As vwConfigurations)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xConfigurationsRow, index)
     End Sub
     Public Sub IList_Remove(ByVal value As Object) Implements IList.Remove
         Remove(CType(value, vwConfigurations))
@@ -153,7 +154,9 @@ Public Class vwConfigurationsCollection
     End Function
     Public Sub Clear() Implements IList.Clear
         Dim o As DataRow
-        For Each o In m_DataTable
+        Dim i As Integer
+        For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+            o = m_DataTable.Rows(i)
             o.Delete()
         Next
     End Sub
@@ -177,7 +180,7 @@ Public Class vwConfigurationsCollection
     Public Function Add(ByVal value As vwConfigurations) As Integer
         ' Fails in ADO.NET if the row is already in this table or belongs to another one.
         m_DataTable.AddxConfigurationsRow(value.xConfigurationsRow)
-        Return Count
+        Return Count - 1
     End Function
     Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
         Get
