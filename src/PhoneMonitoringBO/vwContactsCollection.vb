@@ -137,7 +137,7 @@ Public Class vwContactsCollection
         Insert(index, CType(value, vwContacts))
     End Sub
     Public Sub Insert(ByVal index As Integer, ByVal value As vwContacts)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xContactsRow, index)
     End Sub
     Public Sub IList_Remove(ByVal value As Object) Implements IList.Remove
         Remove(CType(value, vwContacts))
@@ -153,7 +153,9 @@ Public Class vwContactsCollection
     End Function
     Public Sub Clear() Implements IList.Clear
         Dim o As DataRow
-        For Each o In m_DataTable
+        Dim i As Integer
+        For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+            o = m_DataTable.Rows(i)
             o.Delete()
         Next
     End Sub
@@ -177,7 +179,7 @@ Public Class vwContactsCollection
     Public Function Add(ByVal value As vwContacts) As Integer
         ' ADO.NET throws if this row is already in this table or in another one.
         m_DataTable.AddxContactsRow(value.xContactsRow)
-        Return Count
+        Return Count - 1
     End Function
     Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
         Get
