@@ -133,7 +133,7 @@ Public Class vwCountriesCollection
     End Sub
 
     Public Overloads Sub Insert(ByVal index As Integer, ByVal value As vwCountries)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xCountriesRow, index)
     End Sub
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
@@ -158,7 +158,7 @@ Public Class vwCountriesCollection
 
     Public Sub Clear() Implements IList.Clear
         Dim row As DataRow
-        For Each row In m_DataTable
+        For Each row In m_DataTable.Select()
             row.Delete()
         Next row
     End Sub
@@ -183,7 +183,7 @@ Public Class vwCountriesCollection
 
     Public Overloads Function Add(ByVal value As vwCountries) As Integer
         m_DataTable.AddxCountriesRow(value.xCountriesRow)
-        Return Count
+        Return Count - 1
     End Function
 
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
