@@ -150,8 +150,8 @@ Namespace PhoneMonitoringBO
 #End Region
 
 		Public Sub Clear() Implements System.Collections.IList.Clear
-			For Each dataRow As System.Data.DataRow In m_DataTable
-				dataRow.Delete()
+			For index As Integer = m_DataTable.Count - 1 To 0 Step -1
+				m_DataTable(index).Delete()
 			Next
 		End Sub
 #Region "ListBase"
@@ -173,7 +173,7 @@ Namespace PhoneMonitoringBO
 		''' </summary>
 		Public Function Add(ByVal value As vwCompaniesByName) As Integer
 			m_DataTable.AddxCompaniesRow(value.xCompaniesRow)
-			Return Count
+			Return Count - 1
 		End Function
 #End Region
 #Region "CollectionBase"
@@ -533,8 +533,8 @@ Namespace PhoneMonitoringBO
 #End Region
 
 		Public Sub Clear() Implements System.Collections.IList.Clear
-			For Each dataRow As System.Data.DataRow In m_DataTable
-				dataRow.Delete()
+			For index As Integer = m_DataTable.Count - 1 To 0 Step -1
+				m_DataTable(index).Delete()
 			Next
 		End Sub
 #Region "ListBase"
@@ -554,7 +554,7 @@ Namespace PhoneMonitoringBO
 		''' </summary>
 		Public Function Add(ByVal value As vwCompanyInfoContacts) As Integer
 			m_DataTable.AddxContactsRow(value.xContactsRow)
-			Return Count
+			Return Count - 1
 		End Function
 #End Region
 #Region "CollectionBase"
@@ -812,8 +812,8 @@ Namespace PhoneMonitoringBO
 #End Region
 
 		Public Sub Clear() Implements System.Collections.IList.Clear
-			For Each dataRow As System.Data.DataRow In m_DataTable
-				dataRow.Delete()
+			For index As Integer = m_DataTable.Count - 1 To 0 Step -1
+				m_DataTable(index).Delete()
 			Next
 		End Sub
 #Region "ListBase"
@@ -833,7 +833,7 @@ Namespace PhoneMonitoringBO
 		''' </summary>
 		Public Function Add(ByVal value As vwCompanyTypeByBlnShow) As Integer
 			m_DataTable.AddxCompanyTypesRow(value.xCompanyTypesRow)
-			Return Count
+			Return Count - 1
 		End Function
 #End Region
 #Region "CollectionBase"
