@@ -205,7 +205,7 @@ Public Class vwDefaultsCollection
     End Sub
 
     Public Overloads Sub Insert(ByVal index As Integer, ByVal value As vwDefaults)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xDefaultsRow, index)
     End Sub
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
@@ -229,10 +229,10 @@ Public Class vwDefaultsCollection
     End Function
 
     Public Sub Clear() Implements IList.Clear
-        Dim row As DataRow
-        For Each row In m_DataTable
-            row.Delete()
-        Next row
+        Dim i As Integer
+        For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+            m_DataTable.Rows(i).Delete()
+        Next i
     End Sub
 
     ''' <summary>
@@ -254,7 +254,7 @@ Public Class vwDefaultsCollection
 
     Public Overloads Function Add(ByVal value As vwDefaults) As Integer
         m_DataTable.AddxDefaultsRow(value.xDefaultsRow)
-        Return Count
+        Return Count - 1
     End Function
 
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
