@@ -221,7 +221,7 @@ Public Class vwDepartmentCollection
     End Sub
 
     Public Overloads Sub Insert(ByVal index As Integer, ByVal value As vwDepartment)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xDepartmentRow, index)
     End Sub
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
@@ -249,9 +249,11 @@ Public Class vwDepartmentCollection
 
     Public Sub Clear() Implements IList.Clear
         Dim row As DataRow
-        For Each row In m_DataTable
+        Dim i As Integer
+        For i = m_DataTable.Count - 1 To 0 Step -1
+            row = m_DataTable(i)
             row.Delete()
-        Next row
+        Next i
     End Sub
 
     ''' <summary>
@@ -273,7 +275,7 @@ Public Class vwDepartmentCollection
 
     Public Overloads Function Add(ByVal value As vwDepartment) As Integer
         m_DataTable.AddxDepartmentRow(value.xDepartmentRow)
-        Return Count
+        Return Count - 1
     End Function
 
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
