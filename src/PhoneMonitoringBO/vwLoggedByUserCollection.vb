@@ -175,7 +175,7 @@ Namespace PhoneMonitoringBO
         Sub Clear() Implements IList.Clear
             Dim Row As DataRow
 
-            For Each Row In m_DataTable
+            For Each Row In m_DataTable.Select()
                 Row.Delete()
             Next
         End Sub
@@ -198,12 +198,12 @@ Namespace PhoneMonitoringBO
         End Function
 
         ''' <summary>
-        ''' The value's row must not already belong to a table. Returns the count after adding, e.g.
-        ''' 3 when the table held 2 rows.
+        ''' The value's row must not already belong to a table. Returns the index of the new row, e.g.
+        ''' 2 when the table held 2 rows.
         ''' </summary>
         Function Add(ByVal value As vwLoggedByUser) As Integer
             m_DataTable.AddCallRow(value.CallRow)
-            Add = Me.Count
+            Add = Me.Count - 1
         End Function
 
         Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
