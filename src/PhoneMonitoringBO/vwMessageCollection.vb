@@ -155,8 +155,10 @@ Namespace PhoneMonitoringBO
         ''' </summary>
         Sub Clear() Implements IList.Clear
             Dim Row As DataRow
+            Dim i As Integer
 
-            For Each Row In m_DataTable
+            For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+                Row = m_DataTable.Rows(i)
                 Row.Delete()
             Next
         End Sub
@@ -179,12 +181,12 @@ Namespace PhoneMonitoringBO
         End Function
 
         ''' <summary>
-        ''' The value's row must not already belong to a table. Returns the count after adding, e.g.
-        ''' 3 when the table held 2 rows.
+        ''' The value's row must not already belong to a table. Returns the index of the new row, e.g.
+        ''' 2 when the table held 2 rows.
         ''' </summary>
         Function Add(ByVal value As vwMessage) As Integer
             m_DataTable.AddvwMessageRow(value.vwMessageRow)
-            Add = Me.Count
+            Add = Me.Count - 1
         End Function
 
         Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
