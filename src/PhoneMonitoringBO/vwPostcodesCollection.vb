@@ -121,7 +121,7 @@ Namespace PhoneMonitoringBO
         End Function
 
         Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
-            Return Add(CType(value, vwPostcodes))
+            Return Add(CType(value, vwPostcodes)) - 1
         End Function
 
         Public ReadOnly Property IsReadOnly() As Boolean Implements IList.IsReadOnly
@@ -175,7 +175,7 @@ Namespace PhoneMonitoringBO
         Sub Clear() Implements IList.Clear
             Dim Row As DataRow
 
-            For Each Row In m_DataTable
+            For Each Row In m_DataTable.Select()
                 Row.Delete()
             Next
         End Sub
