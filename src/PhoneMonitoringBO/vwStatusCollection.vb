@@ -129,7 +129,7 @@ Public Class vwStatusCollection
     ''' Rows are marked deleted, not removed, so Count does not drop for loaded rows.
     ''' </summary>
     Public Sub Clear() Implements System.Collections.IList.Clear
-        Dim [Enum] As System.Collections.IEnumerator = m_DataTable.GetEnumerator
+        Dim [Enum] As System.Collections.IEnumerator = m_DataTable.Select().GetEnumerator
         Dim dr As DataRow
         Do While [Enum].MoveNext
             dr = [Enum].Current
@@ -154,12 +154,11 @@ Public Class vwStatusCollection
     End Function
 
     ''' <summary>
-    ''' Returns the count after the add, not the new index. On an empty list this returns 1 while
-    ''' the item sits at 0.
+    ''' Returns the index of the new item. On an empty list this returns 0.
     ''' </summary>
     Public Function Add(ByVal value As vwStatus) As Integer
         m_DataTable.AddxStatusRow(value.xStatusRow)
-        Return Count
+        Return Count - 1
     End Function
     Public Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
         Return Add(value)
