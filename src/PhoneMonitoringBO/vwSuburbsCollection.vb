@@ -141,7 +141,9 @@ Public Class vwSuburbsCollection
 
     Public Sub Clear() Implements IList.Clear
         Dim currentRow As System.Data.DataRow
-        For Each currentRow In m_DataTable
+        Dim index As Integer
+        For index = m_DataTable.Rows.Count - 1 To 0 Step -1
+            currentRow = m_DataTable.Rows(index)
             currentRow.Delete()
         Next
     End Sub
@@ -163,12 +165,11 @@ Public Class vwSuburbsCollection
     End Function
 
     ''' <summary>
-    ''' Returns the count after the add, one past the new row's index. Adding to an empty table
-    ''' returns 1, while the row sits at index 0.
+    ''' Returns the index of the new row. Adding to an empty table returns 0.
     ''' </summary>
     Public Function Add(ByVal value As vwSuburbs) As Integer
         m_DataTable.AddxSuburbsRow(value.xSuburbsRow)
-        Return Me.Count
+        Return Me.Count - 1
 
     End Function
 
