@@ -138,7 +138,7 @@ Public Class vwUsersByExactUserNameCollection
 
     Public Sub Clear() Implements IList.Clear
         Dim currentRow As System.Data.DataRow
-        For Each currentRow In m_DataTable
+        For Each currentRow In m_DataTable.Select()
             currentRow.Delete()
         Next
     End Sub
@@ -160,12 +160,12 @@ Public Class vwUsersByExactUserNameCollection
     End Function
 
     ''' <summary>
-    ''' Returns Count after the add, one past the new row's index. From 0 rows, the row lands at
-    ''' index 0 and 1 is returned.
+    ''' Returns the new row's index, one less than Count after the add. From 0 rows, the row lands at
+    ''' index 0 and 0 is returned.
     ''' </summary>
     Public Function Add(ByVal value As vwUsersByExactUserName) As Integer
         m_DataTable.AddxUsersRow(value.xUsersRow)
-        Return Me.Count
+        Return Me.Count - 1
 
     End Function
 
@@ -221,8 +221,11 @@ Public Class vwUsersByExactUserNameCollection
     End Property
 
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        ' The array receives the typed rows, not wrappers.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' The array receives a wrapper for each row.
+        Dim i As Integer
+        For i = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next i
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
