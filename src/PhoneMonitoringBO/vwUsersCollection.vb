@@ -70,7 +70,8 @@ Public Class vwUsersCollection
         Dim DataAdapter As PhoneMonitoringBF.IvwUsersDataAdapter
 
         DataAdapter = DataAdapterFactoryProxy.Instance.GetvwUsersDataAdapter()
-        ' Only the three arguments reach the adapter; the Filter property is not set on it here.
+        ' The Filter property is copied onto the adapter, as for the fills.
+        DataAdapter.Filter = Me.m_Filter
         Return DataAdapter.GetRecordCount(strName, strDescription, blnIsActive)
     End Function
 
@@ -137,9 +138,9 @@ Public Class vwUsersCollection
     End Function
 
     Public Sub Clear() Implements IList.Clear
-        Dim currentRow As System.Data.DataRow
-        For Each currentRow In m_DataTable
-            currentRow.Delete()
+        Dim index As Integer
+        For index = m_DataTable.Count - 1 To 0 Step -1
+            m_DataTable.Rows(index).Delete()
         Next
     End Sub
 
@@ -160,12 +161,12 @@ Public Class vwUsersCollection
     End Function
 
     ''' <summary>
-    ''' The result is the count after the add: with 3 rows before, the new row is at index 3 and 4
+    ''' The result is the index of the new row: with 3 rows before, the new row is at index 3 and 3
     ''' is returned.
     ''' </summary>
     Public Function Add(ByVal value As vwUsers) As Integer
         m_DataTable.AddxUsersRow(value.xUsersRow)
-        Return Me.Count
+        Return Me.Count - 1
 
     End Function
 
@@ -221,8 +222,11 @@ Public Class vwUsersCollection
     End Property
 
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        ' Copies the typed rows themselves, not wrappers.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' Copies new wrappers over the typed rows.
+        Dim i As Integer
+        For i = 0 To m_DataTable.Count - 1
+            array.SetValue(New vwUsers(m_DataTable(i)), index + i)
+        Next
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
