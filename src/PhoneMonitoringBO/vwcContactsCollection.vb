@@ -153,9 +153,11 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements IList.Clear
             Dim r As DataRow
+            Dim i As Integer
             ' Accepted rows stay in the table flagged Deleted, so Count does not drop to 0 after
             ' Clear until changes are accepted.
-            For Each r In m_DataTable
+            For i = m_DataTable.Count - 1 To 0 Step -1
+                r = m_DataTable(i)
                 r.Delete()
             Next
         End Sub
@@ -177,8 +179,8 @@ Namespace PhoneMonitoringBO
             ' Throws for a row already in a table, so an item read from this collection cannot be
             ' added again.
             m_DataTable.AddxContactsRow(value.xContactsRow)
-            ' Returns Count, one past the new row's index: 0 rows before gives 1.
-            Return Count
+            ' Returns the new row's index: 0 rows before gives 0.
+            Return Count - 1
         End Function
 
 
