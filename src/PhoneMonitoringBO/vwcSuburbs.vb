@@ -203,7 +203,7 @@ Public Class vwcSuburbsCollection
 
     Public Sub Clear() Implements IList.Clear
         Dim row As DataRow
-        For Each row In m_DataTable
+        For Each row In m_DataTable.Select()
             row.Delete()
         Next row
     End Sub
@@ -227,7 +227,7 @@ Public Class vwcSuburbsCollection
 
     Public Overloads Function Add(ByVal value As vwcSuburbs) As Integer
         m_DataTable.AddxSuburbsRow(value.xSuburbsRow)
-        Return Count
+        Return Count - 1
     End Function
 
     Public Function IList_Add(ByVal value As Object) As Integer Implements IList.Add
