@@ -71,9 +71,9 @@ Namespace PhoneMonitoringBO
                 Me.m_DataSet.xAddressTypes.AddxAddressTypesRow(Me.m_DataRow)
 			End If
 			DataAdapterFactoryProxy.Instance.GetxAddressTypesDataAdapter().Update(Me.m_DataSet)
-            ' Rebinds to the first row after saving; when the table is empty, the old reference is
-            ' kept.
-            If (Me.m_DataSet.xAddressTypes.Rows.Count > 0) Then
+            ' Rebinds to the first row only when this row has left the table after saving; when the
+            ' table is empty, the old reference is kept.
+            If (Me.m_DataRow.RowState = DataRowState.Detached AndAlso Me.m_DataSet.xAddressTypes.Rows.Count > 0) Then
                 Me.m_DataRow = Me.m_DataSet.xAddressTypes(0)
             End If
 
@@ -84,7 +84,9 @@ Namespace PhoneMonitoringBO
             ' A detached row was never stored, so there is nothing to delete or send.
             If (Not Me.m_DataRow.RowState = DataRowState.Detached) Then
                 Me.m_DataRow.Delete()
-                Me.Update()
+                If (Not Me.m_DataRow.RowState = DataRowState.Detached) Then
+                    Me.Update()
+                End If
             End If
 
 		End Sub
