@@ -259,8 +259,8 @@ Namespace PhoneMonitoringBO
         Public Sub Clear() Implements IList.Clear
 
             ' Rows are only marked deleted; the database changes on the next Update.
-            For Each row As DataRow In Me.m_DataTable
-                row.Delete()
+            For i As Integer = Me.m_DataTable.Count - 1 To 0 Step -1
+                Me.m_DataTable(i).Delete()
             Next
 
         End Sub
@@ -283,8 +283,8 @@ Namespace PhoneMonitoringBO
 
             ' A row already in a table cannot be added again; that throws.
             Me.m_DataTable.AddxAddressTypesRow(value.xAddressTypesRow)
-            ' One past the new row's index: the first add to an empty collection returns 1.
-            Return Count
+            ' The new row's index: the first add to an empty collection returns 0.
+            Return Count - 1
 
         End Function
 
@@ -308,8 +308,10 @@ Namespace PhoneMonitoringBO
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 
-            ' Copies DataRow objects, not xAddressTypes wrappers.
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            ' Copies xAddressTypes wrappers, one per row.
+            For i As Integer = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
 
         End Sub
 
