@@ -67,11 +67,12 @@ Public Class xAddresses
             m_DataSet.xAddresses.AddxAddressesRow(m_DataRow)
         End If
 
+        Dim rowDeleted As Boolean = (m_DataRow.RowState = DataRowState.Deleted)
         DataAdapterFactoryProxy.Instance.GetxAddressesDataAdapter().Update(m_DataSet)
 
-        ' After the save the wrapper points at the first row. If the table is empty, m_DataRow
-        ' keeps its old row.
-        If m_DataSet.xAddresses.Rows.Count > 0 Then
+        ' After the save the wrapper keeps its own row. Only if that row left the table without
+        ' being deleted, and the table holds exactly one row, does it point at that row.
+        If Not rowDeleted AndAlso m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xAddresses.Rows.Count = 1 Then
             m_DataRow = m_DataSet.xAddresses.Item(0)
         End If
     End Sub
