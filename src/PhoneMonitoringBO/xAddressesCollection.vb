@@ -624,7 +624,7 @@ Namespace PhoneMonitoringBO
         Public Sub Clear() Implements IList.Clear
 
             ' Rows are only marked deleted here; they leave the database on the next Update.
-            For Each row As DataRow In Me.m_DataTable
+            For Each row As DataRow In Me.m_DataTable.Select()
                 row.Delete()
             Next
 
@@ -651,9 +651,8 @@ Namespace PhoneMonitoringBO
             ' A row can belong to only one table. A row already in this table or another one is
             ' refused with an exception.
             Me.m_DataTable.AddxAddressesRow(value.xAddressesRow)
-            ' Returns Count after the add, which is one past the new row's index. For example, the
-            ' first row added to an empty collection returns 1 but sits at index 0.
-            Return Count
+            ' Returns the index of the new row, which is the last one in the table.
+            Return Count - 1
 
         End Function
 
