@@ -69,8 +69,8 @@ Namespace PhoneMonitoringBO
                 Me.m_DataSet.xAttachment.AddxAttachmentRow(Me.m_DataRow)
 			End If
 			DataAdapterFactoryProxy.Instance.GetxAttachmentDataAdapter().Update(Me.m_DataSet)
-            If (Me.m_DataSet.xAttachment.Rows.Count > 0) Then
-                ' Rebinds to the first row after saving; an empty table leaves the old reference.
+            If (Me.m_DataSet.xAttachment.Rows.Count = 1 AndAlso Me.m_DataSet.xAttachment.Rows.IndexOf(Me.m_DataRow) < 0) Then
+                ' Rebinds to the only row after saving when the held row left the table; otherwise the old reference stays.
                 Me.m_DataRow = Me.m_DataSet.xAttachment(0)
             End If
 
