@@ -255,7 +255,7 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
-            ' The index is not used; the row is appended at the end.
+            ' The row is inserted at the given index.
             Insert(index, CType(value, xAttachment))
         End Sub
 
@@ -304,7 +304,7 @@ Namespace PhoneMonitoringBO
 
 		Public Sub Insert(ByVal index As Integer, ByVal value As xAttachment)
 
-            Me.Add(value)
+            Me.m_DataTable.Rows.InsertAt(value.xAttachmentRow, index)
 
 		End Sub
 
@@ -324,9 +324,9 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements IList.Clear
 
-            For Each row As DataRow In Me.m_DataTable
+            For i As Integer = Me.m_DataTable.Rows.Count - 1 To 0 Step -1
                 ' Rows are only marked deleted; the database changes on the next Update.
-                row.Delete()
+                Me.m_DataTable.Rows(i).Delete()
             Next
 
         End Sub
@@ -349,9 +349,8 @@ Namespace PhoneMonitoringBO
 
             ' A row already in this or another table cannot be added again; that throws.
             Me.m_DataTable.AddxAttachmentRow(value.xAttachmentRow)
-            ' Returns Count after the add, one past the new row's index: the first add to an empty
-            ' collection returns 1 for index 0.
-            Return Count
+            ' Returns the new row's index, the last position in the table.
+            Return Count - 1
 
         End Function
 
