@@ -55,9 +55,9 @@ Public Class xAttachmentType
             m_DataSet.xAttachmentType.AddxAttachmentTypeRow(m_DataRow)
         End If
         PhoneMonitoringBF.DataAdapterFactoryProxy.Instance.GetxAttachmentTypeDataAdapter().Update(m_DataSet)
-        ' Re-points to row 0 after saving. When several rows share the dataset, this may be a
-        ' different row.
-        If (m_DataSet.xAttachmentType.Rows.Count > 0) Then
+        ' Re-points to row 0 after saving only when this row is no longer in the table, so a row
+        ' that shares the dataset with others stays wrapped.
+        If (m_DataSet.xAttachmentType.Rows.Count > 0 AndAlso m_DataRow.RowState = DataRowState.Detached) Then
             m_DataRow = m_DataSet.xAttachmentType(0)
         End If
     End Sub
