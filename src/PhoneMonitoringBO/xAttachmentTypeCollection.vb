@@ -161,8 +161,8 @@ Public Class xAttachmentTypeCollection
 
     Public Sub Clear() Implements System.Collections.IList.Clear
         ' Rows are only marked here; the stored records go when Update runs.
-        For Each dataRow As Data.DataRow In m_DataTable
-            dataRow.Delete()
+        For i As Integer = (m_DataTable.Count - 1) To 0 Step -1
+            m_DataTable.Item(i).Delete()
         Next
     End Sub
 
@@ -180,10 +180,10 @@ Public Class xAttachmentTypeCollection
     End Function
 
     Public Function Add(ByVal value As xAttachmentType) As Integer
-        ' Throws if the row already belongs to a table. Returns Count after the add: with 3 rows
-        ' present, the new row sits at index 3 and 4 is returned.
+        ' Throws if the row already belongs to a table. Returns the new row's index: with 3 rows
+        ' present, the new row sits at index 3 and 3 is returned.
         m_DataTable.AddxAttachmentTypeRow(value.xAttachmentTypeRow)
-        Return Me.Count
+        Return (Me.Count - 1)
     End Function
 
     Public ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
@@ -205,9 +205,11 @@ Public Class xAttachmentTypeCollection
     End Property
 
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-        ' Copies the typed rows themselves, not the wrappers that the indexer and enumerator hand
-        ' out.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' Copies the same wrappers that the indexer and enumerator hand out, not the typed rows
+        ' themselves.
+        For i As Integer = 0 To (m_DataTable.Count - 1)
+            array.SetValue(Me.Item(i), (index + i))
+        Next
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
