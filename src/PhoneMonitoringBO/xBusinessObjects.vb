@@ -639,7 +639,7 @@ Public Class xPostcodes
 		da = DataAdapterFactoryProxy.Instance.GetxPostcodesDataAdapter()
 		da.Update(m_DataSet)
 		' The guard covers the empty set left after a saved delete.
-		If m_DataSet.xPostcodes.Rows.Count > 0 Then
+		If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xPostcodes.Rows.Count > 0 Then
 			m_DataRow = m_DataSet.xPostcodes(0)
 		End If
 	End Sub
@@ -809,7 +809,9 @@ Public Class xPostcodesCollection
 
 	Public Sub Clear() Implements IList.Clear
 		Dim row As DataRow
-		For Each row In m_DataTable
+		Dim i As Integer
+		For i = m_DataTable.Rows.Count - 1 To 0 Step -1
+			row = m_DataTable.Rows(i)
 			row.Delete()
 		Next
 	End Sub
