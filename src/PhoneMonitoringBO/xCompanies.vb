@@ -55,9 +55,9 @@ Public Class xCompanies
             m_DataSet.xCompanies.AddxCompaniesRow(m_DataRow)
         End If
         PhoneMonitoringBF.DataAdapterFactoryProxy.Instance.GetxCompaniesDataAdapter().Update(m_DataSet)
-        ' Re-points to row 0 after saving. When several rows share one dataset, this can be
-        ' another company.
-        If (m_DataSet.xCompanies.Rows.Count > 0) Then
+        ' Re-points to row 0 only when the saved row has left the table (after a delete), so a
+        ' wrapper for another row of a shared dataset keeps its own company.
+        If (m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xCompanies.Rows.Count > 0) Then
             m_DataRow = m_DataSet.xCompanies(0)
         End If
     End Sub
