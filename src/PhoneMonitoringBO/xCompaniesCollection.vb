@@ -185,7 +185,7 @@ Public Class xCompaniesCollection
 
     Public Sub Clear() Implements System.Collections.IList.Clear
         ' Rows are only marked; stored records go when Update runs.
-        For Each dataRow As Data.DataRow In m_DataTable
+        For Each dataRow As Data.DataRow In m_DataTable.Select()
             dataRow.Delete()
         Next
     End Sub
@@ -203,12 +203,12 @@ Public Class xCompaniesCollection
     End Function
 
     ''' <summary>
-    ''' Throws if the row already belongs to a table. Returns Count after the add: with 3 rows
-    ''' present, the row lands at index 3 and 4 is returned.
+    ''' Throws if the row already belongs to a table. Returns the new row's index: with 3 rows
+    ''' present, the row lands at index 3 and 3 is returned.
     ''' </summary>
     Public Function Add(ByVal value As xCompanies) As Integer
         m_DataTable.AddxCompaniesRow(value.xCompaniesRow)
-        Return Me.Count
+        Return (Me.Count - 1)
     End Function
 
     Public ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
@@ -230,8 +230,10 @@ Public Class xCompaniesCollection
     End Property
 
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-        ' Copies the typed rows, not wrappers.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' Copies a new wrapper around each typed row.
+        For i As Integer = 0 To (m_DataTable.Count - 1)
+            array.SetValue(New xCompanies(m_DataTable.Item(i)), (index + i))
+        Next
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
