@@ -54,15 +54,18 @@ Public Class xCompanyTypes
             m_DataSet.xCompanyTypes.AddxCompanyTypesRow(m_DataRow)
         End If
         PhoneMonitoringBF.DataAdapterFactoryProxy.Instance.GetxCompanyTypesDataAdapter().Update(m_DataSet)
-        If (m_DataSet.xCompanyTypes.Rows.Count > 0) Then
-            ' Re-points to row 0. With several rows in a shared dataset, this may be another type.
+        If (m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xCompanyTypes.Rows.Count > 0) Then
+            ' Re-points to row 0 only when this row has left the table.
             m_DataRow = m_DataSet.xCompanyTypes(0)
         End If
     End Sub
     
     Public Sub Delete()
         ' A detached row was never stored, so nothing is deleted or saved.
-        If (m_DataRow.RowState <> DataRowState.Detached) Then
+        If (m_DataRow.RowState = DataRowState.Added) Then
+            ' An added row was never stored, so deleting it just discards it.
+            m_DataRow.Delete()
+        ElseIf (m_DataRow.RowState <> DataRowState.Detached) Then
             m_DataRow.Delete()
             Update()
         End If
