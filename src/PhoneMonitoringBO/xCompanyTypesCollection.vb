@@ -158,8 +158,10 @@ Public Class xCompanyTypesCollection
 
     Public Sub Clear() Implements System.Collections.IList.Clear
         ' Rows are only marked; stored records go when Update runs.
-        For Each dataRow As Data.DataRow In m_DataTable
-            dataRow.Delete()
+        For i As Integer = (m_DataTable.Rows.Count - 1) To 0 Step -1
+            If (m_DataTable.Rows(i).RowState <> Data.DataRowState.Deleted) Then
+                m_DataTable.Rows(i).Delete()
+            End If
         Next
     End Sub
 
@@ -176,10 +178,10 @@ Public Class xCompanyTypesCollection
     End Function
 
     Public Function Add(ByVal value As xCompanyTypes) As Integer
-        ' Throws if the row already belongs to a table. Returns Count after the add: with 3 rows
-        ' present, the row sits at index 3 and 4 is returned.
+        ' Throws if the row already belongs to a table. Returns the new row's index: with 3 rows
+        ' present, the row sits at index 3 and 3 is returned.
         m_DataTable.AddxCompanyTypesRow(value.xCompanyTypesRow)
-        Return Me.Count
+        Return (Me.Count - 1)
     End Function
 
     Public ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
@@ -201,8 +203,10 @@ Public Class xCompanyTypesCollection
     End Property
 
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-        ' Copies the typed rows, not wrappers.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' Copies a new wrapper for each typed row.
+        For i As Integer = 0 To (m_DataTable.Count - 1)
+            array.SetValue(New xCompanyTypes(m_DataTable.Item(i)), (index + i))
+        Next
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
