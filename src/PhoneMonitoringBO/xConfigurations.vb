@@ -54,9 +54,9 @@ Public Class xConfigurations
             m_DataSet.xConfigurations.AddxConfigurationsRow(m_DataRow)
         End If
         PhoneMonitoringBF.DataAdapterFactoryProxy.Instance.GetxConfigurationsDataAdapter().Update(m_DataSet)
-        If (m_DataSet.xConfigurations.Rows.Count > 0) Then
-            ' Re-points to row 0. With several settings in one dataset, this may be a different
-            ' key.
+        If (m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xConfigurations.Rows.Count > 0) Then
+            ' Re-points to row 0 only when the current row was deleted. With several settings in
+            ' one dataset, this may be a different key.
             m_DataRow = m_DataSet.xConfigurations(0)
         End If
     End Sub
