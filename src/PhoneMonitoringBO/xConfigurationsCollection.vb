@@ -171,7 +171,7 @@ Namespace PhoneMonitoringBO
             End Sub
 
             Public Sub Insert(ByVal index As Integer, ByVal value As xConfigurations)
-                Add(value)
+                m_DataTable.Rows.InsertAt(value.xConfigurationsRow, index)
 
             End Sub
 
@@ -188,8 +188,8 @@ Namespace PhoneMonitoringBO
             End Function
 
             Public Sub Clear() Implements IList.Clear
-                For Each row As DataRow In m_DataTable
-                    row.Delete()
+                For index As Integer = m_DataTable.Count - 1 To 0 Step -1
+                    m_DataTable(index).Delete()
                 Next
             End Sub
 
@@ -218,7 +218,7 @@ Namespace PhoneMonitoringBO
                 ' The Add method of the DataTable will append value to the end of the 
                 ' collection.
                 m_DataTable.AddxConfigurationsRow(value.xConfigurationsRow)
-                Return Count()
+                Return Count() - 1
 
             End Function
 
