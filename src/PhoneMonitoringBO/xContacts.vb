@@ -80,8 +80,8 @@ Namespace PhoneMonitoringBO
             DataAdapterFactoryProxy.Instance.GetxContactsDataAdapter().Update(m_DataSet)
 
             'Reload the row from the dataset
-            If m_DataSet.xContacts.Rows.Count > 0 Then
-                ' When the table is empty, the current row reference is kept.
+            If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xContacts.Rows.Count > 0 Then
+                ' While the row is still in the table, or the table is empty, the current row reference is kept.
                 m_DataRow = m_DataSet.xContacts(0)
             End If
 
