@@ -255,7 +255,7 @@ Namespace PhoneMonitoringBO
             End Sub
 
             Public Sub Insert(ByVal index As Integer, ByVal value As xContacts)
-                Add(value)
+                m_DataTable.Rows.InsertAt(value.xContactsRow, index)
 
             End Sub
 
@@ -272,8 +272,8 @@ Namespace PhoneMonitoringBO
             End Function
 
             Public Sub Clear() Implements IList.Clear
-                For Each row As DataRow In m_DataTable
-                    row.Delete()
+                For index As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+                    m_DataTable.Rows(index).Delete()
                 Next
             End Sub
 
@@ -302,7 +302,7 @@ Namespace PhoneMonitoringBO
                 ' The Add method of the DataTable will append value to the end of the 
                 ' collection.
                 m_DataTable.AddxContactsRow(value.xContactsRow)
-                Return Count()
+                Return Count() - 1
 
             End Function
 
