@@ -75,7 +75,7 @@ Namespace PhoneMonitoringBO
             DataAdapterFactoryProxy.Instance.GetxCountriesDataAdapter().Update(m_DataSet)
 
             'Reload the row from the dataset
-            If m_DataSet.xCountries.Rows.Count > 0 Then
+            If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xCountries.Rows.Count > 0 Then
                 m_DataRow = m_DataSet.xCountries(0)
             End If
 
