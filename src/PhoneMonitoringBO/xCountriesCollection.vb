@@ -170,7 +170,7 @@ Namespace PhoneMonitoringBO
             End Sub
 
             Public Sub Insert(ByVal index As Integer, ByVal value As xCountries)
-                Add(value)
+                m_DataTable.Rows.InsertAt(value.xCountriesRow, index)
 
             End Sub
 
@@ -186,9 +186,9 @@ Namespace PhoneMonitoringBO
             End Function
 
             Public Sub Clear() Implements IList.Clear
-                For Each row As DataRow In m_DataTable
-                    row.Delete()
-                Next
+                For index As Integer = m_DataTable.Rows.Count - 1 To 0 Step -1
+                    m_DataTable.Rows(index).Delete()
+                Next index
             End Sub
 
             ''' <summary>
@@ -216,7 +216,7 @@ Namespace PhoneMonitoringBO
                 ' The Add method of the DataTable will append value to the end of the 
                 ' collection.
                 m_DataTable.AddxCountriesRow(value.xCountriesRow)
-                Return Count()
+                Return Count() - 1
 
             End Function
 
