@@ -75,7 +75,7 @@ Namespace PhoneMonitoringBO
             DataAdapterFactoryProxy.Instance.GetxDefaultsDataAdapter().Update(m_DataSet)
 
             'Reload the row from the dataset
-            If m_DataSet.xDefaults.Rows.Count > 0 Then
+            If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xDefaults.Rows.Count > 0 Then
                 m_DataRow = m_DataSet.xDefaults(0)
             End If
 
@@ -87,10 +87,11 @@ Namespace PhoneMonitoringBO
         Public Sub Delete()
 
             If Not m_DataRow.RowState = DataRowState.Detached Then
+                Dim wasAdded As Boolean = (m_DataRow.RowState = DataRowState.Added)
                 'Delete the row
                 m_DataRow.Delete()
                 'Update
-                Update()
+                If Not wasAdded Then Update()
             End If
 
         End Sub
