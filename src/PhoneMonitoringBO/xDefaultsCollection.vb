@@ -137,7 +137,7 @@ Namespace PhoneMonitoringBO
         End Function
 
         Public Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
-            Return Me.Add(CType(value, xDefaults))
+            Return Me.Add(CType(value, xDefaults)) - 1
         End Function
 
         Public ReadOnly Property IsReadOnly() As Boolean Implements System.Collections.IList.IsReadOnly
@@ -186,7 +186,7 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements System.Collections.IList.Clear
             Dim ie As IEnumerator
-            ie = Me.m_DataTable.GetEnumerator()
+            ie = Me.m_DataTable.Select().GetEnumerator()
             Dim dr As DataRow
             While ie.MoveNext()
                 dr = CType(ie.Current, DataRow)
