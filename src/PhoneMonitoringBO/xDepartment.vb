@@ -179,7 +179,7 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements System.Collections.IList.Clear
             Dim ie As IEnumerator
-            ie = Me.m_DataTable.GetEnumerator()
+            ie = New ArrayList(Me.m_DataTable.Rows).GetEnumerator()
             Dim dr As DataRow
             While ie.MoveNext()
                 dr = CType(ie.Current, DataRow)
@@ -353,9 +353,9 @@ Namespace PhoneMonitoringBO
             ' The whole set is saved, so a row shared with a collection also sends that
             ' collection's pending changes.
             DataAdapterFactoryProxy.Instance.GetxDepartmentDataAdapter.Update(Me.m_DataSet)
-            ' Afterwards the object points at the table's first row, whatever the adapter left
-            ' there. With an empty table the old reference is kept.
-            If Me.m_DataSet.xDepartment.Rows.Count > 0 Then
+            ' If the adapter left this row detached, the object points at the table's first row
+            ' afterwards. With an empty table the old reference is kept.
+            If Me.m_DataSet.xDepartment.Rows.Count > 0 AndAlso Me.m_DataRow.RowState = DataRowState.Detached Then
                 Me.m_DataRow = Me.m_DataSet.xDepartment(0)
             End If
         End Sub
@@ -364,8 +364,11 @@ Namespace PhoneMonitoringBO
             ' A detached row was never stored, so there is nothing to delete. Otherwise the delete
             ' is saved at once.
             If Not Me.m_DataRow.RowState = DataRowState.Detached Then
+                Dim wasAdded As Boolean = (Me.m_DataRow.RowState = DataRowState.Added)
                 Me.m_DataRow.Delete()
-                Update()
+                If Not wasAdded Then
+                    Update()
+                End If
             End If
         End Sub
 
