@@ -155,7 +155,7 @@ Namespace PhoneMonitoringBO
         End Function
 
         Public Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
-            Return Me.Add(CType(value, xErrorLogging))
+            Return Me.Add(CType(value, xErrorLogging)) - 1
         End Function
 
         Public ReadOnly Property IsReadOnly() As Boolean Implements System.Collections.IList.IsReadOnly
@@ -204,7 +204,7 @@ Namespace PhoneMonitoringBO
 
         Public Sub Clear() Implements System.Collections.IList.Clear
             Dim ie As IEnumerator
-            ie = Me.m_DataTable.GetEnumerator()
+            ie = New ArrayList(Me.m_DataTable.Rows).GetEnumerator()
             Dim dr As DataRow
             While ie.MoveNext()
                 dr = CType(ie.Current, DataRow)
@@ -377,9 +377,9 @@ Namespace PhoneMonitoringBO
             ' The whole set is saved, so a row shared with a collection also sends that
             ' collection's pending changes.
             DataAdapterFactoryProxy.Instance.GetxErrorLoggingDataAdapter.Update(Me.m_DataSet)
-            ' Afterwards the object points at the table's first row; with an empty table the old
-            ' reference is kept.
-            If Me.m_DataSet.xErrorLogging.Rows.Count > 0 Then
+            ' If the adapter left this row detached, the object points at the table's first row
+            ' afterwards. With an empty table the old reference is kept.
+            If Me.m_DataSet.xErrorLogging.Rows.Count > 0 AndAlso Me.m_DataRow.RowState = DataRowState.Detached Then
                 Me.m_DataRow = Me.m_DataSet.xErrorLogging(0)
             End If
         End Sub
