@@ -55,7 +55,7 @@ Namespace PhoneMonitoringBO
             DA = DataAdapterFactoryProxy.Instance.GetxSalutationDataAdapter()
             ' Saves the whole dataset, including other pending rows in it.
             DA.Update(m_DataSet)
-            If m_DataSet.xSalutation.Rows.Count > 0 Then
+            If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xSalutation.Rows.Count > 0 Then
                 m_DataRow = m_DataSet.xSalutation(0)
             End If
         End Sub
@@ -63,8 +63,11 @@ Namespace PhoneMonitoringBO
         Public Sub Delete()
             ' A detached row was never stored, so there is nothing to delete.
             If m_DataRow.RowState <> DataRowState.Detached Then
+                Dim wasAdded As Boolean = (m_DataRow.RowState = DataRowState.Added)
                 m_DataRow.Delete()
-                Update()
+                If Not wasAdded Then
+                    Update()
+                End If
             End If
         End Sub
 
