@@ -55,7 +55,7 @@ Namespace PhoneMonitoringBO
             DA = DataAdapterFactoryProxy.Instance.GetxStatusDataAdapter()
             ' Saves the whole dataset, including other pending rows in it.
             DA.Update(m_DataSet)
-            If m_DataSet.xStatus.Rows.Count > 0 Then
+            If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xStatus.Rows.Count = 1 Then
                 m_DataRow = m_DataSet.xStatus(0)
             End If
         End Sub
