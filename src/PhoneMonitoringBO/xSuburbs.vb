@@ -56,8 +56,9 @@ Public Class xSuburbs
 
 		DataAdapterFactoryProxy.Instance.GetxSuburbsDataAdapter.Update(m_DataSet)
 
-		' The count check keeps an empty table from throwing here.
-		If m_DataSet.xSuburbs.Rows.Count > 0 Then
+		' The count check keeps an empty table from throwing here; only a row that has left the
+		' table is rebound.
+		If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xSuburbs.Rows.Count > 0 Then
 			m_DataRow = m_DataSet.xSuburbs(0)
 		End If
 
