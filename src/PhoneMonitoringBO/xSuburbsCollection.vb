@@ -116,7 +116,7 @@ Public Class xSuburbsCollection
 	End Sub
 
 	Public Sub Insert(ByVal index As Integer, ByVal value As xSuburbs) 
-		Me.Add(value)
+		m_DataTable.Rows.InsertAt(value.xSuburbsRow, index)
 	End Sub
 
 	Public Sub IList_Remove(ByVal value As Object) Implements System.Collections.IList.Remove
@@ -139,7 +139,7 @@ Public Class xSuburbsCollection
 
 	Public Sub Clear() Implements System.Collections.IList.Clear
 		' Each row is marked Deleted, so Update then removes them from the store.
-		Dim myItemEnumerator As System.Collections.IEnumerator = m_DataTable.GetEnumerator
+		Dim myItemEnumerator As System.Collections.IEnumerator = m_DataTable.Select().GetEnumerator
 		Dim row As System.Data.DataRow
 		While myItemEnumerator.MoveNext
 			row = myItemEnumerator.Current
@@ -166,7 +166,7 @@ Public Class xSuburbsCollection
 
 	Public Function Add(ByVal value As xSuburbs) As Integer
 		m_DataTable.AddxSuburbsRow(value.xSuburbsRow)
-		Return Me.Count
+		Return Me.Count - 1
 	End Function
 
 	Public ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
