@@ -56,8 +56,9 @@ Public Class xUsers
 
 		DataAdapterFactoryProxy.Instance.GetxUsersDataAdapter.Update(m_DataSet)
 
-		' The count check keeps an empty table from throwing here.
-		If m_DataSet.xUsers.Rows.Count > 0 Then
+		' The count check keeps an empty table from throwing here; only a row that has left the
+		' table is rebound.
+		If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xUsers.Rows.Count > 0 Then
 			m_DataRow = m_DataSet.xUsers(0)
 		End If
 
@@ -76,8 +77,14 @@ Public Class xUsers
 	Public Sub Delete()
 		' A Detached row was never stored, so there is nothing to delete.
 		If Not m_DataRow.RowState = DataRowState.Detached Then
+			Dim wasAdded As Boolean = (m_DataRow.RowState = DataRowState.Added)
 			m_DataRow.Delete()
-			Update()
+			If wasAdded Then
+				' An Added row is discarded by Delete, so only the other pending changes are saved.
+				DataAdapterFactoryProxy.Instance.GetxUsersDataAdapter.Update(m_DataSet)
+			Else
+				Update()
+			End If
 		End If
 	End Sub
 
