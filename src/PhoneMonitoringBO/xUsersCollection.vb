@@ -145,7 +145,7 @@ Public Class xUsersCollection
 	End Sub
 
 	Public Sub Insert(ByVal index As Integer, ByVal value As xUsers) 
-		Me.Add(value)
+		m_DataTable.Rows.InsertAt(value.xUsersRow, index)
 	End Sub
 
 	Public Sub IList_Remove(ByVal value As Object) Implements System.Collections.IList.Remove
@@ -168,7 +168,7 @@ Public Class xUsersCollection
 
 	Public Sub Clear() Implements System.Collections.IList.Clear
 		' Each row is marked Deleted, so Update then removes them from the store.
-		Dim myItemEnumerator As System.Collections.IEnumerator = m_DataTable.GetEnumerator
+		Dim myItemEnumerator As System.Collections.IEnumerator = m_DataTable.Select().GetEnumerator
 		Dim row As System.Data.DataRow
 		While myItemEnumerator.MoveNext
 			row = myItemEnumerator.Current
@@ -195,7 +195,7 @@ Public Class xUsersCollection
 
 	Public Function Add(ByVal value As xUsers) As Integer
 		m_DataTable.AddxUsersRow(value.xUsersRow)
-		Return Me.Count
+		Return Me.Count - 1
 	End Function
 
 	Public ReadOnly Property IsFixedSize() As Boolean Implements System.Collections.IList.IsFixedSize
