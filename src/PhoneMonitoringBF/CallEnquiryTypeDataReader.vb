@@ -13,6 +13,7 @@ Public Class CallEnquiryTypeDataReader
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     Private dsDefault As Deklarit.Data.DataStore
     Private connDefault As ReadWriteConnection
@@ -37,6 +38,7 @@ Public Class CallEnquiryTypeDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -125,12 +127,13 @@ Public Class CallEnquiryTypeDataReader
         m_Disposed = False
         m_Closed = False
         scmdbuf = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             ' With no transaction set, the one stored in the thread's named DeKlarit slot is used,
             ' so the reader joins an ambient transaction.
             Transaction = System.Threading.Thread.GetData( _
                 System.Threading.Thread.GetNamedDataSlot( _
                     DeklaritTransaction.TransactionSlotName))
+            m_SlotTransaction = True
         End If
     End Sub
 End Class

@@ -9,6 +9,7 @@ Public Class CallPriorityDataReader
     Private scmdbuf As String
     Private m_Disposed As Boolean            ' to detect redundant calls
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
     Private dsDefault As Deklarit.Data.DataStore
     Private connDefault As Deklarit.Data.ReadWriteConnection
     Private cmCallPrioritySelect5 As Deklarit.Data.ReadWriteCommand
@@ -19,6 +20,7 @@ Public Class CallPriorityDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 		dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", PhoneMonitoringBF.Configuration.ConnectionString, PhoneMonitoringBF.DeklaritTransaction.TransactionSlotName)
 		m_Disposed = False
@@ -31,6 +33,7 @@ Public Class CallPriorityDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			m_SlotTransaction = False
 		End Set
 	End Property
 
@@ -93,9 +96,12 @@ Public Class CallPriorityDataReader
 
 		scmdbuf = ""
 
-		' An explicitly set Transaction takes precedence; only when none is set is the transaction
-		' from this thread's named data slot used.
-		If Me.Transaction Is Nothing Then Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(PhoneMonitoringBF.DeklaritTransaction.TransactionSlotName))
+		' An explicitly set Transaction takes precedence; only when none is set explicitly is the
+		' transaction from this thread's named data slot used.
+		If Me.Transaction Is Nothing OrElse m_SlotTransaction Then
+			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(PhoneMonitoringBF.DeklaritTransaction.TransactionSlotName))
+			m_SlotTransaction = True
+		End If
 	End Sub
 End Class
 End Namespace

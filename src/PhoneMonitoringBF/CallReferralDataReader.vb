@@ -11,6 +11,7 @@ Namespace PhoneMonitoringBF
         Private scmdbuf As String
         Private m_Disposed As Boolean
         Private m_Closed As Boolean
+        Private m_SlotTransaction As Boolean
         Private dsDefault As Deklarit.Data.DataStore
         Private connDefault As Deklarit.Data.ReadWriteConnection
         Private cmCallReferralSelect5 As Deklarit.Data.ReadWriteCommand
@@ -20,6 +21,7 @@ Namespace PhoneMonitoringBF
         End Sub
 
         Private Sub init_reader()
+            If Not Me.dsDefault Is Nothing Then Me.Dispose()
             Me.Initialize()
 
             Me.dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -34,6 +36,7 @@ Namespace PhoneMonitoringBF
             End Get
             Set(ByVal Value As IDbTransaction)
                 daCurrentTransaction = Value
+                m_SlotTransaction = False
             End Set
         End Property
 
@@ -104,9 +107,12 @@ Namespace PhoneMonitoringBF
             Me.m_Disposed = False
             Me.m_Closed = False
             Me.scmdbuf = ""
-            ' An explicitly set Transaction wins; only when none is set is the ambient one taken
-            ' from the thread's named data slot, so the reader joins that transaction.
-            If Me.Transaction Is Nothing Then Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            ' An explicitly set Transaction wins; only when none is set explicitly is the ambient
+            ' one taken from the thread's named data slot, so the reader joins that transaction.
+            If Me.Transaction Is Nothing OrElse Me.m_SlotTransaction Then
+                Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                Me.m_SlotTransaction = True
+            End If
         End Sub
     End Class
 End Namespace

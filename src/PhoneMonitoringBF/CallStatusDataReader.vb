@@ -16,6 +16,7 @@ Namespace PhoneMonitoringBF
 
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     Private dsDefault As DataStore
     Private connDefault As ReadWriteConnection
@@ -27,6 +28,7 @@ Namespace PhoneMonitoringBF
     End Sub
 
     Private Sub init_reader()
+      If Not dsDefault Is Nothing Then Dispose()
       Initialize()
       dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
       m_Disposed = False
@@ -41,6 +43,7 @@ Namespace PhoneMonitoringBF
       End Get
       Set(ByVal Value As System.Data.IDbTransaction)
         Me.daCurrentTransaction = Value
+        Me.m_SlotTransaction = False
       End Set
     End Property
 
@@ -81,7 +84,7 @@ Namespace PhoneMonitoringBF
           ' Nested Finally blocks dispose the data store even if closing the reader or connection
           ' throws.
           Try
-            connDefault.Close()
+            If Not connDefault Is Nothing Then connDefault.Close()
           Finally
             Cleanup()
           End Try
@@ -95,7 +98,7 @@ Namespace PhoneMonitoringBF
 
 
     Protected Sub Cleanup()
-      Me.dsDefault.Dispose()
+      If Not Me.dsDefault Is Nothing Then Me.dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -104,7 +107,10 @@ Namespace PhoneMonitoringBF
       Me.scmdbuf = ""
       ' A transaction set through the Transaction property takes precedence; otherwise the one
       ' stored in the thread's named slot is joined, which may be Nothing.
-      If Transaction Is Nothing Then Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      If Transaction Is Nothing OrElse Me.m_SlotTransaction Then
+        Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        Me.m_SlotTransaction = True
+      End If
     End Sub
 
 

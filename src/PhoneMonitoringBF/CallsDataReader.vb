@@ -14,6 +14,7 @@ Public Class CallsDataReader
     Private daCurrentTransaction As IDbTransaction
     Private scmdbuf As String
     Private m_Disposed, m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
     Private dsDefault As DataStore
     Private connDefault As ReadWriteConnection
     Private cmCallSelect13 As ReadWriteCommand
@@ -66,6 +67,7 @@ Public Class CallsDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -474,8 +476,8 @@ Public Class CallsDataReader
 
     ''' <summary>
     ''' The transaction is read from the calling thread's named data slot only when none was
-    ''' assigned, so an explicit Transaction always takes precedence. A slot filled on another
-    ''' thread is not seen here, and an unset slot leaves Transaction as Nothing.
+    ''' explicitly assigned, so an explicit Transaction always takes precedence. A slot filled on
+    ''' another thread is not seen here, and an unset slot leaves Transaction as Nothing.
     ''' </summary>
     Private Sub Initialize()
         m_Disposed = False
@@ -483,8 +485,10 @@ Public Class CallsDataReader
         scmdbuf = ""
 
         ' if the transaction has not been assigned, get the data slot
-        If Transaction Is Nothing Then _
-        Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
+            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
+        End If
     End Sub
 
 #End Region

@@ -16,6 +16,7 @@ Public Class CompanyTradeAsDataReader
   Private scmdbuf As String
   Private m_Disposed As Boolean
   Private m_Closed As Boolean
+  Private m_SlotTransaction As Boolean
 
   Private dsDefault As DataStore
   Private connDefault As ReadWriteConnection
@@ -31,6 +32,7 @@ Public Class CompanyTradeAsDataReader
 
 #Region "Methods"
   Private Sub init_reader()
+    If Not dsDefault Is Nothing Then Dispose()
     Initialize()
     dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
     m_Disposed = False
@@ -44,6 +46,7 @@ Public Class CompanyTradeAsDataReader
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      m_SlotTransaction = False
     End Set
   End Property
 
@@ -136,8 +139,9 @@ Public Class CompanyTradeAsDataReader
     scmdbuf = ""
     ' If no transaction was set, take the one stored in the thread's named data slot, so calls on
     ' the same thread join the ambient DeKlarit transaction.
-    If Me.Transaction Is Nothing Then
+    If Me.Transaction Is Nothing OrElse m_SlotTransaction Then
       Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      m_SlotTransaction = True
     End If
   End Sub
 

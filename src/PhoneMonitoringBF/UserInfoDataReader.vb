@@ -17,6 +17,7 @@ Namespace PhoneMonitoringBF
         Private scmdbuf As String
         Private m_Disposed As Boolean
         Private m_Closed As Boolean
+        Private m_SlotTransaction As Boolean
 
         Dim dsDefault As DataStore
         Dim connDefault As ReadWriteConnection
@@ -30,6 +31,7 @@ Namespace PhoneMonitoringBF
         End Sub
 
         Private Sub init_reader()
+            If Not dsDefault Is Nothing Then Dispose()
             Initialize()
             ' A new data store is built on every call, and Cleanup disposes it.
             dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -46,6 +48,7 @@ Namespace PhoneMonitoringBF
             End Get
             Set(ByVal pTransaction As System.Data.IDbTransaction)
                 daCurrentTransaction = pTransaction
+                m_SlotTransaction = False
             End Set
         End Property
 
@@ -194,7 +197,7 @@ Namespace PhoneMonitoringBF
                     End If
                 Finally
                     Try
-                        connDefault.Close()
+                        If Not connDefault Is Nothing Then connDefault.Close()
                     Finally
                         Cleanup()
                     End Try
@@ -207,7 +210,7 @@ Namespace PhoneMonitoringBF
         End Sub
        
         Protected Sub Cleanup()
-            dsDefault.Dispose()
+            If Not dsDefault Is Nothing Then dsDefault.Dispose()
         End Sub
 
         Private Sub Initialize()
@@ -215,13 +218,14 @@ Namespace PhoneMonitoringBF
             m_Closed = False
             scmdbuf = ""
 
-            If Transaction Is Nothing Then
+            If Transaction Is Nothing OrElse m_SlotTransaction Then
 
                 ' When no transaction was set, the ambient one is taken from the thread's named
                 ' data slot. This happens before a connection is requested, so that all commands
-                ' on this instance join it. Once picked up, it stays set for later calls on the
-                ' same instance.
+                ' of this call join it. Later calls on the same instance take it from the slot
+                ' again.
                 Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                m_SlotTransaction = True
 
             End If
 

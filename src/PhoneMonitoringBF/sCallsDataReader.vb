@@ -126,6 +126,7 @@ Namespace PhoneMonitoringBF
 
             Set(ByVal Value As IDbTransaction)
                 Me.daCurrentTransaction = Value
+                Me.m_SlotTransaction = False
             End Set
         End Property
 
@@ -192,6 +193,7 @@ Namespace PhoneMonitoringBF
 
         Private m_Disposed As Boolean
         Private m_Closed As Boolean
+        Private m_SlotTransaction As Boolean
 
         ''' <summary>
         ''' m_Disposed makes repeat calls do nothing. The nested Finally blocks still close the
@@ -307,11 +309,12 @@ Namespace PhoneMonitoringBF
             scmdbuf = ""
             m_WhereString = ""
 
-            If Transaction Is Nothing Then
+            If Transaction Is Nothing OrElse m_SlotTransaction Then
 
                 ' If no transaction was set, the one stored in the thread's named slot is used.
-                ' Once taken, it stays for later opens.
+                ' Once taken, it is read from the slot again on later opens.
                 Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                m_SlotTransaction = True
             End If
 
         End Sub

@@ -19,6 +19,7 @@ Namespace PhoneMonitoringBF
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
     Private dsDefault As DataStore
     Private connDefault As Deklarit.Data.ReadWriteConnection
 
@@ -45,6 +46,7 @@ Namespace PhoneMonitoringBF
       End Get
       Set(ByVal Value As System.Data.IDbTransaction)
         daCurrentTransaction = Value
+        m_SlotTransaction = False
       End Set
     End Property
 
@@ -106,8 +108,9 @@ Namespace PhoneMonitoringBF
       scmdbuf = ""
       ' An explicitly set Transaction wins. Otherwise the thread's named slot is used, and it may
       ' be Nothing.
-      If Transaction Is Nothing Then
+      If Transaction Is Nothing OrElse m_SlotTransaction Then
         Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        m_SlotTransaction = True
       End If
     End Sub
 

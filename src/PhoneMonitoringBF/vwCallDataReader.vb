@@ -16,6 +16,7 @@ Public Class vwCallDataReader
 	Private scmdbuf As String
 	Private m_Disposed As Boolean 'To detect redundant calls
 	Private m_Closed as Boolean
+	Private m_SlotTransaction As Boolean
 
     ' DataStore Instance - defined by model
     Private dsDefault As DataStore
@@ -65,6 +66,7 @@ Public Class vwCallDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -156,11 +158,12 @@ Public Class vwCallDataReader
         m_Disposed = False
 		m_Closed = false
 		scmdbuf = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType( _
                 System.Threading.Thread.GetData( _
                 System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
                 System.Data.IDbTransaction)
+            m_SlotTransaction = True
         End If
     End Sub
 

@@ -13,6 +13,7 @@ Public Class vwLoggedByUserDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -30,12 +31,14 @@ Public Class vwLoggedByUserDataReader
 
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     ''' <summary>
     ''' A new store is created on each Open, after the order strings are rebuilt from the current
     ''' Order.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -75,10 +78,10 @@ Public Class vwLoggedByUserDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                CallSelect3.Close()
+                If CallSelect3 IsNot Nothing Then CallSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -178,7 +181,7 @@ Public Class vwLoggedByUserDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     ''' <summary>
     ''' Clears m_Disposed, so the same object can be opened again after Dispose.
@@ -191,8 +194,9 @@ Public Class vwLoggedByUserDataReader
         m_WhereString = ""
 
         ' An explicitly set Transaction wins over the thread slot value.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             [Transaction] = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            m_SlotTransaction = True
         End If
     End Sub
 

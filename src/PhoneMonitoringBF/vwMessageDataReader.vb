@@ -26,6 +26,7 @@ Public Class vwMessageDataReader
     Private m_Disposed As Boolean
 
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     Dim dsDefault As Deklarit.Data.DataStore
     Dim connDefault As ReadWriteConnection
@@ -46,6 +47,7 @@ Public Class vwMessageDataReader
 
     Private Sub init_reader()
 
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
 
         ' A new data store is created on every Open, and Dispose releases it.
@@ -62,6 +64,7 @@ Public Class vwMessageDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -104,10 +107,10 @@ Public Class vwMessageDataReader
             ' The nested Finally blocks release the connection and the data store even if closing
             ' the reader throws.
             Try
-                vwMessageSelect3.Close()
+                If vwMessageSelect3 IsNot Nothing Then vwMessageSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -122,7 +125,7 @@ Public Class vwMessageDataReader
 
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -133,8 +136,9 @@ Public Class vwMessageDataReader
         scmdbuf = ""
 
         ' A transaction set explicitly wins. Otherwise the thread slot's transaction is used.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
 
     End Sub
