@@ -495,7 +495,7 @@ Public Class CallMessageDataAdapter
 
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, ICallMessageDataAdapter.Fill
 
-        Me.CallMessageSet = CType(dataSet, CallMessageDataSet)
+        Me.CallMessageSet = TryCast(dataSet, CallMessageDataSet)
         If (Not (Me.CallMessageSet) Is Nothing) Then
             Return Me.Fill(Me.CallMessageSet)
         End If
@@ -592,10 +592,9 @@ Public Class CallMessageDataAdapter
     Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, ICallMessageDataAdapter.Update
 
         InitializeMembers()
-        Me.CallMessageSet = CType(dataSet, CallMessageDataSet)
+        Me.CallMessageSet = TryCast(dataSet, CallMessageDataSet)
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        ' CType throws InvalidCastException for a DataSet of another type. Only Nothing reaches
-        ' the ArgumentException below.
+        ' Nothing and a DataSet of another type reach the ArgumentException below.
         If (Not (Me.CallMessageSet) Is Nothing) Then
 
             Try
@@ -634,6 +633,7 @@ Public Class CallMessageDataAdapter
             End Try
 
         Else
+            Cleanup()
             Throw New ArgumentException(ResourceManager.GetString("nulldset"))
         End If
 
@@ -871,6 +871,9 @@ Public Class CallMessageDataAdapter
         ' missing and throws, which rolls back the whole Update.
         If cmCallMessage.ForeignKeyError Then
             CheckIntegrityErrorsCallmessage()
+        End If
+        If cmCallMessage.DupKey Then
+            Throw New ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "A row with the same key already exists in {0}.", resourceManagerTables.GetString("CallMessage")))
         End If
         ' Raised after the INSERT, with CallMessageID already holding the new identity.
         Me.OnCallMessageUpdated(New CallMessageEventArgs(Me.rowCallMessage, StatementType.Insert))

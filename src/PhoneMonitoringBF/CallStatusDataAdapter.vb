@@ -402,7 +402,7 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
         InitializeMembers()
         ' This must come after InitializeMembers, which replaces CallStatusSet with an empty
         ' dataset. Swapping the order would save nothing.
-        CallStatusSet = CType(dataSet, CallStatusDataSet)
+        CallStatusSet = TryCast(dataSet, CallStatusDataSet)
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not CallStatusSet Is Nothing Then
@@ -442,6 +442,7 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
             End Try
 
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
 

@@ -228,7 +228,7 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
     ''' The data set must be a CompanyTradeAsDataSet, because CType rejects other DataSet types.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, ICompanyTradeAsDataAdapter.Fill
-        CompanyTradeAsSet = CType (dataSet, CompanyTradeAsDataSet)
+        CompanyTradeAsSet = TryCast(dataSet, CompanyTradeAsDataSet)
         If Not (CompanyTradeAsSet Is Nothing) Then
             Return Fill(CompanyTradeAsSet)
         Else
@@ -296,7 +296,7 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
     ''' </summary>
     Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, ICompanyTradeAsDataAdapter.Update
         InitializeMembers()
-        CompanyTradeAsSet = CType (dataSet, CompanyTradeAsDataSet)
+        CompanyTradeAsSet = TryCast(dataSet, CompanyTradeAsDataSet)
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If Not (CompanyTradeAsSet Is Nothing) Then            
             Try

@@ -30,8 +30,7 @@ Public MustInherit Class SearchDataAdapter
     End Sub
 
     ''' <summary>
-    ''' A condition in the store's SQL that Fill and FillPage add to the search; the count leaves it
-    ''' out.
+    ''' A condition in the store's SQL that Fill, FillPage and the count add to the search.
     ''' </summary>
     Public Overridable Property Filter() As String
         Get
@@ -83,7 +82,7 @@ Public MustInherit Class SearchDataAdapter
     Protected Function CountRows(ByVal search As SearchCondition) As Integer
         Dim dsDefault As DataStore = NewDataStore()
         Try
-            Dim cm As ReadWriteCommand = Command(dsDefault, "SELECT COUNT(*) FROM " & m_FromString & WhereClause(search.WhereString), search)
+            Dim cm As ReadWriteCommand = Command(dsDefault, "SELECT COUNT(*) FROM " & m_FromString & WhereClause(Deklarit.Data.QueryHelper.AddFilterString(filterCondition) & search.WhereString), search)
             Dim reader As IDataReader = cm.FetchData()
             Dim recordCount As Integer = If(reader.IsDBNull(0), 0, reader.GetInt32(0))
             reader.Close()

@@ -375,7 +375,7 @@ Namespace PhoneMonitoringBF
 		
 		Public Overridable Function Update(dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IUserInfoDataAdapter.Update
 			InitializeMembers()
-			UserInfoSet = dataSet
+			UserInfoSet = TryCast(dataSet, UserInfoDataSet)
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)	
 

@@ -210,9 +210,9 @@ Namespace PhoneMonitoringBF
 
         Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-            Dim dataTables(dataSet.Tables.Count) As DataTable
+            Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
-            dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+            dataSet.Tables.CopyTo(dataTables, 0)
 
             Return dataTables
 
@@ -264,12 +264,12 @@ Namespace PhoneMonitoringBF
             If fillDataParameters Is Nothing Then
 
                 GetFillParameters()
-
-                fillDataParameters(0).Value = dtCallStartDate
-                fillDataParameters(1).Value = dtCallEndDate
-                fillDataParameters(2).Value = strCompanyName
-
             End If
+
+            fillDataParameters(0).Value = dtCallStartDate
+            fillDataParameters(1).Value = dtCallEndDate
+            fillDataParameters(2).Value = strCompanyName
+
 
         End Sub
 

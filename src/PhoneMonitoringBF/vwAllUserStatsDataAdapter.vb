@@ -89,7 +89,7 @@ Namespace PhoneMonitoringBF
       Dim retArray(dataSet.Tables.Count) As DataTable
 
       ' Copy the tables already fetched
-      dataSet.Tables.CopyTo(retArray, dataSet.Tables.Count)
+      dataSet.Tables.CopyTo(retArray, 0)
 
       Return retArray
 

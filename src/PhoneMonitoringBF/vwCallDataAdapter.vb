@@ -180,22 +180,22 @@ Public Class vwCallDataAdapter
 		ByVal lngEnquiryTypeID As Long _
     )
 		
-		' Values are written only when the array did not exist before this call.
+		' The array is created on the first call; the values are written on every call.
 		If fillDataParameters Is Nothing Then
 			GetFillParameters()
-
-            fillDataParameters(0).Value = dateStart
-            fillDataParameters(1).Value = dateEnd
-            fillDataParameters(2).Value = blnEnableDate
-            fillDataParameters(3).Value = lngCompanyID
-            fillDataParameters(4).Value = lngTradeAsID
-            fillDataParameters(5).Value = lngStatusID
-            fillDataParameters(6).Value = lngPriorityID
-            fillDataParameters(7).Value = lngReferToID
-            fillDataParameters(8).Value = lngCustomerID
-            fillDataParameters(9).Value = lngEnquiryTypeID
-
 		End If
+
+		fillDataParameters(0).Value = dateStart
+		fillDataParameters(1).Value = dateEnd
+		fillDataParameters(2).Value = blnEnableDate
+		fillDataParameters(3).Value = lngCompanyID
+		fillDataParameters(4).Value = lngTradeAsID
+		fillDataParameters(5).Value = lngStatusID
+		fillDataParameters(6).Value = lngPriorityID
+		fillDataParameters(7).Value = lngReferToID
+		fillDataParameters(8).Value = lngCustomerID
+		fillDataParameters(9).Value = lngEnquiryTypeID
+
 
 	End Sub
 
@@ -365,15 +365,14 @@ Public Class vwCallDataAdapter
     End Function
 
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwCallDataAdapter.Fill
-        ' Option Strict Off converts implicitly here. A DataSet that is not a vwCallDataSet throws
-        ' InvalidCastException at run time.
-        vwCallSet = dataSet
+        ' A DataSet that is not a vwCallDataSet is filled through a new typed set merged into it.
+        vwCallSet = TryCast(dataSet, vwCallDataSet)
         If (Not (vwCallSet) Is Nothing) Then
             ' if the dataset is not empty, fill the dataset as above
             Return Fill(vwCallSet)
         Else
 
-            ' otherwise the DataSet is null; create one
+            ' otherwise fill a new typed set and merge it in
             vwCallSet = New vwCallDataSet
             Fill(vwCallSet)
             dataSet.Merge(vwCallSet)
@@ -382,13 +381,13 @@ Public Class vwCallDataAdapter
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCallDataAdapter.FillPage
-        vwCallSet = dataSet
+        vwCallSet = TryCast(dataSet, vwCallDataSet)
         If (Not (vwCallSet) Is Nothing) Then
             ' if the dataset is not empty, fill the dataset as above
             Return FillPage(vwCallSet, startRow, maxRows)
         Else
 
-			' otherwise the DataSet is null; create one
+			' otherwise fill a new typed set and merge it in
 			vwCallSet = New vwCallDataSet
 			FillPage(vwCallSet, startRow, maxRows)
 			dataSet.Merge(vwCallSet)

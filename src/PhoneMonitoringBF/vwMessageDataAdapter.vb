@@ -111,9 +111,9 @@ Public Class vwMessageDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As Data.DataSet, ByVal schemaType As Data.SchemaType) As Data.DataTable() Implements IDataAdapter.FillSchema
         ' Create array to hold returned Tables.
-        Dim dataTables((dataSet.Tables.Count)) As Data.DataTable
+        Dim dataTables((dataSet.Tables.Count - 1)) As Data.DataTable
         ' Copy Tables reference into returned Table array.
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTables, 0)
         Return dataTables
     End Function
 
@@ -164,18 +164,17 @@ Public Class vwMessageDataAdapter
     End Function
 
     Private Sub SetFillParameters(ByVal dateStart As DateTime, ByVal dateEnd As DateTime, ByVal blnIsUseDateRange As Boolean, ByVal lngToUserID As Long, ByVal strKeyword As String, ByVal lngStatusID As Long)
-        ' Values are stored only while the cache is still empty. Once the parameters exist, later
-        ' calls leave the stored values unchanged, so the replaying overloads reuse the first
-        ' values set.
+        ' The cache is created on the first call and the values are stored on every call, so the
+        ' replaying overloads reuse the last values set.
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = dateStart
-            fillDataParameters(1).Value = dateEnd
-            fillDataParameters(2).Value = blnIsUseDateRange
-            fillDataParameters(3).Value = lngToUserID
-            fillDataParameters(4).Value = strKeyword
-            fillDataParameters(5).Value = lngStatusID
         End If
+        fillDataParameters(0).Value = dateStart
+        fillDataParameters(1).Value = dateEnd
+        fillDataParameters(2).Value = blnIsUseDateRange
+        fillDataParameters(3).Value = lngToUserID
+        fillDataParameters(4).Value = strKeyword
+        fillDataParameters(5).Value = lngStatusID
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As vwMessageDataSet, ByVal dateStart As DateTime, ByVal dateEnd As DateTime, ByVal blnIsUseDateRange As Boolean, ByVal lngToUserID As Long, ByVal strKeyword As String, ByVal lngStatusID As Long) As Integer Implements IvwMessageDataAdapter.Fill
@@ -295,7 +294,7 @@ Public Class vwMessageDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwMessageDataAdapter.Fill
-        vwMessageSet = CType(dataSet, vwMessageDataSet)
+        vwMessageSet = TryCast(dataSet, vwMessageDataSet)
         If Not vwMessageSet Is Nothing Then
             ' Delegates to the typed overload, which replays the cached fill parameters.
             Return Fill(vwMessageSet)
@@ -307,7 +306,7 @@ Public Class vwMessageDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwMessageDataAdapter.FillPage
-        vwMessageSet = CType(dataSet, vwMessageDataSet)
+        vwMessageSet = TryCast(dataSet, vwMessageDataSet)
         If Not vwMessageSet Is Nothing Then
             Return FillPage(vwMessageSet, startRow, maxRows)
         End If

@@ -185,7 +185,7 @@ Public Class AddressesTests
         Dim richmond As Long = AddSuburb("Richmond")
         AddSuburb("Ringwood")
         Dim found As New vwSuburbsCollection() With {.Filter = "TM1.[SuburbName] <> 'Ringwood'"}
-        Assert.Equal(2, found.GetRecordCount("ri"))
+        Assert.Equal(1, found.GetRecordCount("ri"))
         Assert.Equal(1, found.Fill("ri"))
         Assert.Equal("Richmond", found(0).SuburbName)
         Dim keys As New vwcSuburbsCollection()
@@ -241,7 +241,7 @@ Public Class AddressesTests
         Dim austria As Long = AddCountry("AT", "Austria")
         Dim nz As Long = AddCountry("NZ", "New Zealand")
         Dim found As New vwCountriesCollection() With {.Filter = "TM1.[CountryCode] <> 'AT'"}
-        Assert.Equal(2, found.GetRecordCount("a", "aus"))
+        Assert.Equal(1, found.GetRecordCount("a", "aus"))
         Assert.Equal(0, found.GetRecordCount("NZ", "Aus"))
         Assert.Equal(1, found.Fill("a", "aus"))
         Assert.Equal("Australia", found(0).CountryName)
