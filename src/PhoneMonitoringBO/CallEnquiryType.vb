@@ -69,7 +69,7 @@
 			Public Sub Delete ()
 				If Me.m_DataRow.RowState <> DataRowState.Detached Then
 					Me.m_DataRow.Delete()
-					Update()
+					If Me.m_DataRow.RowState <> DataRowState.Detached Then Update()
 				End If
 			End Sub
 			

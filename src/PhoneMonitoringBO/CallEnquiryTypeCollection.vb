@@ -196,10 +196,12 @@
 			End Property
 			
 			''' <summary>
-			''' Copies the DataRow objects, not wrappers.
+			''' Copies wrappers, not the DataRow objects.
 			''' </summary>
 			Public Sub CopyTo (ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-				Me.m_DataTable.Rows.CopyTo(array, index)
+				For i As Integer = 0 To m_DataTable.Count - 1
+					array.SetValue(Me.Item(i), index + i)
+				Next
 			End Sub
 			
 			''' <summary>

@@ -117,10 +117,10 @@ Public Class CallPriorityCollection
         m_DataTable.Item(index).Delete()
     End Sub
     ''' <summary>
-    ''' The index is ignored; the row is always appended.
+    ''' The row is inserted at the given index.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As CallPriority)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.CallPriorityRow, index)
     End Sub
     Public Sub Remove(ByVal value As CallPriority)
         value.CallPriorityRow.Delete()
@@ -174,10 +174,12 @@ Public Class CallPriorityCollection
         End Get
     End Property
     ''' <summary>
-    ''' Copies the DataRow objects, not CallPriority wrappers.
+    ''' Copies CallPriority wrappers, not the DataRow objects.
     ''' </summary>
     Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next
     End Sub
     ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get

@@ -46,7 +46,7 @@ Public Class CallReferral
         ' A detached row was never saved, so there is nothing to delete.
         If m_DataRow.RowState <> DataRowState.Detached Then
             m_DataRow.Delete()
-            Update()
+            If m_DataRow.RowState <> DataRowState.Detached Then Update()
         End If
     End Sub
     ReadOnly Property CallReferralID() As System.Int64

@@ -117,10 +117,10 @@ Public Class CallReferralCollection
         m_DataTable.Item(index).Delete()
     End Sub
     ''' <summary>
-    ''' The index is ignored; the row is always appended.
+    ''' The row is inserted at the given index.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As CallReferral)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.CallReferralRow, index)
     End Sub
     Public Sub Remove(ByVal value As CallReferral)
         value.CallReferralRow.Delete()
@@ -174,10 +174,12 @@ Public Class CallReferralCollection
         End Get
     End Property
     ''' <summary>
-    ''' Copies the DataRow objects, not CallReferral wrappers.
+    ''' Copies CallReferral wrappers, not the DataRow objects.
     ''' </summary>
     Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next
     End Sub
     ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get

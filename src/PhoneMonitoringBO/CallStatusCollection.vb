@@ -213,10 +213,12 @@ End Get
 End Property
 
 ''' <summary>
-''' Copies DataRow objects, not CallStatus wrappers.
+''' Copies CallStatus wrappers, not DataRow objects.
 ''' </summary>
 Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-  m_DataTable.Rows.CopyTo(array, index)
+  For i As Integer = 0 To m_DataTable.Count - 1
+    array.SetValue(Item(i), index + i)
+  Next
 End Sub
 
 Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

@@ -39,9 +39,9 @@ Public Class Calls
         ' A detached row is invisible to the adapter, so it is added to its table before saving.
         If m_DataRow.RowState = DataRowState.Detached Then m_DataSet.[Call].AddCallRow(m_DataRow)
         DataAdapterFactoryProxy.Instance.GetCallsDataAdapter.Update(m_DataSet)
-        ' Assumes the DataSet holds only this row. When the save leaves the table empty, as after
-        ' a delete, the old row is kept.
-        If m_DataSet.[Call].Rows.Count > 0 Then m_DataRow = m_DataSet.[Call](0)
+        ' Only a row that the save took out of the table is rebound. When the save leaves the table
+        ' empty, as after a delete, the old row is kept.
+        If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.[Call].Rows.Count > 0 Then m_DataRow = m_DataSet.[Call](0)
     End Sub
     Sub Delete()
         ' A detached row was never saved, so there is nothing to delete.

@@ -403,11 +403,13 @@ End Get
 End Property
 
 ''' <summary>
-''' Copies the DataRow objects rather than Calls wrappers, so the target array must be able to hold
-''' CallRow items.
+''' Copies Calls wrappers rather than the DataRow objects, so the target array must be able to hold
+''' Calls items.
 ''' </summary>
 Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-  m_DataTable.Rows.CopyTo(array, index)
+  For i As Integer = 0 To m_DataTable.Count - 1
+    array.SetValue(Item(i), index + i)
+  Next
 End Sub
 
 Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

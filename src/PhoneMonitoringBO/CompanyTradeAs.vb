@@ -74,7 +74,7 @@ Public Sub Delete()
     ' Only a row that is already in the table can be marked and sent as a delete.
     If Not m_DataRow.RowState = DataRowState.Detached Then
         m_DataRow.Delete()
-        Update()
+        If Not m_DataRow.RowState = DataRowState.Detached Then Update()
     End If
 
 End Sub

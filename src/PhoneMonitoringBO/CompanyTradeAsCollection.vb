@@ -236,7 +236,9 @@ Namespace PhoneMonitoringBO
 		End Property
 
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-			Me.m_DataTable.Rows.CopyTo(array, index)
+			For i As Integer = 0 To Me.m_DataTable.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 
 		''' <summary>

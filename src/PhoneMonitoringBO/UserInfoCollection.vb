@@ -174,10 +174,10 @@ Public Class UserInfoCollection
     End Sub
 
     ''' <summary>
-    ''' The index is ignored and the row is always appended at the end of the table.
+    ''' The row is inserted at the given index of the table.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As UserInfo)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.UserInfoRow, index)
     End Sub
 
     ''' <summary>
@@ -250,11 +250,13 @@ Public Class UserInfoCollection
     End Property
 
     ''' <summary>
-    ''' Copies the typed rows, not UserInfo wrappers, so the target array must accept UserInfoRow
+    ''' Copies UserInfo wrappers, not the typed rows, so the target array must accept UserInfo
     ''' elements.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For rowIndex As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(rowIndex), index + rowIndex)
+        Next
     End Sub
 
     ''' <summary>

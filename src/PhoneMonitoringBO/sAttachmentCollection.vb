@@ -57,11 +57,12 @@ Namespace PhoneMonitoringBO
 		End Property
 
 		''' <summary>
-		''' Only intForeignID reaches the adapter; Filter plays no part in this count.
+		''' intForeignID and Filter reach the adapter, so this count matches FillPage and Fill.
 		''' </summary>
 		Public Function GetRecordCount(ByVal intForeignID As Integer) As Int32
 			Dim adapter As IsAttachmentDataAdapter
 			adapter = DataAdapterFactoryProxy.Instance.GetsAttachmentDataAdapter()
+			adapter.Filter = m_Filter
 			Return adapter.GetRecordCount( _
 						   intForeignID)
 		End Function

@@ -56,11 +56,12 @@ Namespace PhoneMonitoringBO
 		End Property
 
         ''' <summary>
-        ''' Only the code and name are passed, so the count does not take Filter into account.
+        ''' The code and name are passed and Filter is copied, so the count takes Filter into account.
         ''' </summary>
         Public Function GetRecordCount(ByVal strCode As String, ByVal strName As String) As Int32
             Dim adapter As IsCompaniesDataAdapter
             adapter = DataAdapterFactoryProxy.Instance.GetsCompaniesDataAdapter()
+            adapter.Filter = m_Filter
             Return adapter.GetRecordCount(strCode, strName)
         End Function
 

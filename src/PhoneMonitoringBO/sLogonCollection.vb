@@ -105,10 +105,10 @@ Public Class sLogonCollection
         m_DataTable(index).Delete()
     End Sub
     ''' <summary>
-    ''' The index is ignored and the row is always appended at the end of the table.
+    ''' The row is inserted at the given index of the table.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As sLogon)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xUsersRow, index)
     End Sub
     ''' <summary>
     ''' A row loaded from the store stays in the table marked Deleted and is still included in
@@ -167,11 +167,13 @@ Public Class sLogonCollection
         End Get
     End Property
     ''' <summary>
-    ''' Copies the typed rows, not sLogon wrappers, so the target array must accept xUsersRow
+    ''' Copies sLogon wrappers, not the typed rows, so the target array must accept sLogon
     ''' elements.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For rowIndex As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(rowIndex), index + rowIndex)
+        Next
     End Sub
     Public ReadOnly Property ICollection_SyncRoot() As Object Implements ICollection.SyncRoot
         Get

@@ -36,12 +36,13 @@ Public Class vwAddressCollection
         End Get
     End Property
     ''' <summary>
-    ''' Filter is not passed here. This count can therefore include rows that a filtered Fill or
-    ''' FillPage leaves out.
+    ''' Filter is passed here as in Fill and FillPage, so this count matches the rows a filtered
+    ''' Fill or FillPage returns.
     ''' </summary>
     Public Function GetRecordCount(ByVal intCompanyID As Integer) As Integer
         Dim dataAdapter As IvwAddressDataAdapter
         dataAdapter = DataAdapterFactoryProxy.Instance.GetvwAddressDataAdapter
+        dataAdapter.Filter = Filter
         Return dataAdapter.GetRecordCount(intCompanyID)
     End Function
     Public Function FillPage(ByVal intCompanyID As Integer, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
@@ -103,10 +104,10 @@ Public Class vwAddressCollection
         m_DataTable(index).Delete()
     End Sub
     ''' <summary>
-    ''' The index is ignored and the row is always appended at the end of the table.
+    ''' The row is inserted into the table at the given index.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As vwAddress)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xAddressesRow, index)
     End Sub
     Public Sub Remove(ByVal value As vwAddress)
         value.xAddressesRow.Delete()
@@ -138,11 +139,11 @@ Public Class vwAddressCollection
     End Function
     ''' <summary>
     ''' Adding a row that belongs to another table throws, and the row from vwAddress's
-    ''' parameterless constructor belongs to its own dataset. Returns the count after adding.
+    ''' parameterless constructor belongs to its own dataset. Returns the new item's index.
     ''' </summary>
     Public Function Add(ByVal value As vwAddress) As Integer
         m_DataTable.AddxAddressesRow(value.xAddressesRow)
-        Return Count
+        Return Count - 1
     End Function
     Public ReadOnly Property IList_IsFixedSize() As Boolean Implements IList.IsFixedSize
         Get
@@ -160,11 +161,12 @@ Public Class vwAddressCollection
         End Get
     End Property
     ''' <summary>
-    ''' Copies the typed rows, not vwAddress wrappers, so the target array must accept xAddressesRow
-    ''' elements.
+    ''' Copies vwAddress wrappers, so the target array must accept vwAddress elements.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next
     End Sub
     Public ReadOnly Property ICollection_SyncRoot() As Object Implements ICollection.SyncRoot
         Get

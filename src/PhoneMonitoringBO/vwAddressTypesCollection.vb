@@ -66,10 +66,11 @@ Namespace PhoneMonitoringBO
 
 #Region "Fill Method"
         ''' <summary>
-        ''' Unlike Fill and FillPage, this method does not assign Filter to the adapter.
+        ''' Like Fill and FillPage, this method assigns Filter to the adapter.
         ''' </summary>
         Public Function GetRecordCount(ByVal strAddressType As String, ByVal blnIsActive As Boolean) As Integer
             Dim da As PhoneMonitoringBF.IvwAddressTypesDataAdapter = DataAdapterFactoryProxy.Instance.GetvwAddressTypesDataAdapter
+            da.Filter = m_Filter
             Return da.GetRecordCount(strAddressType, blnIsActive)
         End Function
 
@@ -140,10 +141,10 @@ Namespace PhoneMonitoringBO
             m_DataTable(index).Delete()
         End Sub
         ''' <summary>
-        ''' The index is not used, and the value is always appended at the end.
+        ''' The value's row is inserted into the table at the given index.
         ''' </summary>
         Overloads Sub Insert(ByVal index As Integer, ByVal value As vwAddressTypes)
-            Add(value)
+            m_DataTable.Rows.InsertAt(value.xAddressTypesRow, index)
         End Sub
         Overloads Sub Remove(ByVal value As vwAddressTypes)
             value.xAddressTypesRow.Delete()
@@ -210,11 +211,13 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies the typed DataRow objects, not wrappers, so the target array's element type must
-        ''' accept those rows.
+        ''' Copies vwAddressTypes wrappers, not the DataRow objects, so the target array's element
+        ''' type must accept those wrappers.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Item(i), index + i)
+            Next
         End Sub
 
         ''' <summary>

@@ -121,10 +121,10 @@ Namespace PhoneMonitoringBO
             m_DataTable(index).Delete()
         End Sub
         ''' <summary>
-        ''' Ignores index and always appends.
+        ''' Inserts the row at index.
         ''' </summary>
         Overloads Sub Insert(ByVal index As Integer, ByVal value As vwAllUserStats)
-            Add(value)
+            m_DataTable.Rows.InsertAt(value.vwAllUserStatsRow, index)
         End Sub
         Overloads Sub Remove(ByVal value As vwAllUserStats)
             value.vwAllUserStatsRow.Delete()
@@ -190,10 +190,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' The array receives DataRow objects, not vwAllUserStats wrappers.
+        ''' The array receives vwAllUserStats wrappers, not DataRow objects.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Item(i), index + i)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

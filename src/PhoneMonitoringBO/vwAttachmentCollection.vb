@@ -64,10 +64,11 @@ Namespace PhoneMonitoringBO
 
 #Region "Fill Method"
         ''' <summary>
-        ''' Filter is not assigned to the adapter here, unlike Fill and FillPage.
+        ''' Filter is assigned to the adapter here, as in Fill and FillPage.
         ''' </summary>
         Public Function GetRecordCount(ByVal intAttachmentID As Integer) As Integer
             Dim da As PhoneMonitoringBF.IvwAttachmentDataAdapter = DataAdapterFactoryProxy.Instance.GetvwAttachmentDataAdapter
+            da.Filter = m_Filter
             Return da.GetRecordCount(intAttachmentID)
         End Function
 
@@ -141,10 +142,10 @@ Namespace PhoneMonitoringBO
             m_DataTable(index).Delete()
         End Sub
         ''' <summary>
-        ''' The index argument is not used, and the value goes to the end.
+        ''' The value's row is inserted at the index argument.
         ''' </summary>
         Overloads Sub Insert(ByVal index As Integer, ByVal value As vwAttachment)
-            Add(value)
+            m_DataTable.Rows.InsertAt(value.xAttachmentRow, index)
         End Sub
         Overloads Sub Remove(ByVal value As vwAttachment)
             value.xAttachmentRow.Delete()
@@ -210,10 +211,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies the typed rows themselves, so the target array must accept DataRow elements.
+        ''' Copies vwAttachment wrappers, so the target array must accept vwAttachment elements.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Item(i), index + i)
+            Next
         End Sub
 
         ''' <summary>

@@ -64,12 +64,13 @@ Namespace PhoneMonitoringBO
 
 #Region "Fill Method"
         ''' <summary>
-        ''' No Filter is assigned to the adapter in this method, unlike in Fill and FillPage.
+        ''' Filter is assigned to the adapter in this method, as in Fill and FillPage.
         ''' </summary>
         Public Function GetRecordCount(ByVal strAttachmentTypeDescription As String, ByVal blnIsActive As Boolean) As Integer
             ' The adapter is requested from the factory on every call, and none is held by the
             ' list.
             Dim da As PhoneMonitoringBF.IvwAttachmentTypeDataAdapter = DataAdapterFactoryProxy.Instance.GetvwAttachmentTypeDataAdapter
+            da.Filter = m_Filter
             Return da.GetRecordCount(strAttachmentTypeDescription, blnIsActive)
         End Function
 
@@ -140,10 +141,10 @@ Namespace PhoneMonitoringBO
             m_DataTable(index).Delete()
         End Sub
         ''' <summary>
-        ''' The index is ignored, and the value is always appended at the end of the table.
+        ''' The value's row is inserted into the table at the given index.
         ''' </summary>
         Overloads Sub Insert(ByVal index As Integer, ByVal value As vwAttachmentType)
-            Add(value)
+            m_DataTable.Rows.InsertAt(value.xAttachmentTypeRow, index)
         End Sub
         Overloads Sub Remove(ByVal value As vwAttachmentType)
             value.xAttachmentTypeRow.Delete()
@@ -210,11 +211,13 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not vwAttachmentType wrappers, so the array's element type must
-        ''' accept rows.
+        ''' Copies vwAttachmentType wrappers, not DataRow objects, so the array's element type must
+        ''' accept the wrappers.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Item(i), index + i)
+            Next
         End Sub
 
         ''' <summary>

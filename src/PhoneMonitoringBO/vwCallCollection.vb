@@ -165,8 +165,8 @@ Namespace PhoneMonitoringBO
         End Sub
 
         Public Sub Insert(ByVal index As Integer, ByVal value As vwCall)
-            ' Always appends; index is ignored.
-            Me.Add(value)
+            ' Inserts the row at index.
+            m_DataTable.Rows.InsertAt(value.vwCallRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As vwCall)
@@ -230,9 +230,11 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' The array receives vwCallRow objects, not vwCall wrappers, so its element type must
+            ' The array receives vwCall wrappers, not vwCallRow objects, so its element type must
             ' accept them.
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

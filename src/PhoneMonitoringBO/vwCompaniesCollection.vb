@@ -45,6 +45,7 @@ Namespace PhoneMonitoringBO
 
             Dim adapter As IvwCompaniesDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCompaniesDataAdapter()
 
+            adapter.Filter = m_Filter
             Return adapter.GetRecordCount( _
                 strCode,
                 strName,
@@ -155,10 +156,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' The index is ignored; the row is always appended at the end.
+        ''' The row is inserted at the given index.
         ''' </summary>
         Public Sub Insert(ByVal index As Integer, ByVal value As vwCompanies)
-            Me.Add(value)
+            m_DataTable.Rows.InsertAt(value.xCompaniesRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As vwCompanies)
@@ -221,8 +222,10 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            ' Copies the DataRow objects, not vwCompanies wrappers.
-            m_DataTable.Rows.CopyTo(array, index)
+            ' Copies vwCompanies wrappers, not the DataRow objects.
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

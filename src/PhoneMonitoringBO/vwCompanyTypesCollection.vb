@@ -72,8 +72,9 @@ Public Class vwCompanyTypesCollection
                                         ByVal blnShow As Boolean) As Integer
 
         ' The adapter is requested from the factory on each call, and the collection keeps none.
-        ' No filter is assigned here, unlike in Fill and FillPage.
+        ' The filter is assigned here, as in Fill and FillPage.
         Dim da As PhoneMonitoringBF.IvwCompanyTypesDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCompanyTypesDataAdapter()
+        da.Filter = m_Filter
         Return da.GetRecordCount(strCompanyType, blnShow)
     End Function
 
@@ -203,9 +204,11 @@ Public Class vwCompanyTypesCollection
         End Get
     End Property
     Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-        ' Copies the typed DataRow objects, not wrappers, so the target array must accept
-        ' xCompanyTypesRow elements.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' Copies vwCompanyTypes wrappers, not the typed DataRow objects, so the target array must
+        ' accept vwCompanyTypes elements.
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next
     End Sub
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get

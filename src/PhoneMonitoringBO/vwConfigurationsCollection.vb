@@ -207,8 +207,10 @@ Public Class vwConfigurationsCollection
         End Get
     End Property
     Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-        ' The array receives xConfigurationsRow objects, not vwConfigurations wrappers.
-        m_DataTable.Rows.CopyTo(array, index)
+        ' The array receives vwConfigurations wrappers, not xConfigurationsRow objects.
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next
     End Sub
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get

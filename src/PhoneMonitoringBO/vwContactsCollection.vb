@@ -72,9 +72,10 @@ Public Class vwContactsCollection
                                         ByVal strFirstName As String, _
                                         ByVal strLastName As String) As Integer
 
-        ' A new request to the factory on each call, and no adapter is kept. This count call never
-        ' assigns m_Filter to the adapter, unlike Fill and FillPage.
+        ' A new request to the factory on each call, and no adapter is kept. This count call
+        ' assigns m_Filter to the adapter, like Fill and FillPage.
         Dim da As PhoneMonitoringBF.IvwContactsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwContactsDataAdapter()
+        da.Filter = m_Filter
         Return da.GetRecordCount(strCode, strFirstName, strLastName)
     End Function
 
@@ -206,9 +207,11 @@ Public Class vwContactsCollection
         End Get
     End Property
     Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-        ' Fills the array with xContactsRow objects, not vwContacts wrappers, so its element type
+        ' Fills the array with vwContacts wrappers, not xContactsRow objects, so its element type
         ' must accept them.
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next
     End Sub
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get

@@ -28,8 +28,8 @@ Public Class vwCountriesCollection
     End Sub
     
     ''' <summary>
-    ''' Only Fill and FillPage copy this onto the adapter. GetRecordCount never sees it, so its
-    ''' count can differ from the rows a filtered fill loads.
+    ''' Fill, FillPage and GetRecordCount copy this onto the adapter, so the count matches the
+    ''' rows a filtered fill loads.
     ''' </summary>
     Public Property Filter() As String
         Get
@@ -58,6 +58,7 @@ Public Class vwCountriesCollection
     )  As Integer
         
         Dim vwCountriesAdapter As PhoneMonitoringBF.IvwCountriesDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCountriesDataAdapter()
+        vwCountriesAdapter.Filter = m_Filter
         Return vwCountriesAdapter.GetRecordCount( _
                 strCode, _
                 strName _
@@ -225,11 +226,13 @@ Public Class vwCountriesCollection
     End Property
 
     ''' <summary>
-    ''' Copies DataRow objects, not vwCountries wrappers, so the target array must accept
-    ''' xCountriesRow items.
+    ''' Copies vwCountries wrappers, not DataRow objects, so the target array must accept
+    ''' vwCountries items.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next i
     End Sub
 
 #End Region

@@ -54,11 +54,12 @@ Namespace PhoneMonitoringBO
 		End Property
 #Region "Data Methods"
 		''' <summary>
-		''' Only the company name reaches the adapter here. Filter is not set on it, unlike in Fill
-		''' and FillPage.
+		''' Only the company name reaches the adapter here. Filter is set on it, as in Fill and
+		''' FillPage.
 		''' </summary>
 		Public Function GetRecordCount(ByVal strCompanyName As String) As Integer
 			Dim dataAdapter As IvwCompaniesByNameDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCompaniesByNameDataAdapter
+			dataAdapter.Filter = m_Filter
 			Return dataAdapter.GetRecordCount(strCompanyName)
 		End Function
 		''' <summary>
@@ -135,7 +136,7 @@ Namespace PhoneMonitoringBO
 			m_DataTable(index).Delete()
 		End Sub
 		Public Sub Insert(ByVal index As Integer, ByVal value As vwCompaniesByName)
-			Add(value)
+			m_DataTable.Rows.InsertAt(value.xCompaniesRow, index)
 		End Sub
 		''' <summary>
 		''' The same row-state rules as RemoveAt apply. Here they act on the item's own row, in
@@ -197,11 +198,13 @@ Namespace PhoneMonitoringBO
 			End Get
 		End Property
 		''' <summary>
-		''' This copies the DataRow objects themselves, not wrapper items, so the array must accept
-		''' xCompaniesRow values.
+		''' This copies wrapper items, not the DataRow objects themselves, so the array must accept
+		''' vwCompaniesByName values.
 		''' </summary>
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			m_DataTable.Rows.CopyTo(array, index)
+			For i As Integer = 0 To m_DataTable.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 		Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
 			Get
@@ -449,10 +452,11 @@ Namespace PhoneMonitoringBO
 		End Property
 #Region "Data Methods"
 		''' <summary>
-		''' Filter is not applied to this count, while Fill and FillPage do pass it.
+		''' Filter is applied to this count, as Fill and FillPage pass it.
 		''' </summary>
 		Public Function GetRecordCount(ByVal intCompanyID As Integer, ByVal blnActive As Boolean) As Integer
 			Dim dataAdapter As IvwCompanyInfoContactsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCompanyInfoContactsDataAdapter
+			dataAdapter.Filter = m_Filter
 			Return dataAdapter.GetRecordCount(intCompanyID, blnActive)
 		End Function
 		''' <summary>
@@ -522,7 +526,7 @@ Namespace PhoneMonitoringBO
 			m_DataTable(index).Delete()
 		End Sub
 		Public Sub Insert(ByVal index As Integer, ByVal value As vwCompanyInfoContacts)
-			Add(value)
+			m_DataTable.Rows.InsertAt(value.xContactsRow, index)
 		End Sub
 		Public Sub Remove(ByVal value As vwCompanyInfoContacts)
 			value.xContactsRow.Delete()
@@ -577,7 +581,9 @@ Namespace PhoneMonitoringBO
 			End Get
 		End Property
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			m_DataTable.Rows.CopyTo(array, index)
+			For i As Integer = 0 To m_DataTable.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 		Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
 			Get
@@ -729,10 +735,11 @@ Namespace PhoneMonitoringBO
 		End Property
 #Region "Data Methods"
 		''' <summary>
-		''' Only blnShow reaches the adapter. Filter is not set here.
+		''' Only blnShow reaches the adapter. Filter is set here too.
 		''' </summary>
 		Public Function GetRecordCount(ByVal blnShow As Boolean) As Integer
 			Dim dataAdapter As IvwCompanyTypeByBlnShowDataAdapter = DataAdapterFactoryProxy.Instance.GetvwCompanyTypeByBlnShowDataAdapter
+			dataAdapter.Filter = m_Filter
 			Return dataAdapter.GetRecordCount(blnShow)
 		End Function
 		''' <summary>
@@ -801,7 +808,7 @@ Namespace PhoneMonitoringBO
 			m_DataTable(index).Delete()
 		End Sub
 		Public Sub Insert(ByVal index As Integer, ByVal value As vwCompanyTypeByBlnShow)
-			Add(value)
+			m_DataTable.Rows.InsertAt(value.xCompanyTypesRow, index)
 		End Sub
 		Public Sub Remove(ByVal value As vwCompanyTypeByBlnShow)
 			value.xCompanyTypesRow.Delete()
@@ -856,7 +863,9 @@ Namespace PhoneMonitoringBO
 			End Get
 		End Property
 		Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-			m_DataTable.Rows.CopyTo(array, index)
+			For i As Integer = 0 To m_DataTable.Count - 1
+				array.SetValue(Me.Item(i), index + i)
+			Next
 		End Sub
 		Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
 			Get

@@ -127,7 +127,7 @@ Public Class vwDefaultsCollection
     End Property
     
     ''' <summary>
-    ''' Counts through the adapter without Filter, so the total can exceed what a filtered FillPage
+    ''' Counts through the adapter with Filter, so the total matches what a filtered FillPage
     ''' brings back.
     ''' </summary>
     Public Function GetRecordCount( _
@@ -135,6 +135,7 @@ Public Class vwDefaultsCollection
     )  As Integer
         
         Dim vwDefaultsAdapter As PhoneMonitoringBF.IvwDefaultsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwDefaultsDataAdapter()
+        vwDefaultsAdapter.Filter = m_Filter
         Return vwDefaultsAdapter.GetRecordCount( _
                 strKey _
             )
@@ -296,10 +297,12 @@ Public Class vwDefaultsCollection
     End Property
 
     ''' <summary>
-    ''' The array receives xDefaultsRow objects, not vwDefaults wrappers.
+    ''' The array receives vwDefaults wrappers, not xDefaultsRow objects.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next i
     End Sub
 
 #End Region

@@ -131,7 +131,7 @@ Public Class vwDepartmentCollection
     
     ''' <summary>
     ''' blnIsActive is a Boolean, so it has no value meaning "either". Every count passes True or
-    ''' False to the adapter, and Filter is not applied.
+    ''' False to the adapter, and Filter is applied.
     ''' </summary>
     Public Function GetRecordCount( _
         ByVal strCode As String, _
@@ -140,6 +140,7 @@ Public Class vwDepartmentCollection
     )  As Integer
         
         Dim vwDepartmentAdapter As PhoneMonitoringBF.IvwDepartmentDataAdapter = DataAdapterFactoryProxy.Instance.GetvwDepartmentDataAdapter()
+        vwDepartmentAdapter.Filter = m_Filter
         Return vwDepartmentAdapter.GetRecordCount( _
                 strCode, _
                 strName, _
@@ -317,10 +318,12 @@ Public Class vwDepartmentCollection
     End Property
 
     ''' <summary>
-    ''' Copies xDepartmentRow objects, not vwDepartment wrappers, into the array.
+    ''' Copies vwDepartment wrappers, not xDepartmentRow objects, into the array.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Item(i), index + i)
+        Next i
     End Sub
 
 #End Region

@@ -152,10 +152,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' index is ignored, and the row is always appended at the end.
+        ''' The row is inserted at index.
         ''' </summary>
         Sub Insert(ByVal index As Integer, ByVal value As vwLoggedByUser)
-            Me.Add(value)
+            m_DataTable.Rows.InsertAt(value.CallRow, index)
         End Sub
 
         ''' <summary>
@@ -229,10 +229,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not vwLoggedByUser wrappers.
+        ''' Copies vwLoggedByUser wrappers, not DataRow objects.
         ''' </summary>
         Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
         End Sub
 
         ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

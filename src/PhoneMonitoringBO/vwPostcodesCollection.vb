@@ -15,7 +15,7 @@ Namespace PhoneMonitoringBO
         Implements IList
 
         ''' <summary>
-        ''' Nothing until set. Only Fill and FillPage pass it to the adapter.
+        ''' Nothing until set. Fill, FillPage and GetRecordCount pass it to the adapter.
         ''' </summary>
         Private m_Filter As String
 
@@ -65,10 +65,11 @@ Namespace PhoneMonitoringBO
 #Region " Methods "
 
         ''' <summary>
-        ''' Filter is not given to the adapter here, unlike in Fill and FillPage.
+        ''' Filter is given to the adapter here, as in Fill and FillPage.
         ''' </summary>
         Public Function GetRecordCount(ByVal strPostcodeNumber As String) As Integer
             Dim adapter As IvwPostcodesDataAdapter = DataAdapterFactoryProxy.Instance.GetvwPostcodesDataAdapter()
+            adapter.Filter = m_Filter
             GetRecordCount = adapter.GetRecordCount(strPostcodeNumber)
         End Function
 
@@ -152,10 +153,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' index is ignored, and the row is always appended at the end.
+        ''' The row is inserted at index.
         ''' </summary>
         Sub Insert(ByVal index As Integer, ByVal value As vwPostcodes)
-            Me.Add(value)
+            m_DataTable.Rows.InsertAt(value.xPostcodesRow, index)
         End Sub
 
         ''' <summary>
@@ -229,10 +230,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not vwPostcodes wrappers.
+        ''' Copies vwPostcodes wrappers, not DataRow objects.
         ''' </summary>
         Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
         End Sub
 
         ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

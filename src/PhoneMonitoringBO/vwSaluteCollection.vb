@@ -46,11 +46,11 @@ Public Class vwSaluteCollection
     End Property
 
     ''' <summary>
-    ''' Filter is not passed here. The count depends only on strSalute and can differ from what a
-    ''' filtered Fill loads.
+    ''' Filter is passed here as in Fill, so the count matches what a filtered Fill loads.
     ''' </summary>
     Public Function GetRecordCount(ByVal strSalute As String) As Integer
     	 Dim da As PhoneMonitoringBF.IvwSaluteDataAdapter = DataAdapterFactoryProxy.Instance.GetvwSaluteDataAdapter()
+        	da.Filter = m_Filter
         	Return da.GetRecordCount(strSalute)
     End Function
 
@@ -100,10 +100,10 @@ Public Class vwSaluteCollection
     End Sub
 
     ''' <summary>
-    ''' index is ignored, and the item is always appended.
+    ''' The item is inserted at index.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As vwSalute)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xSalutationRow, index)
     End Sub
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements System.Collections.IList.Insert
         Insert(index, value)
@@ -189,10 +189,12 @@ Public Class vwSaluteCollection
         End Get
     End Property
     ''' <summary>
-    ''' Copies the typed rows themselves, not vwSalute wrappers.
+    ''' Copies vwSalute wrappers, not the typed rows themselves.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next
     End Sub
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
         Get

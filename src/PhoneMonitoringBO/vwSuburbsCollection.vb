@@ -70,7 +70,8 @@ Public Class vwSuburbsCollection
         Dim DataAdapter As PhoneMonitoringBF.IvwSuburbsDataAdapter
 
         DataAdapter = DataAdapterFactoryProxy.Instance.GetvwSuburbsDataAdapter()
-        ' Only the search text reaches the adapter; the Filter property is not set on it here.
+        ' The Filter property is copied onto the adapter, as for the fills.
+        DataAdapter.Filter = Me.m_Filter
         Return DataAdapter.GetRecordCount(strSuburb)
     End Function
 
@@ -125,10 +126,10 @@ Public Class vwSuburbsCollection
     End Sub
 
     ''' <summary>
-    ''' The index is not used; the row is always appended at the end.
+    ''' The row is inserted at the given index.
     ''' </summary>
     Public Sub Insert(ByVal index As Integer, ByVal value As vwSuburbs)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xSuburbsRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As vwSuburbs)
@@ -225,10 +226,12 @@ Public Class vwSuburbsCollection
     End Property
 
     ''' <summary>
-    ''' The array receives the typed DataRow objects, not wrappers.
+    ''' The array receives a wrapper for each row, not the typed DataRow objects.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next
     End Sub
 
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

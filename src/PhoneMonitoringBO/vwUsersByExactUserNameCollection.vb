@@ -70,7 +70,8 @@ Public Class vwUsersByExactUserNameCollection
         Dim DataAdapter As PhoneMonitoringBF.IvwUsersByExactUserNameDataAdapter
 
         DataAdapter = DataAdapterFactoryProxy.Instance.GetvwUsersByExactUserNameDataAdapter()
-        ' Only the user name reaches the adapter; the Filter property is not set on it here.
+        ' The Filter property is copied onto the adapter, as for the fills.
+        DataAdapter.Filter = Me.m_Filter
         Return DataAdapter.GetRecordCount(strUserName)
     End Function
 
@@ -124,8 +125,8 @@ Public Class vwUsersByExactUserNameCollection
     End Sub
 
     Public Sub Insert(ByVal index As Integer, ByVal value As vwUsersByExactUserName)
-        ' The index has no effect; the row is appended.
-        Add(value)
+        ' The row is inserted at the index.
+        m_DataTable.Rows.InsertAt(value.xUsersRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As vwUsersByExactUserName)

@@ -125,8 +125,8 @@ Public Class vwUsersCollection
     End Sub
 
     Public Sub Insert(ByVal index As Integer, ByVal value As vwUsers)
-        ' The index is ignored and the row always goes to the end.
-        Add(value)
+        ' The row goes to the given index.
+        m_DataTable.Rows.InsertAt(value.xUsersRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As vwUsers)

@@ -41,6 +41,7 @@ Namespace PhoneMonitoringBO
 
             Dim adapter As IvwcContactsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwcContactsDataAdapter()
 
+            adapter.Filter = m_Filter
             Return adapter.GetRecordCount( _
                 intCompanyID)
 
@@ -139,8 +140,8 @@ Namespace PhoneMonitoringBO
         End Sub
 
         Public Sub Insert(ByVal index As Integer, ByVal value As vwcContacts)
-            ' Appends at the end; index has no effect.
-            Me.Add(value)
+            ' Inserts the row at index.
+            m_DataTable.Rows.InsertAt(value.xContactsRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As vwcContacts)
@@ -204,7 +205,9 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            m_DataTable.Rows.CopyTo(array, index)
+            For i As Integer = 0 To m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

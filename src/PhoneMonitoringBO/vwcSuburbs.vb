@@ -81,7 +81,7 @@ Public Class vwcSuburbsCollection
     End Sub
     
     ''' <summary>
-    ''' Copied onto the adapter before Fill and FillPage. GetRecordCount does not receive it.
+    ''' Copied onto the adapter before Fill, FillPage and GetRecordCount.
     ''' </summary>
     Public Property Filter() As String
         Get
@@ -109,6 +109,7 @@ Public Class vwcSuburbsCollection
     )  As Integer
         
         Dim vwcSuburbsAdapter As PhoneMonitoringBF.IvwcSuburbsDataAdapter = DataAdapterFactoryProxy.Instance.GetvwcSuburbsDataAdapter()
+        vwcSuburbsAdapter.Filter = m_Filter
         Return vwcSuburbsAdapter.GetRecordCount( _
                 strSuburb _
             )
@@ -175,7 +176,7 @@ Public Class vwcSuburbsCollection
     End Sub
 
     Public Overloads Sub Insert(ByVal index As Integer, ByVal value As vwcSuburbs)
-        Add(value)
+        m_DataTable.Rows.InsertAt(value.xSuburbsRow, index)
     End Sub
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
@@ -269,10 +270,12 @@ Public Class vwcSuburbsCollection
     End Property
 
     ''' <summary>
-    ''' Copies DataRow objects, not vwcSuburbs wrappers.
+    ''' Copies vwcSuburbs wrappers, not DataRow objects.
     ''' </summary>
     Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-        m_DataTable.Rows.CopyTo(array, index)
+        For i As Integer = 0 To m_DataTable.Count - 1
+            array.SetValue(Me.Item(i), index + i)
+        Next
     End Sub
 
 #End Region

@@ -191,7 +191,7 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
-            ' The index is not used; the row is appended.
+            ' The row is inserted at the given index.
             Insert(index, CType(value, xAddressTypes))
         End Sub
 
@@ -240,7 +240,7 @@ Namespace PhoneMonitoringBO
 
 		Public Sub Insert(ByVal index As Integer, ByVal value As xAddressTypes)
 
-            Me.Add(value)
+            Me.m_DataTable.Rows.InsertAt(value.xAddressTypesRow, index)
 
 		End Sub
 

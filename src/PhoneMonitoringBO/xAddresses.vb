@@ -86,7 +86,9 @@ Public Class xAddresses
         ' A detached row was never stored, so no delete is made and no save runs.
         If m_DataRow.RowState <> DataRowState.Detached Then
             m_DataRow.Delete()
-            Me.Update()
+            If m_DataRow.RowState <> DataRowState.Detached Then
+                Me.Update()
+            End If
         End If
     End Sub
 

@@ -551,7 +551,7 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements IList.Insert
-            ' The index is passed on, but Insert does not use it.
+            ' The index is passed on to Insert.
             Insert(index, CType(value, xAddresses))
         End Sub
 
@@ -601,8 +601,8 @@ Namespace PhoneMonitoringBO
 
 		Public Sub Insert(ByVal index As Integer, ByVal value As xAddresses)
 
-            ' The row is always appended at the end, whatever index was given.
-            Me.Add(value)
+            ' The row is inserted at the given index.
+            Me.m_DataTable.Rows.InsertAt(value.xAddressesRow, index)
 
 		End Sub
 
@@ -679,9 +679,11 @@ Namespace PhoneMonitoringBO
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 
-            ' Copies the typed DataRow objects, not xAddresses wrappers, so the target array must
-            ' accept rows.
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            ' Copies xAddresses wrappers, not the typed DataRow objects, so the target array must
+            ' accept wrappers.
+            For i As Integer = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
 
         End Sub
 

@@ -81,7 +81,9 @@ Namespace PhoneMonitoringBO
             ' A detached row was never stored, so nothing is deleted or sent.
             If (Not Me.m_DataRow.RowState = DataRowState.Detached) Then
                 Me.m_DataRow.Delete()
-                Me.Update()
+                If (Not Me.m_DataRow.RowState = DataRowState.Detached) Then
+                    Me.Update()
+                End If
             End If
 
 		End Sub

@@ -377,9 +377,11 @@ Namespace PhoneMonitoringBO
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
 
-            ' Copies the typed DataRow objects, not xAttachment wrappers, so the target array must
-            ' accept rows.
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            ' Copies xAttachment wrappers, not the typed DataRow objects, so the target array must
+            ' accept wrappers.
+            For i As Integer = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(i), index + i)
+            Next
 
         End Sub
 

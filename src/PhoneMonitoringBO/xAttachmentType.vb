@@ -66,7 +66,9 @@ Public Class xAttachmentType
         ' A detached row was never stored, so nothing is deleted or saved.
         If (m_DataRow.RowState <> DataRowState.Detached) Then
             m_DataRow.Delete()
-            Update()
+            If (m_DataRow.RowState <> DataRowState.Detached) Then
+                Update()
+            End If
         End If
     End Sub
     

@@ -102,7 +102,7 @@ Public Class xAttachmentTypeCollection
     End Property
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements System.Collections.IList.Insert
-        ' The index is dropped because Insert appends.
+        ' The index is passed on to Insert, which inserts there.
         Me.Insert(index, CType(value, xAttachmentType))
     End Sub
 
@@ -146,8 +146,8 @@ Public Class xAttachmentTypeCollection
     End Sub
 
     Public Sub Insert(ByVal index As Integer, ByVal value As xAttachmentType)
-        ' The index is ignored, and the value always goes at the end.
-        Me.Add(value)
+        ' The value goes in at the given index.
+        m_DataTable.Rows.InsertAt(value.xAttachmentTypeRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As xAttachmentType)

@@ -647,7 +647,9 @@ Public Class xPostcodes
 	Public Sub Delete()
 		If Not m_DataRow.RowState = DataRowState.Detached Then
 			m_DataRow.Delete()
-			Me.Update()
+			If Not m_DataRow.RowState = DataRowState.Detached Then
+				Me.Update()
+			End If
 		End If
 	End Sub
 
@@ -795,8 +797,8 @@ Public Class xPostcodesCollection
 	End Sub
 
 	Public Sub Insert(ByVal index As Integer, ByVal value As xPostcodes)
-		' The index is ignored and the row is appended.
-		Add(value)
+		' The row is inserted at the given index.
+		m_DataTable.Rows.InsertAt(value.xPostcodesRow, index)
 	End Sub
 
 	Public Sub Remove(ByVal value As xPostcodes)
@@ -828,8 +830,8 @@ Public Class xPostcodesCollection
 
 	Public Function Add(ByVal value As xPostcodes) As Integer
 		m_DataTable.AddxPostcodesRow(value.xPostcodesRow)
-		' The result is the count after adding, one past the new row's index.
-		Return Count
+		' The result is the new row's index, one less than the count after adding.
+		Return Count - 1
 	End Function
 
 	Public ReadOnly Property IsFixedSize() As Boolean Implements IList.IsFixedSize
@@ -851,7 +853,10 @@ Public Class xPostcodesCollection
 	End Property
 
 	Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-		m_DataTable.Rows.CopyTo(array, index)
+		Dim i As Integer
+		For i = 0 To m_DataTable.Count - 1
+			array.SetValue(Me.Item(i), index + i)
+		Next
 	End Sub
 
 	Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
@@ -948,9 +953,9 @@ Public Class xPrivileges
 		End If
 		da = DataAdapterFactoryProxy.Instance.GetxPrivilegesDataAdapter()
 		da.Update(m_DataSet)
-		' This may re-point to row 0 only when the set still has rows. After a saved delete it may
-		' be empty.
-		If m_DataSet.xPrivileges.Rows.Count > 0 Then
+		' This may re-point to row 0 only when this row has left the set and the set still has
+		' rows. After a saved delete it may be empty.
+		If m_DataRow.RowState = DataRowState.Detached AndAlso m_DataSet.xPrivileges.Rows.Count > 0 Then
 			m_DataRow = m_DataSet.xPrivileges(0)
 		End If
 	End Sub
@@ -959,7 +964,9 @@ Public Class xPrivileges
 		' Unsaved detached rows are skipped because there is no stored record to remove.
 		If Not m_DataRow.RowState = DataRowState.Detached Then
 			m_DataRow.Delete()
-			Me.Update()
+			If Not m_DataRow.RowState = DataRowState.Detached Then
+				Me.Update()
+			End If
 		End If
 	End Sub
 

@@ -126,7 +126,7 @@ Public Class xCompaniesCollection
     End Property
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements System.Collections.IList.Insert
-        ' The index is dropped because Insert appends.
+        ' The index is passed on to Insert, which inserts there.
         Me.Insert(index, CType(value, xCompanies))
     End Sub
 
@@ -170,8 +170,8 @@ Public Class xCompaniesCollection
     End Sub
 
     Public Sub Insert(ByVal index As Integer, ByVal value As xCompanies)
-        ' The index is ignored, and the value always goes at the end.
-        Me.Add(value)
+        ' The value goes in at the given index.
+        m_DataTable.Rows.InsertAt(value.xCompaniesRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As xCompanies)

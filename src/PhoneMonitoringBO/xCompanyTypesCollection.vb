@@ -99,7 +99,7 @@ Public Class xCompanyTypesCollection
     End Property
 
     Public Sub IList_Insert(ByVal index As Integer, ByVal value As Object) Implements System.Collections.IList.Insert
-        ' The index is dropped because Insert appends.
+        ' The index is passed on to Insert, which inserts there.
         Me.Insert(index, CType(value, xCompanyTypes))
     End Sub
 
@@ -143,8 +143,8 @@ Public Class xCompanyTypesCollection
     End Sub
 
     Public Sub Insert(ByVal index As Integer, ByVal value As xCompanyTypes)
-        ' The index is ignored, and the value always goes at the end.
-        Me.Add(value)
+        ' The value goes in at the given index.
+        m_DataTable.Rows.InsertAt(value.xCompanyTypesRow, index)
     End Sub
 
     Public Sub Remove(ByVal value As xCompanyTypes)

@@ -65,7 +65,9 @@ Public Class xConfigurations
         ' A detached row was never stored, so nothing is deleted or saved.
         If (m_DataRow.RowState <> DataRowState.Detached) Then
             m_DataRow.Delete()
-            Update()
+            If (m_DataRow.RowState <> DataRowState.Detached) Then
+                Update()
+            End If
         End If
     End Sub
     

@@ -328,10 +328,12 @@ Namespace PhoneMonitoringBO
             End Property
 
             ''' <summary>
-            ''' Copies the underlying typed rows, not xContacts wrappers.
+            ''' Copies xContacts wrappers, not the underlying typed rows.
             ''' </summary>
             Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
-                m_DataTable.Rows.CopyTo(array, index)
+                For i As Integer = 0 To m_DataTable.Count - 1
+                    array.SetValue(Item(i), index + i)
+                Next
             End Sub
 
             ''' <summary>

@@ -90,7 +90,9 @@ Namespace PhoneMonitoringBO
                 'Delete the row
                 m_DataRow.Delete()
                 'Update
-                Update()
+                If Not m_DataRow.RowState = DataRowState.Detached Then
+                    Update()
+                End If
             End If
 
         End Sub

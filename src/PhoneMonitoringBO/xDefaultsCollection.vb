@@ -168,10 +168,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' The index is not used; the value is appended.
+        ''' The value is inserted at the given index.
         ''' </summary>
         Public Sub Insert(ByVal index As Integer, ByVal value As xDefaults)
-            Me.Add(value)
+            Me.m_DataTable.Rows.InsertAt(value.xDefaultsRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As xDefaults)
@@ -245,10 +245,13 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not xDefaults wrappers, so the target array must accept DataRow.
+        ''' Copies xDefaults wrappers, not DataRow objects, so the target array must accept xDefaults.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            Dim idx As Integer
+            For idx = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(idx), index + idx)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot

@@ -161,10 +161,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' The index is ignored; the value goes to the end.
+        ''' The value goes in at the given index.
         ''' </summary>
         Public Sub Insert(ByVal index As Integer, ByVal value As xDepartment)
-            Me.Add(value)
+            Me.m_DataTable.Rows.InsertAt(value.xDepartmentRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As xDepartment)
@@ -205,12 +205,12 @@ Namespace PhoneMonitoringBO
         End Function
 
         ''' <summary>
-        ''' The row must be made by this table's NewxDepartment. Returns the new Count, one past the
-        ''' added row's index.
+        ''' The row must be made by this table's NewxDepartment. Returns the added row's index, one
+        ''' less than the new Count.
         ''' </summary>
         Public Function Add(ByVal value As xDepartment) As Integer
             Me.m_DataTable.AddxDepartmentRow(value.xDepartmentRow)
-            Return (Me.Count)
+            Return (Me.Count - 1)
         End Function
 
 #End Region
@@ -236,10 +236,13 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not xDepartment wrappers.
+        ''' Copies xDepartment wrappers, not DataRow objects.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            Dim idx As Integer
+            For idx = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(idx), index + idx)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot

@@ -186,10 +186,10 @@ Namespace PhoneMonitoringBO
         End Sub
 
         ''' <summary>
-        ''' The index is ignored; the value goes to the end.
+        ''' The value goes in at the given index.
         ''' </summary>
         Public Sub Insert(ByVal index As Integer, ByVal value As xErrorLogging)
-            Me.Add(value)
+            Me.m_DataTable.Rows.InsertAt(value.xErrorLoggingRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As xErrorLogging)
@@ -261,10 +261,13 @@ Namespace PhoneMonitoringBO
         End Property
 
         ''' <summary>
-        ''' Copies DataRow objects, not xErrorLogging wrappers.
+        ''' Copies xErrorLogging wrappers, not DataRow objects.
         ''' </summary>
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            Me.m_DataTable.Rows.CopyTo(array, index)
+            Dim idx As Integer
+            For idx = 0 To Me.m_DataTable.Count - 1
+                array.SetValue(Me.Item(idx), index + idx)
+            Next
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
@@ -389,7 +392,9 @@ Namespace PhoneMonitoringBO
             ' saved at once.
             If Not Me.m_DataRow.RowState = DataRowState.Detached Then
                 Me.m_DataRow.Delete()
-                Update()
+                If Not Me.m_DataRow.RowState = DataRowState.Detached Then
+                    Update()
+                End If
             End If
         End Sub
 

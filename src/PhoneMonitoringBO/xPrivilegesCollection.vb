@@ -172,8 +172,8 @@ Namespace PhoneMonitoringBO
         End Sub
 
         Public Sub Insert(ByVal index As Integer, ByVal value As xPrivileges)
-            ' The index is ignored; the row always goes to the end.
-            Add(value)
+            ' The row goes in at the given index.
+            m_DataTable.Rows.InsertAt(value.xPrivilegesRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As xPrivileges)
@@ -229,9 +229,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' Copies the raw typed rows, not xPrivileges wrappers, so the array must accept
-            ' xPrivilegesRow values.
-            m_DataTable.Rows.CopyTo(array, index)
+            ' Copies xPrivileges wrappers, not the raw typed rows, so the array must accept
+            ' xPrivileges values.
+            Dim i As Integer
+            For i = 0 To m_DataTable.Count - 1
+                array.SetValue(Me(i), index + i)
+            Next i
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

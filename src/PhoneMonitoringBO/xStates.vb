@@ -64,7 +64,9 @@ Namespace PhoneMonitoringBO
             ' A detached row was never stored, so there is nothing to delete.
             If m_DataRow.RowState <> DataRowState.Detached Then
                 m_DataRow.Delete()
-                Update()
+                If m_DataRow.RowState <> DataRowState.Detached Then
+                    Update()
+                End If
             End If
         End Sub
 

@@ -169,8 +169,8 @@ Namespace PhoneMonitoringBO
         End Sub
 
         Public Sub Insert(ByVal index As Integer, ByVal value As xStates)
-            ' The index is ignored; the row always goes to the end.
-            Add(value)
+            ' The row goes in at the given index.
+            m_DataTable.Rows.InsertAt(value.xStatesRow, index)
         End Sub
 
         Public Sub Remove(ByVal value As xStates)
@@ -226,9 +226,12 @@ Namespace PhoneMonitoringBO
         End Property
 
         Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-            ' Copies the raw typed rows, not xStates wrappers, so the array must accept xStatesRow
+            ' Copies xStates wrappers, not the raw typed rows, so the array must accept xStates
             ' values.
-            m_DataTable.Rows.CopyTo(array, index)
+            Dim i As Integer
+            For i = 0 To m_DataTable.Count - 1
+                array.SetValue(Me(i), index + i)
+            Next i
         End Sub
 
         Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot

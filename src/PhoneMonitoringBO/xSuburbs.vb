@@ -78,7 +78,9 @@ Public Class xSuburbs
 		' A Detached row was never stored, so there is nothing to delete.
 		If Not m_DataRow.RowState = DataRowState.Detached Then
 			m_DataRow.Delete()
-			Update()
+			If Not m_DataRow.RowState = DataRowState.Detached Then
+				Update()
+			End If
 		End If
 	End Sub
 

@@ -222,8 +222,10 @@ Public Class xUsersCollection
 	End Property
 
 	Public Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
-		' Copies the DataRow objects, not xUsers wrappers.
-		m_DataTable.Rows.CopyTo(array, index)
+		' Copies xUsers wrappers, not the DataRow objects.
+		For idx As Integer = 0 To m_DataTable.Count - 1
+			array.SetValue(Me.Item(idx), index + idx)
+		Next
 	End Sub
 
 	Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
