@@ -29,6 +29,25 @@ Public Class CallLookupsTests
         message.Delete()
         status.Delete()
         Assert.Equal(1, statuses.GetRecordCount())
+
+        ' A status read through a collection stays on its own row once saved, and one added to
+        ' the collection and deleted before it is saved is never stored.
+        CallsTests.AddStatus("Waiting")
+        statuses = New CallStatusCollection()
+        statuses.Fill()
+        Dim waiting As CallStatus = statuses(1)
+        waiting.Update()
+        waiting.CallStatus = "Paused"
+        waiting.Update()
+        Dim pending As CallStatus = statuses.NewCallStatus()
+        statuses.Add(pending)
+        pending.Delete()
+        statuses = New CallStatusCollection()
+        statuses.Fill()
+        Assert.Equal({"Open", "Paused"}, statuses.Cast(Of CallStatus)().Select(Function(s) s.CallStatus))
+        statuses.Add(statuses.NewCallStatus())
+        statuses.Clear()
+        Assert.Equal(2, statuses.Count)
     End Sub
 
     <Fact>
