@@ -751,7 +751,7 @@ Namespace PhoneMonitoringBF
             End If
 
             ' Set defaults
-            cmCallEnquiryTypeInsert1.ErrorMask = cmCallEnquiryTypeInsert1.ErrorMask Or CType(16, ErrorMask)
+            cmCallEnquiryTypeInsert1.ErrorMask = cmCallEnquiryTypeInsert1.ErrorMask Or ErrorMask.DuplicateKey
 
             ' Set the parameters for this insert statement
             cmCallEnquiryTypeInsert1.SetParameter(0, rowCallEnquiryType("CallEnquiryType"))
@@ -836,7 +836,7 @@ Namespace PhoneMonitoringBF
             End If
 
             ' Set defaults
-            cmCallEnquiryTypeDelete1.ErrorMask = cmCallEnquiryTypeDelete1.ErrorMask Or CType(2, ErrorMask)
+            cmCallEnquiryTypeDelete1.ErrorMask = cmCallEnquiryTypeDelete1.ErrorMask Or ErrorMask.ForeignKey
 
             cmCallEnquiryTypeDelete1.SetParameter(0, rowCallEnquiryType("CallEnquiryTypeID"))
 

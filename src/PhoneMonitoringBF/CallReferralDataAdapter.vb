@@ -373,7 +373,7 @@ Public Class CallReferralDataAdapter
             ' Sent as a non-Unicode string of at most 100 characters.
             cmOnlyOneCallreferralRowSelect2.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@CallReferralSource", Core.DbType.AnsiString, 100))
         End If
-        cmOnlyOneCallreferralRowSelect2.ErrorMask = cmOnlyOneCallreferralRowSelect2.ErrorMask Or CType(16, Deklarit.Data.ErrorMask)
+        cmOnlyOneCallreferralRowSelect2.ErrorMask = cmOnlyOneCallreferralRowSelect2.ErrorMask Or Deklarit.Data.ErrorMask.DuplicateKey
         cmOnlyOneCallreferralRowSelect2.SetParameter(0, rowCallReferral("CallReferralSource"))
         OnlyOneCallreferralRowSelect2 = cmOnlyOneCallreferralRowSelect2.FetchData()
         ' Writes the generated key back into the dataset row so that callers see the new ID.
@@ -411,7 +411,7 @@ Public Class CallReferralDataAdapter
         If (cmdeleteCallreferral.IDbCommand.Parameters.Count = 0) Then 
             cmdeleteCallreferral.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@CallReferralID", Core.DbType.Int64))
         End If 
-        cmdeleteCallreferral.ErrorMask = cmdeleteCallreferral.ErrorMask Or CType(2, Deklarit.Data.ErrorMask)
+        cmdeleteCallreferral.ErrorMask = cmdeleteCallreferral.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey
         cmdeleteCallreferral.SetParameter(0, rowCallReferral("CallReferralID"))
         cmdeleteCallreferral.ExecuteStmt()
         ' After a foreign-key failure, a referencing Call row is looked up to decide whether to
