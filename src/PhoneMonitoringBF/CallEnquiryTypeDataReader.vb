@@ -21,6 +21,7 @@ Public Class CallEnquiryTypeDataReader
     Private CallEnquiryTypeSelect5 As IDataReader
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New Deklarit.Data.DataStore( _
             New Deklarit.Data.SqlServer2005Handler, _
@@ -47,7 +48,6 @@ Public Class CallEnquiryTypeDataReader
     ''' reader, to release the connection.
     ''' </summary>
     Public Function Open() As System.Data.IDataReader
-        If Not dsDefault Is Nothing Then Dispose()
         init_reader()
         m_Closed = False
 
@@ -68,7 +68,6 @@ Public Class CallEnquiryTypeDataReader
 
     Public Function OpenByCallEnquiryTypeID(ByVal callEnquiryTypeID As Int64) As System.Data.IDataReader 
 
-        If Not dsDefault Is Nothing Then Dispose()
         init_reader()
         m_Closed = False
 
