@@ -466,7 +466,7 @@ Namespace PhoneMonitoringBF
             If fillDataParameters IsNot Nothing Then
                 ' The cached dates go through ToString and DateTime.Parse in the current culture,
                 ' and the default format keeps only whole seconds.
-                Fill(dataSet, DateTime.Parse(fillDataParameters(0).Value.ToString()), DateTime.Parse(fillDataParameters(1).Value.ToString()), fillDataParameters(2).Value.ToString())
+                Fill(dataSet, DateTime.Parse(fillDataParameters(0).Value.ToString()), DateTime.Parse(fillDataParameters(1).Value.ToString()), Convert.ToString(fillDataParameters(2).Value))
             Else
                 Throw New ArgumentException()
             End If
@@ -479,7 +479,7 @@ Namespace PhoneMonitoringBF
             If fillDataParameters IsNot Nothing Then
                 ' The cached dates go through ToString and DateTime.Parse in the current culture,
                 ' and the default format keeps only whole seconds.
-                FillPage(dataSet, DateTime.Parse(fillDataParameters(0).Value.ToString()), DateTime.Parse(fillDataParameters(1).Value.ToString()), fillDataParameters(2).Value.ToString(), startRow, maxRows)
+                FillPage(dataSet, DateTime.Parse(fillDataParameters(0).Value.ToString()), DateTime.Parse(fillDataParameters(1).Value.ToString()), Convert.ToString(fillDataParameters(2).Value), startRow, maxRows)
             Else
                 Throw New ArgumentException()
             End If

@@ -327,7 +327,7 @@ Public Class vwMessageDataAdapter
                 DateTime.Parse(fillDataParameters(1).Value.ToString()), _
                 Boolean.Parse(fillDataParameters(2).Value.ToString()), _
                 Long.Parse(fillDataParameters(3).Value.ToString()), _
-                fillDataParameters(4).Value.ToString(), _
+                Convert.ToString(fillDataParameters(4).Value), _
                 Long.Parse(fillDataParameters(5).Value.ToString()))
         Else
             Throw New System.ArgumentException()
@@ -342,7 +342,7 @@ Public Class vwMessageDataAdapter
                 DateTime.Parse(fillDataParameters(1).Value.ToString()), _
                 Boolean.Parse(fillDataParameters(2).Value.ToString()), _
                 Long.Parse(fillDataParameters(3).Value.ToString()), _
-                fillDataParameters(4).Value.ToString(), _
+                Convert.ToString(fillDataParameters(4).Value), _
                 Long.Parse(fillDataParameters(5).Value.ToString()), _
                 startRow, _
                 maxRows)

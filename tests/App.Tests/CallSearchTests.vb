@@ -27,6 +27,13 @@ Public Class CallSearchTests
         Dim filtered As New sCallsCollection() With {.Filter = "TM1.[callID] <> " & acme.callID}
         filtered.Fill(#3/1/2024#, #3/31/2024#, "")
         Assert.Equal(beta.callID, Assert.Single(filtered.Cast(Of sCalls)()).callID)
+
+        ' An adapter asked again for its last search, which named no company, finds the same calls.
+        Dim adapter As IsCallsDataAdapter = DataAdapterFactoryProxy.Instance.GetsCallsDataAdapter()
+        adapter.Fill(New sCallsDataSet(), #3/1/2024#, #3/31/2024#, Nothing)
+        Dim replayed As New sCallsDataSet()
+        adapter.Fill(replayed)
+        Assert.Equal(2, replayed.[Call].Count)
     End Sub
 
     <Fact>
@@ -72,6 +79,13 @@ Public Class CallSearchTests
         Dim page As New vwMessageCollection()
         page.FillPage(#1/1/2000#, #1/1/2000#, False, 0, "", 0, 1, 2)
         Assert.Equal({"Acme again", "Call Beta"}, page.Cast(Of vwMessage)().Select(Function(m) m.Title))
+
+        ' An adapter asked again for its last search, which named no keyword, finds the same messages.
+        Dim adapter As IvwMessageDataAdapter = DataAdapterFactoryProxy.Instance.GetvwMessageDataAdapter()
+        adapter.Fill(New vwMessageDataSet(), #1/1/2000#, #1/1/2000#, False, 0, Nothing, 0)
+        Dim replayed As New vwMessageDataSet()
+        adapter.Fill(replayed)
+        Assert.Equal(4, replayed.vwMessage.Count)
     End Sub
 
     <Fact>
