@@ -218,11 +218,12 @@ Namespace PhoneMonitoringBF
             m__CallEnquiryTypeOriginal = New Object
             IsModified = 0
             m_WhereString = ""
-            If Transaction Is Nothing Then
+            If Transaction Is Nothing OrElse m_SlotTransaction Then
                 ' A transaction set explicitly on this adapter is kept. Otherwise the one stored
                 ' in the thread's named data slot is used, so calls on the same thread can share
                 ' it.
                 Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                m_SlotTransaction = True
             End If
         End Sub
 
@@ -236,6 +237,7 @@ Namespace PhoneMonitoringBF
             End Get
             Set(ByVal Value As System.Data.IDbTransaction)
                 daCurrentTransaction = Value
+                m_SlotTransaction = False
             End Set
         End Property
 
@@ -1186,6 +1188,7 @@ Namespace PhoneMonitoringBF
         ' property functions))
         Private CallEnquiryTypeSet As CallEnquiryTypeDataSet
         Private daCurrentTransaction As IDbTransaction
+        Private m_SlotTransaction As Boolean
         Private rowCallEnquiryType As CallEnquiryTypeDataSet.CallEnquiryTypeRow
         Private fillDataParameters() As Common.DbParameter
 

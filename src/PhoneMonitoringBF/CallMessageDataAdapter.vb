@@ -39,6 +39,7 @@ Public Class CallMessageDataAdapter
 
     Private CallMessageSet As CallMessageDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private m_SlotTransaction As Boolean
     Private rowCallMessage As CallMessageDataSet.CallMessageRow
     Private fillDataParameters() As System.Data.Common.DbParameter
 
@@ -78,6 +79,7 @@ Public Class CallMessageDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -1540,8 +1542,9 @@ Public Class CallMessageDataAdapter
         ' An explicitly set Transaction takes precedence. Otherwise a transaction stored in the
         ' thread's named data slot is picked up, so calls on the same thread can share one
         ' transaction.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
 
     End Sub

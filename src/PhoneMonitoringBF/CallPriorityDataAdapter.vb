@@ -26,6 +26,7 @@ Public Class CallPriorityDataAdapter
     Private CallPrioritySet As CallPriorityDataSet
     
     Private daCurrentTransaction As IDbTransaction
+    Private m_SlotTransaction As Boolean
     
     Private rowCallPriority As CallPriorityDataSet.CallPriorityRow
     
@@ -100,6 +101,7 @@ Public Class CallPriorityDataAdapter
         End Get
         Set
             daCurrentTransaction = value
+            m_SlotTransaction = False
         End Set
     End Property
     
@@ -627,10 +629,11 @@ Public Class CallPriorityDataAdapter
         IsModified = 0
         m_WhereString = ""
         ' With no transaction set, the one stored in the thread's named data slot is used. An
-        ' operation on this thread then joins a transaction started elsewhere, and the choice
-        ' stays for later calls.
-        If (Transaction Is Nothing) Then
+        ' operation on this thread then joins a transaction started elsewhere, and the slot is
+        ' read again on later calls.
+        If (Transaction Is Nothing OrElse m_SlotTransaction) Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)),IDbTransaction)
+            m_SlotTransaction = True
         End If
     End Sub
     

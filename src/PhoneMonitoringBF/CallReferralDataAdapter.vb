@@ -19,6 +19,7 @@ Public Class CallReferralDataAdapter
     Implements System.Data.IDataAdapter, ICallReferralDataAdapter
     Private CallReferralSet As CallReferralDataSet
     Private daCurrentTransaction As Core.IDbTransaction
+    Private m_SlotTransaction As Boolean
     Private rowCallReferral As CallReferralDataSet.CallReferralRow
     Private fillDataParameters As System.Data.Common.DbParameter()
     ''' <summary>
@@ -45,6 +46,7 @@ Public Class CallReferralDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -702,8 +704,9 @@ Public Class CallReferralDataAdapter
         m_WhereString = ""
         ' When no transaction was assigned, the one stored in the named thread data slot is used,
         ' so an ambient transaction on this thread is joined.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            m_SlotTransaction = True
         End If
     End Sub
 End Class

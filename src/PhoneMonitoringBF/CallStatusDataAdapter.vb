@@ -146,6 +146,7 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
     End Class
 
     Private daCurrentTransaction As IDbTransaction
+    Private m_SlotTransaction As Boolean
     Private rowCallStatus As CallStatusDataSet.CallStatusRow
     Private fillDataParameters() As System.Data.Common.DbParameter
     ''' <summary>
@@ -160,6 +161,7 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -935,8 +937,9 @@ Public Class CallStatusDataAdapter : Implements IDataAdapter, ICallStatusDataAda
 
         ' If no transaction was assigned, the adapter takes the one stored in the current thread's
         ' named data slot, so it joins work already started on the same thread.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse m_SlotTransaction) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
 
     End Sub

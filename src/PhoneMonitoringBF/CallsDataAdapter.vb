@@ -71,8 +71,9 @@ Partial Public Class CallsDataAdapter
         ' When no transaction was set on the adapter, the one stored in the named thread slot is
         ' used. Connections taken afterwards with daCurrentTransaction then join that transaction,
         ' if one exists.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
     End Sub
 
@@ -88,6 +89,7 @@ Partial Public Class CallsDataAdapter
 	
 #Region "Transaction"
 	Private daCurrentTransaction As IDbTransaction
+	Private m_SlotTransaction As Boolean
 	
 	''' <summary>
 	''' Set this before calling Fill or Update to run inside an existing transaction. When it is
@@ -99,6 +101,7 @@ Partial Public Class CallsDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			m_SlotTransaction = False
 		End Set
 	End Property
 #End Region

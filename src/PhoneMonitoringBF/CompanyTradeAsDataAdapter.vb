@@ -34,6 +34,7 @@ Public Class CompanyTradeAsDataAdapter
 	
 Private CompanyTradeAsSet As CompanyTradeAsDataSet
 Private daCurrentTransaction As IDbTransaction
+Private m_SlotTransaction As Boolean
 
 #Region " Data Set and Tables "
 Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
@@ -61,6 +62,7 @@ Private rowCompanyTradeAs As CompanyTradeAsDataSet.CompanyTradeAsRow
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.m_SlotTransaction = False
         End Set
     End Property
 	
@@ -916,8 +918,9 @@ End Class
         m_WhereString= ""
         ' A transaction set by the caller takes precedence. Otherwise the transaction stored in
         ' the thread's named data slot is used, so work on this thread joins it.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse m_SlotTransaction) Then
         Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+        m_SlotTransaction = True
         End If
   
     End Sub

@@ -16,6 +16,7 @@ Namespace PhoneMonitoringBF
 
 		Private UserInfoSet 				As UserInfoDataSet
 		Dim daCurrentTransaction As IDbTransaction
+		Private m_SlotTransaction As Boolean
 		Private rowUserInfo					As UserInfoDataSet.UserInfoRow
 		Private fillDataParameters 			As DbParameter()
 		''' <summary>
@@ -96,6 +97,7 @@ Namespace PhoneMonitoringBF
 			End Get	
 			Set
 				daCurrentTransaction = Value
+				m_SlotTransaction = False
 			End Set
 		End Property
 		
@@ -946,8 +948,9 @@ Namespace PhoneMonitoringBF
 			m_WhereString = ""
 			' An explicitly set Transaction wins. Otherwise the adapter joins the transaction
 			' stored in the thread's DeKlarit named slot, so adapters on the same thread share it.
-			if Me.Transaction is nothing then
+			if Me.Transaction is nothing OrElse m_SlotTransaction then
 				Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+				Me.m_SlotTransaction = True
 			end if
 		End Sub
 

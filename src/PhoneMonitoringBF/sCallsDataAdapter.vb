@@ -126,6 +126,7 @@ Namespace PhoneMonitoringBF
         Private orderArray As ArrayList
 
         Private daCurrentTransaction As IDbTransaction
+        Private m_SlotTransaction As Boolean
 
         Public Property Transaction() As IDbTransaction
             Get
@@ -134,6 +135,7 @@ Namespace PhoneMonitoringBF
 
             Set(ByVal Value As IDbTransaction)
                 Me.daCurrentTransaction = Value
+                Me.m_SlotTransaction = False
             End Set
         End Property
 
@@ -351,6 +353,7 @@ Namespace PhoneMonitoringBF
                 
                 SetFillParameters(dtCallStartDate, dtCallEndDate, strCompanyName)
 
+                If m_SlotTransaction Then Transaction = Nothing
                 retval = GetInternalRecordCount(dtCallStartDate, dtCallEndDate, strCompanyName)
             Finally
                 
@@ -716,9 +719,10 @@ Namespace PhoneMonitoringBF
 
 
             ' If no transaction was set, the one stored in the thread's named slot is used. Once
-            ' taken, it stays for later fills.
-            If Transaction Is Nothing Then
+            ' taken, it is read from the slot again on later fills.
+            If Transaction Is Nothing OrElse m_SlotTransaction Then
                 Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                m_SlotTransaction = True
             End If
 
         End Sub

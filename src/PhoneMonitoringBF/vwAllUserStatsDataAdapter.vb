@@ -17,6 +17,7 @@ Namespace PhoneMonitoringBF
 
     Private vwAllUserStatsSet As vwAllUserStatsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private m_SlotTransaction As Boolean
 
     Private fillDataParameters As Common.DbParameter()
 
@@ -47,6 +48,7 @@ Namespace PhoneMonitoringBF
       End Get
       Set(ByVal Value As System.Data.IDbTransaction)
         daCurrentTransaction = Value
+        m_SlotTransaction = False
       End Set
     End Property
 
@@ -198,6 +200,7 @@ Namespace PhoneMonitoringBF
     ''' </summary>
     Public Overridable Function GetRecordCount() As Integer Implements IvwAllUserStatsDataAdapter.GetRecordCount
       Try
+        If Me.m_SlotTransaction Then Me.Transaction = Nothing
         Return Me.GetInternalRecordCount()
       Finally
         ' This runs even if the query throws.
@@ -302,10 +305,11 @@ Namespace PhoneMonitoringBF
       resourceManagerTables = New ResourceManager("Tables", System.Reflection.Assembly.GetExecutingAssembly())
       scmdbuf = ""
       m_RecordCount = 0
-      ' An explicitly set Transaction takes precedence. The thread slot is read only when none is
-      ' set, and it may also yield Nothing.
-      If Transaction Is Nothing Then
+      ' An explicitly set Transaction takes precedence. The thread slot is read when none is set,
+      ' or again when the last one came from it, and it may also yield Nothing.
+      If Transaction Is Nothing OrElse m_SlotTransaction Then
         Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        m_SlotTransaction = True
       End If
     End Sub
 

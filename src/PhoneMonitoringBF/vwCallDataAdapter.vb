@@ -11,6 +11,7 @@ Namespace PhoneMonitoringBF
 Public Class vwCallDataAdapter
 	Implements IDataAdapter, PhoneMonitoringBF.IvwCallDataAdapter
     Private daCurrentTransaction As System.Data.IDbTransaction ' Set by business object; used on transactional calls
+    Private m_SlotTransaction As Boolean
 
 	Private vwCallSet As vwCallDataSet
 	''' <summary>
@@ -76,6 +77,7 @@ Public Class vwCallDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
         	daCurrentTransaction = Value
+        	m_SlotTransaction = False
 		End Set
 	End Property
 
@@ -311,6 +313,7 @@ Public Class vwCallDataAdapter
 			SetFillParameters(dateStart, dateEnd, blnEnableDate, lngCompanyID, lngTradeAsID, lngStatusID, lngPriorityID, lngReferToID, lngCustomerID, lngEnquiryTypeID)
 
 			' The call to GetInternalrowCount() does not set the fill parameters
+			If m_SlotTransaction Then Transaction = Nothing
 			Return GetInternalRecordCount(dateStart, dateEnd, blnEnableDate, lngCompanyID, lngTradeAsID, lngStatusID, lngPriorityID, lngReferToID, lngCustomerID, lngEnquiryTypeID)
 		Finally
 			Cleanup()
@@ -531,11 +534,12 @@ Public Class vwCallDataAdapter
 		m_RecordCount = 0
 
 		' Use the DBTransaction that has been passed through by the Business Object Layer.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType( _
                 System.Threading.Thread.GetData( _
                 System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
                 System.Data.IDbTransaction)
+            m_SlotTransaction = True
         End If
 
 	End Sub

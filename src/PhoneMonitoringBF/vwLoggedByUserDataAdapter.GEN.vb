@@ -10,6 +10,7 @@ Public Class vwLoggedByUserDataAdapter
     Private vwLoggedByUserSet As vwLoggedByUserDataSet
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private m_SlotTransaction As Boolean
 
     Public Sub New()
         ' The store is bound to the same thread data slot that Initialize reads, so an ambient
@@ -29,6 +30,7 @@ Public Class vwLoggedByUserDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -204,6 +206,7 @@ Public Class vwLoggedByUserDataAdapter
         Dim recCount As Integer
         Try
             SetFillParameters(intCallID)
+            If m_SlotTransaction Then Transaction = Nothing
             recCount = GetInternalRecordCount(intCallID)
         Finally
             Cleanup()
@@ -461,8 +464,9 @@ Public Class vwLoggedByUserDataAdapter
 
         ' An explicitly set Transaction wins. Otherwise the one stored in the thread slot is used,
         ' which may be Nothing.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             [Transaction] = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            m_SlotTransaction = True
         End If
     End Sub
 

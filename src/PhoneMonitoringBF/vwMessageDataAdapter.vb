@@ -23,6 +23,7 @@ Public Class vwMessageDataAdapter
     Private vwMessageSet As vwMessageDataSet
 
     Private daCurrentTransaction As IDbTransaction
+    Private m_SlotTransaction As Boolean
 
     ' Fill statement's Parameters object
     Private fillDataParameters() As System.Data.Common.DbParameter
@@ -77,6 +78,7 @@ Public Class vwMessageDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -250,8 +252,9 @@ Public Class vwMessageDataAdapter
         Dim result As Integer
         Try
             SetFillParameters(dateStart, dateEnd, blnIsUseDateRange, lngToUserID, strKeyword, lngStatusID)
-            ' Initialize is not called here, so the thread's transaction is not picked up. The
-            ' count uses whatever Transaction already holds.
+            ' Initialize is not called here, so the count uses the Transaction that was set. One
+            ' that an earlier fill took from the thread slot is dropped first.
+            If m_SlotTransaction Then Transaction = Nothing
             result = GetInternalRecordCount(dateStart, dateEnd, blnIsUseDateRange, lngToUserID, strKeyword, lngStatusID)
         Finally
             Cleanup()
@@ -446,9 +449,10 @@ Public Class vwMessageDataAdapter
         m_RecordCount = 0
 
         ' A transaction set explicitly wins. Only when none is set is the thread slot's
-        ' transaction used, and it then stays on this instance for later calls.
-        If Transaction Is Nothing Then
+        ' transaction used, and it is then read from the slot again on later calls.
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
 
     End Sub
